@@ -6,6 +6,7 @@ Imports Microsoft.VisualBasic
 ''' Creating an instance replaces the shared ActivationInfo and HWKey in Common, so every caller
 ''' then sees the new objects.
 ''' </summary>
+<System.Runtime.InteropServices.ProgId("OBTERELActCom2013.ActivationObject")> _
 Public Class ActivationObject
     Public Sub New()
         'set up the singleton common objects

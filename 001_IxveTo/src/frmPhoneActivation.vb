@@ -23,7 +23,7 @@ Public Class frmPhoneActivation
         Dim sUniqueID As String = ""
       
         'Insert the Unique ID
-        sUniqueID = Left(HWKey.UID, 4) & "-" & Mid(HWKey.UID, 5, 4) & "-" & Mid(HWKey.UID, 9, 4) & "-" & Right(HWKey.UID, 4)
+        sUniqueID = Strings.Left(HWKey.UID, 4) & "-" & Mid(HWKey.UID, 5, 4) & "-" & Mid(HWKey.UID, 9, 4) & "-" & Strings.Right(HWKey.UID, 4)
         ' Shows the UID as four groups of four, so "ABCD1234EFGH5678" becomes
         ' "ABCD-1234-EFGH-5678". With a longer UID, the characters after the 12th and before the
         ' last four are not shown.
