@@ -1188,7 +1188,7 @@ Public Class AddinModule
 340:            End If
 350:            frmUpd.ShowDialog()
 360:        End If
-370:        System.Runtime.InteropServices.Marshal.ReleaseComObject(objActv)
+370:        If System.Runtime.InteropServices.Marshal.IsComObject(objActv) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objActv)
 380:        objActv = Nothing
 390:    Catch ex As Exception
 400:        MsgBox("The utility encountered a runtime error. Please close your file without saving and contact OBTEREL with the error information below." & vbCrLf & _

@@ -37,7 +37,7 @@ Public Class frmBRIDEVIK_Baseline
             If objProject Is Nothing Then
                 ' Attaches to the running MS Project instance and throws COMException if none is
                 ' running, which the first Catch reports as no valid schedule.
-                objProject = CType(Runtime.InteropServices.Marshal.GetActiveObject("MSProject.Application"), MSProject.Application)
+                objProject = CType(AddinModule.CurrentInstance.HostApplication, MSProject.Application)
             End If
 40:
             ' The caption is never used; reading it only makes the form fail on load when there is
@@ -293,7 +293,7 @@ L0:
         If Not objProject Is Nothing Then
             ' Releases this form's reference to MS Project so the add-in does not keep it alive
             ' after the dialog closes.
-            Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
+            If Runtime.InteropServices.Marshal.IsComObject(objProject) Then Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
             Me.DialogResult = Windows.Forms.DialogResult.Abort
         End If
     End Sub
@@ -316,6 +316,141 @@ L0:
 70:
             Close()
 80:
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Reads the baseline EV workbook the user picks, from row 2 down to the first row with an
+    ''' empty UID cell, and writes each row's values into the task's profile fields. A field set to
+    ''' "Not Applicable" (-1) and an empty cell are skipped. Rows that fail are listed at the end.
+    ''' </summary>
+    Private Sub ImportBaseEV()
+        Dim fd As New OpenFileDialog
+        Dim xlApp As Object = Nothing
+        Dim xlBook As Object = Nothing
+        Dim xlSheet As Object = Nothing
+        Dim tskCur As MSProject.Task
+        ' The field of each column, indexed by column number.
+        Dim lFields() As Long = {0, 0, lWorkPackageFld, lEVMFld, lMileIDFld, lMileWgtFld, CLng(lBaseWBSFld), CLng(lExemptionFld)}
+        Dim sFields() As String = {"", "", sWorkPackageFld, sEVMFld, sMileIDFld, sMileWgtFld, sBaseWBSFld, sExemptionFld}
+        Dim sUID As String
+        Dim sValue As String
+        Dim sErrors As String = ""
+        Dim iError As Integer = 0
+        Dim iRows As Integer = 0
+        Dim i As Integer
+        Dim iCol As Integer
+10:
+        Try
+20:
+            fd.Title = "Please select the Excel baseline EV data file"
+30:
+            fd.Filter = "Excel Files (*.xlsx;*.xlsm;*.xls)|*.xlsx;*.xlsm;*.xls"
+40:
+            fd.InitialDirectory = objProject.ActiveProject.Path
+50:
+            fd.Multiselect = False
+60:
+            If fd.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+70:
+                StatusBar("")
+80:
+                Exit Sub
+            End If
+90:
+            StatusBar("Opening the Excel baseline EV data file")
+100:
+            xlApp = CreateObject("Excel.Application")
+110:
+            xlApp.DisplayAlerts = False
+120:
+            xlBook = xlApp.Workbooks.Open(fd.FileName)
+130:
+            xlSheet = xlBook.Worksheets(1)
+140:
+            i = iStartRow
+150:
+            While Trim(CStr(xlSheet.Cells(i, iUIDCol).Value)) <> ""
+160:
+                StatusBar("Importing baseline EV row " & CStr(i))
+170:
+                sUID = Trim(CStr(xlSheet.Cells(i, iUIDCol).Value))
+180:
+                tskCur = Nothing
+190:
+                If IsNumeric(sUID) Then
+200:
+                    Try
+                        tskCur = objProject.ActiveProject.Tasks.UniqueID(CLng(sUID))
+                    Catch comEx As Runtime.InteropServices.COMException
+                        'No task has this UID
+                        tskCur = Nothing
+                    End Try
+                End If
+210:
+                If tskCur Is Nothing Then
+220:
+                    iError = iError + 1
+230:
+                    sErrors = sErrors & vbNewLine & "Row " & i & ": No task has the UID '" & sUID & "'."
+240:
+                Else
+250:
+                    For iCol = iWBSCol To iExemptionsCol
+260:
+                        sValue = Trim(CStr(xlSheet.Cells(i, iCol).Value))
+270:
+                        If lFields(iCol) <> -1 And sValue <> "" Then
+280:
+                            Try
+                                tskCur.SetField(lFields(iCol), sValue)
+                            Catch ex As Exception
+                                'A value the field can't hold, such as text in a number field
+                                iError = iError + 1
+                                sErrors = sErrors & vbNewLine & "Row " & i & ": '" & sValue & "' can't be written to " & GetFieldDisplayText(sFields(iCol)) & "."
+                            End Try
+                        End If
+290:
+                    Next
+300:
+                    iRows = iRows + 1
+310:
+                End If
+320:
+                i = i + 1
+330:
+            End While
+340:
+            xlBook.Close(SaveChanges:=False)
+350:
+            xlBook = Nothing
+360:
+            StatusBar("")
+370:
+            If iError > 0 Then
+380:
+                MsgBox("Baseline EV data was imported for " & iRows & " task(s). These errors were found:" & sErrors, vbExclamation, sApp)
+390:
+            Else
+400:
+                MsgBox("Baseline EV data was imported for " & iRows & " task(s).", vbInformation, sApp)
+410:
+            End If
+420:
+        Catch ex As Exception
+430:
+            DisplayUnknownError("ImportBaseEV", Err.Erl, Err.Number, Err.Description)
+440:
+            Close()
+450:
+        Finally
+460:
+            If Not xlBook Is Nothing Then xlBook.Close(SaveChanges:=False)
+470:
+            If Not xlApp Is Nothing Then xlApp.Quit()
+480:
+            If Not xlApp Is Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(xlApp) Then Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
+490:
         End Try
     End Sub
 

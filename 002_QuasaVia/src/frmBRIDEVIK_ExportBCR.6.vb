@@ -42,7 +42,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 
     Private Sub frmBRIDEVIK_ExportBCR_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         AddinModule.CurrentInstance.bExportBCROpen = False
-        If objProject IsNot Nothing Then Marshal.ReleaseComObject(objProject)
+        If objProject IsNot Nothing AndAlso Marshal.IsComObject(objProject) Then Marshal.ReleaseComObject(objProject)
         Me.DialogResult = System.Windows.Forms.DialogResult.Abort
     End Sub
 
@@ -116,7 +116,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
         Try
             ' GetActiveObject throws COMException when Project is not running. Reading the window
             ' caption also throws when no schedule is open, so both cases reach the message below.
-            If objProject Is Nothing Then objProject = CType(Marshal.GetActiveObject("MSProject.Application"), MSProject.Application)
+            If objProject Is Nothing Then objProject = CType(AddinModule.CurrentInstance.HostApplication, MSProject.Application)
             Dim sTitle As String
             sTitle = CType(objProject.activewindow.caption, String)
             ' The open flag is set only after a schedule is confirmed.

@@ -317,7 +317,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 320:        Else
 330:            DisplayUnknownError("RunValidateBCR", Err.Erl, Err.Number, ex.Message)
 340:        End If
-350:        System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
+350:        If System.Runtime.InteropServices.Marshal.IsComObject(objProject) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
 360:        bContinueExport = False
 370:        Me.Close()
 380:    End Try

@@ -62,7 +62,7 @@ Public Class frmBRIDEVIK_Settings
         ' The Project reference is held for the life of the form and is released on every
         ' close, including forced ones.
         If objProject IsNot Nothing Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
+            If System.Runtime.InteropServices.Marshal.IsComObject(objProject) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
             Me.DialogResult = Windows.Forms.DialogResult.Abort
         End If
     End Sub
@@ -77,7 +77,7 @@ Public Class frmBRIDEVIK_Settings
                 ' handler catches it, shows the "valid schedule" message and force-closes.
                 ' objProject is declared Object, so calls such as CustomFieldGetName are
                 ' late-bound.
-                objProject = CType(System.Runtime.InteropServices.Marshal.GetActiveObject("MSProject.Application"), MSP.Application)
+                objProject = CType(AddinModule.CurrentInstance.HostApplication, MSP.Application)
             End If
 40:             Dim sProjCaption As String = objProject.ActiveWindow.Caption
 50:             bSettingsSaved = False

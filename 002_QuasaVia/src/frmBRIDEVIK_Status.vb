@@ -80,7 +80,7 @@ Public Class frmBRIDEVIK_Status
             If objProject Is Nothing Then 'If the project is not about to be closed then....
                 ' Attaches to the running Project instance. When none is running this raises a
                 ' COMException, handled by the first Catch, which closes the form.
-                objProject = CType(System.Runtime.InteropServices.Marshal.GetActiveObject("MSProject.Application"), MSP.Application)
+                objProject = CType(AddinModule.CurrentInstance.HostApplication, MSP.Application)
             End If
 50:
             sCaption = objProject.ActiveWindow.Caption
@@ -468,10 +468,419 @@ DisplayError:
     Private Sub frmBRIDEVIK_Status_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         If Not objProject Is Nothing Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
+            If System.Runtime.InteropServices.Marshal.IsComObject(objProject) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
             Me.DialogResult = Windows.Forms.DialogResult.Abort
         End If
 
+    End Sub
+    ''' <summary>
+    ''' Reads the status file the user picks, from row 2 down to the first row with an empty UID
+    ''' cell. Every value of a row is checked before any is written, so a row with an error changes
+    ''' nothing in the schedule. A blank cell leaves that value of the task as it is. Each row's
+    ''' results go into columns 9 to 15 of the same row, and each error into the Process Errors box.
+    ''' </summary>
+    Private Sub ImportStatus()
+        'PURPOSE: Imports CAM % Complete, forecast and actual dates and durations from the Excel status file
+        'PARAMETERS: NONE
+        'RETURNS : Nothing
+        '***Local Variables***
+        Dim fd As New OpenFileDialog
+        Dim xlApp As Object = Nothing
+        Dim xlBook As Object = Nothing
+        Dim xlSheet As Object = Nothing
+        Dim tskCur As MSP.Task
+        Dim sRes(iDurResCol) As String
+        Dim sUID As String
+        Dim sCAMPC As String
+        Dim sDur As String
+        Dim vFS As Object
+        Dim vFF As Object
+        Dim vAS As Object
+        Dim vAF As Object
+        Dim vNewAS As Object
+        Dim vNewAF As Object
+        Dim fCAMPC As Single
+        Dim dStatus As Date
+        Dim i As Integer
+        Dim j As Integer
+        Dim iError As Integer
+        Dim iRowError As Integer
+        Dim iRows As Integer
+
+10:
+        Try
+20:
+            txtErrors.Text = ""
+30:
+            iError = 0
+40:
+            iRows = 0
+50:
+            SaveSetting(sApp, "Options", "ckSetPhyPC", CStr(ckSetPhyPC.Checked))
+60:
+            If Not IsDate(objProject.ActiveProject.StatusDate) Then
+70:
+                MsgBox("The schedule has no Status Date. Please set the Status Date and run the import again.", vbCritical, sApp)
+80:
+                Exit Sub
+            End If
+90:
+            dStatus = CDate(objProject.ActiveProject.StatusDate)
+100:
+            fd.Title = sOpenTest
+110:
+            fd.Filter = "Excel Files (*.xlsx;*.xlsm;*.xls)|*.xlsx;*.xlsm;*.xls"
+120:
+            fd.InitialDirectory = objProject.ActiveProject.Path
+130:
+            fd.Multiselect = False
+140:
+            If fd.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+150:
+                StatusBar("")
+160:
+                Exit Sub
+            End If
+170:
+            StatusBar("Opening the Excel status file")
+180:
+            xlApp = CreateObject("Excel.Application")
+190:
+            xlApp.DisplayAlerts = False
+200:
+            xlBook = xlApp.Workbooks.Open(fd.FileName)
+210:
+            xlSheet = xlBook.Worksheets(1)
+220:
+            i = iStartRow
+230:
+            While Trim(CStr(xlSheet.Cells(i, iUIDCol).Value)) <> ""
+240:
+                StatusBar("Importing status row " & CStr(i))
+250:
+                iRowError = iError
+260:
+                For j = iUIDResCol To iDurResCol
+                    sRes(j) = ""
+                Next
+270:
+                sUID = Trim(CStr(xlSheet.Cells(i, iUIDCol).Value))
+280:
+                tskCur = Nothing
+290:
+                If IsNumeric(sUID) Then
+300:
+                    Try
+                        tskCur = objProject.ActiveProject.Tasks.UniqueID(CLng(sUID))
+                    Catch ex As System.Runtime.InteropServices.COMException
+                        'No task has this UID
+                        tskCur = Nothing
+                    End Try
+                End If
+310:
+                If tskCur Is Nothing Then
+320:
+                    StatusRowError(i, iUIDCol, "No task has the UID '" & sUID & "'.", iError, sRes(iUIDResCol))
+330:
+                Else
+340:
+                    sCAMPC = Trim(CStr(xlSheet.Cells(i, iCAMPCCol).Value))
+350:
+                    vFS = xlSheet.Cells(i, iFSCol).Value
+360:
+                    vFF = xlSheet.Cells(i, iFFCol).Value
+370:
+                    vAS = xlSheet.Cells(i, iASCol).Value
+380:
+                    vAF = xlSheet.Cells(i, iAFCol).Value
+390:
+                    sDur = Trim(CStr(xlSheet.Cells(i, iDurCol).Value))
+400:
+                    ' The actual dates and CAM % as they stand once this row is in, for the checks
+                    ' between columns.
+                    vNewAS = IIf(Trim(CStr(vAS)) = "", tskCur.ActualStart, vAS)
+410:
+                    vNewAF = IIf(Trim(CStr(vAF)) = "", tskCur.ActualFinish, vAF)
+420:
+                    If sCAMPC <> "" Then
+430:
+                        If Not IsNumeric(sCAMPC) OrElse CSng(sCAMPC) < 0 OrElse CSng(sCAMPC) > 100 Then
+440:
+                            StatusRowError(i, iCAMPCCol, "CAM % Complete '" & sCAMPC & "' is not a number from 0 to 100.", iError, sRes(iCAMPCResCol))
+450:
+                        End If
+460:
+                    End If
+470:
+                    If Trim(CStr(vAS)) <> "" Then
+480:
+                        If Not IsDate(vAS) Then
+490:
+                            StatusRowError(i, iASCol, "Actual Start '" & CStr(vAS) & "' is not a date.", iError, sRes(iASResCol))
+500:
+                        ElseIf CDate(vAS) > dStatus Then
+510:
+                            StatusRowError(i, iASCol, "Actual Start is after the Status Date.", iError, sRes(iASResCol))
+520:
+                        End If
+530:
+                    End If
+540:
+                    If Trim(CStr(vAF)) <> "" Then
+550:
+                        If Not IsDate(vAF) Then
+560:
+                            StatusRowError(i, iAFCol, "Actual Finish '" & CStr(vAF) & "' is not a date.", iError, sRes(iAFResCol))
+570:
+                        ElseIf CDate(vAF) > dStatus Then
+580:
+                            StatusRowError(i, iAFCol, "Actual Finish is after the Status Date.", iError, sRes(iAFResCol))
+590:
+                        ElseIf Not IsDate(vNewAS) Then
+600:
+                            StatusRowError(i, iAFCol, "Actual Finish given with no Actual Start.", iError, sRes(iAFResCol))
+610:
+                        ElseIf CDate(vAF) < CDate(vNewAS) Then
+620:
+                            StatusRowError(i, iAFCol, "Actual Finish is before the Actual Start.", iError, sRes(iAFResCol))
+630:
+                        End If
+640:
+                    End If
+650:
+                    If Trim(CStr(vFS)) <> "" Then
+660:
+                        If Not IsDate(vFS) Then
+670:
+                            StatusRowError(i, iFSCol, "Forecast Start '" & CStr(vFS) & "' is not a date.", iError, sRes(iFSResCol))
+680:
+                        ElseIf CDate(vFS) < dStatus Then
+690:
+                            StatusRowError(i, iFSCol, "Forecast Start is before the Status Date.", iError, sRes(iFSResCol))
+700:
+                        End If
+710:
+                    End If
+720:
+                    If Trim(CStr(vFF)) <> "" Then
+730:
+                        If Not IsDate(vFF) Then
+740:
+                            StatusRowError(i, iFFCol, "Forecast Finish '" & CStr(vFF) & "' is not a date.", iError, sRes(iFFResCol))
+750:
+                        ElseIf CDate(vFF) < dStatus Then
+760:
+                            StatusRowError(i, iFFCol, "Forecast Finish is before the Status Date.", iError, sRes(iFFResCol))
+770:
+                        ElseIf IsDate(vFS) AndAlso CDate(vFF) < CDate(vFS) Then
+780:
+                            StatusRowError(i, iFFCol, "Forecast Finish is before the Forecast Start.", iError, sRes(iFFResCol))
+790:
+                        End If
+800:
+                    End If
+810:
+                    ' A duration starts with its number, and its unit (none means days) is minutes,
+                    ' hours, days or weeks; elapsed durations are not taken.
+                    If sDur <> "" Then
+820:
+                        If Not sDur Like "#*" Then
+830:
+                            StatusRowError(i, iDurCol, "Duration '" & sDur & "' is not a duration.", iError, sRes(iDurResCol))
+840:
+                        ElseIf IsElapsedDuration(sDur) Then
+850:
+                            StatusRowError(i, iDurCol, "Duration '" & sDur & "' is elapsed; elapsed durations are not accepted.", iError, sRes(iDurResCol))
+860:
+                        ElseIf Not (StripLeadingNumber(sDur) = "" Or LCase(StripLeadingNumber(sDur)) Like "[mhdw]*") Then
+870:
+                            StatusRowError(i, iDurCol, "Duration '" & sDur & "' is not a duration.", iError, sRes(iDurResCol))
+880:
+                        End If
+890:
+                    End If
+900:
+                    ' The export's rules between CAM % Complete and the actual dates, checked when the
+                    ' row gives any of them.
+                    If sRes(iCAMPCResCol) & sRes(iASResCol) & sRes(iAFResCol) = "" And (sCAMPC <> "" Or Trim(CStr(vAS)) <> "" Or Trim(CStr(vAF)) <> "") Then
+910:
+                        If sCAMPC <> "" Then
+920:
+                            fCAMPC = CSng(sCAMPC)
+930:
+                        ElseIf IsNumeric(tskCur.GetField(CInt(lCAMPCFld))) Then
+940:
+                            fCAMPC = CSng(tskCur.GetField(CInt(lCAMPCFld)))
+950:
+                        Else
+960:
+                            fCAMPC = 0
+970:
+                        End If
+980:
+                        If fCAMPC > 0 And Not IsDate(vNewAS) Then
+990:
+                            StatusRowError(i, iCAMPCCol, "CAM % Complete is > 0 but no Actual Start given.", iError, sRes(iCAMPCResCol))
+1000:
+                        ElseIf IsDate(vNewAF) And fCAMPC < 100 Then
+1010:
+                            StatusRowError(i, iCAMPCCol, "Actual Finish given with CAM % Complete < 100.", iError, sRes(iCAMPCResCol))
+1020:
+                        ElseIf Not IsDate(vNewAF) And fCAMPC >= 100 Then
+1030:
+                            StatusRowError(i, iCAMPCCol, "CAM % Complete = 100 but no Actual Finish given.", iError, sRes(iCAMPCResCol))
+1040:
+                        End If
+1050:
+                    End If
+1060:
+                    If iError = iRowError Then
+                        'The row passed every check, so its values are written. Forecasts apply to
+                        'the work still to do: none for a finished task, and no start for a started one.
+1070:
+                        If Trim(CStr(vAS)) <> "" Then
+1080:
+                            tskCur.ActualStart = CDate(vAS)
+1090:
+                            sRes(iASResCol) = "Updated"
+1100:
+                        End If
+1110:
+                        If Trim(CStr(vAF)) <> "" Then
+1120:
+                            tskCur.ActualFinish = CDate(vAF)
+1130:
+                            sRes(iAFResCol) = "Updated"
+1140:
+                        End If
+1150:
+                        If Trim(CStr(vFS)) <> "" Then
+1160:
+                            If IsDate(vNewAS) Then
+1170:
+                                sRes(iFSResCol) = "Not used: the task has an Actual Start"
+1180:
+                            Else
+1190:
+                                tskCur.Start = CDate(vFS)
+1200:
+                                sRes(iFSResCol) = "Updated"
+1210:
+                            End If
+1220:
+                        End If
+1230:
+                        If sDur <> "" Then
+1240:
+                            If IsDate(vNewAF) Then
+1250:
+                                sRes(iDurResCol) = "Not used: the task has an Actual Finish"
+1260:
+                            Else
+1270:
+                                tskCur.SetField(objProject.FieldNameToFieldConstant("Duration"), sDur)
+1280:
+                                sRes(iDurResCol) = "Updated"
+1290:
+                            End If
+1300:
+                        End If
+1310:
+                        If Trim(CStr(vFF)) <> "" Then
+1320:
+                            If IsDate(vNewAF) Then
+1330:
+                                sRes(iFFResCol) = "Not used: the task has an Actual Finish"
+1340:
+                            Else
+1350:
+                                tskCur.Finish = CDate(vFF)
+1360:
+                                sRes(iFFResCol) = "Updated"
+1370:
+                            End If
+1380:
+                        End If
+1390:
+                        If sCAMPC <> "" Then
+1400:
+                            tskCur.SetField(CInt(lCAMPCFld), sCAMPC)
+1410:
+                            If ckSetPhyPC.Checked Then tskCur.PhysicalPercentComplete = CInt(sCAMPC)
+1420:
+                            sRes(iCAMPCResCol) = "Updated"
+1430:
+                        End If
+1440:
+                        sRes(iUIDResCol) = "Updated"
+1450:
+                    Else
+1460:
+                        sRes(iUIDResCol) = "Not updated: the row has errors"
+1470:
+                    End If
+1480:
+                End If
+1490:
+                For j = iUIDResCol To iDurResCol
+                    xlSheet.Cells(i, j).Value = sRes(j)
+                Next
+1500:
+                iRows = iRows + 1
+1510:
+                i = i + 1
+1520:
+            End While
+1530:
+            xlBook.Save()
+1540:
+            xlBook.Close()
+1550:
+            xlBook = Nothing
+1560:
+            StatusBar("")
+1570:
+            If iRows = 0 Then
+1580:
+                MsgBox("No Data to Import", vbInformation, sApp)
+1590:
+            ElseIf iError > 0 Then
+1600:
+                MsgBox("Errors were encountered that need to be addressed. Please see the Process Errors box on the form, and columns " & ColumnLetter(iUIDResCol) & " to " & ColumnLetter(iDurResCol) & " of the status file.", vbExclamation, sApp)
+1610:
+                bDontClose = True
+1620:
+            Else
+1630:
+                MsgBox("Import Process Complete", vbInformation, sApp)
+1640:
+            End If
+1650:
+        Catch ex As Exception
+1660:
+            DisplayUnknownError("ImportStatus", Err.Erl, Err.Number, Err.Description)
+1670:
+            Me.Close()
+1680:
+        Finally
+1690:
+            If Not xlBook Is Nothing Then xlBook.Close(SaveChanges:=False)
+1700:
+            If Not xlApp Is Nothing Then xlApp.Quit()
+1710:
+            If Not xlApp Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(xlApp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
+1720:
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Counts one import error: it goes to the Process Errors box with its cell, and to the
+    ''' result column of that row.
+    ''' </summary>
+    Private Sub StatusRowError(ByVal iRow As Integer, ByVal iCol As Integer, ByVal sMessage As String, ByRef iError As Integer, ByRef sResult As String)
+        iError = iError + 1
+        InsertExpErr("Row " & iRow & ", cell " & ColumnLetter(iCol) & iRow & ": " & sMessage, iError)
+        sResult = Trim(sResult & " " & sMessage)
     End Sub
     ''' <summary>
     ''' Walks tasks in outline order. Each MW/MWPC task becomes fMilestone and the milestone tasks
@@ -708,15 +1117,15 @@ DisplayError:
 1020:
                                     StatusBar("Exporting file for Cost Contract Code [" & sCost & "]")
 1030:
-                                    File.WriteAllText(objProject.ActiveProject.Path & "\[" & sCost & "] " & Path.GetFileNameWithoutExtension(objProject.ActiveProject.Name) & "-BRIDEVIK_STATUS.csv", DelimString)
+                                    File.WriteAllText(objProject.ActiveProject.Path & "\[" & sDateFormat & "] " & Path.GetFileNameWithoutExtension(objProject.ActiveProject.Name) & "-BRIDEVIK_STATUS.csv", DelimString)
 1040:
                                 End If
 1050:
                                 DelimString = ""
 1060:
-                                sDateFormat = sCost
 1070:
                             End If
+                            sDateFormat = sCost
 1080:
                         End If
                         'Perform validation now as all these rows must be checked when exporting to the 2.0 import format

@@ -1,3 +1,4 @@
+Option Infer On
 #Region "Imports statements"
 
 Imports Microsoft.Office.Interop.MSProject
@@ -211,7 +212,7 @@ Partial Public Class frmInspectSched
 260:         nRow = nRow + 1
 270:         If (nRow Mod 50) = 0 Then
 280:           StatusBar(sSaveStatusText & " ... " & CStr(Math.Round((nRow / objTasks.Count) * 100, 0)) & "% Complete")
-290:           Application.DoEvents()
+290:           System.Windows.Forms.Application.DoEvents()
 300:         End If
 
 310:         For Each oDependency In objTask.TaskDependencies

@@ -5,7 +5,6 @@ Imports Microsoft.Office.Interop.MSProject
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-    Private Const ALLCFG_BRIDEVIK As Integer = 30
     Private Const AvailableConfigs As String = "|ALL|BRIDEVIK|DCMA|DECM|"
 
     Public Property Configuration As String
@@ -154,7 +153,7 @@ Partial Public Class frmInspectSched
                     RestoreProjAuto()
 50:
                     ' The scheduler settings are restored before the COM reference is released.
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(objProject) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
 60:
                 End If
 70:
@@ -169,7 +168,7 @@ Partial Public Class frmInspectSched
 110:
                     RestoreProjAuto()
 120:
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(objProject) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
 130:
                 End If
 140:
@@ -204,7 +203,7 @@ Partial Public Class frmInspectSched
             If objProject Is Nothing Then
                 ' GetActiveObject throws a COMException when Project is not running, which the
                 ' handler below reports as no open schedule.
-                objProject = CType(Runtime.InteropServices.Marshal.GetActiveObject("MSProject.Application"), MSProject.Application)
+                objProject = CType(AddinModule.CurrentInstance.HostApplication, MSProject.Application)
             End If
 50:
             ' True only for version 14 or later in the Professional edition.

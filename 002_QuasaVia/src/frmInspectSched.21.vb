@@ -3,7 +3,6 @@ Imports MSP = Microsoft.Office.Interop.MSProject
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-    Private Const ALLCFG_BRIDEVIK As Int32 = 30
 
     ''check incomplete tasks for predecessor links with leads
     Public Function check_DECM_Leads(ByVal sKey As String, Optional ByVal sExemptCode As String = "") As DCMACheck

@@ -7,7 +7,6 @@ Partial Public Class frmInspectSched
     ''' <summary>
     ''' Number of tasks without the X-TOT marker, counted in DCMAChecksPrep.
     ''' </summary>
-    Dim dDcmaDivTOT As Double
 
     ''' <summary>
     ''' Run after DCMAFilterPrep, because both counts depend on the markers it writes. If a filtered

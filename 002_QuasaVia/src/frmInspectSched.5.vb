@@ -5,7 +5,6 @@ Imports System.Math
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-    Private Const ALLCFG_BRIDEVIK As Integer = &H1E
 
     ''' <summary>
     ''' This filter is rebuilt on every run with OverwriteExisting, so edits made to it by hand are

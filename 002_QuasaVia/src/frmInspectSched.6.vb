@@ -6,8 +6,6 @@ Partial Public Class frmInspectSched
     ''' <summary>
     ''' First list index of the DECM checks in the combined configuration.
     ''' </summary>
-    Private Const ALLCFG_DECM As Integer = 14
-    Private Const DEFAULTFORMWIDTH As Integer = 660
 
 #Region " Main Procedure "
     ''' <summary>

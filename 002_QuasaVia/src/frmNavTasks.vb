@@ -98,7 +98,7 @@ Public Class frmNavTasks
             If objProject Is Nothing Then
                 ' GetActiveObject throws COMException when Project is not running. The first Catch
                 ' turns that into the "valid schedule" message and closes the form.
-                objProject = CType(Marshal.GetActiveObject("MSProject.Application"), MSP.Application)
+                objProject = CType(AddinModule.CurrentInstance.HostApplication, MSP.Application)
             End If
 
 70:

@@ -644,7 +644,7 @@ Public Class frmOthSettings
                 lVerLevel = 150
                 ' Releases the reference taken in Load. The Abort result is set only when that
                 ' reference existed.
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
+                If System.Runtime.InteropServices.Marshal.IsComObject(objProject) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
                 lVerLevel = 160
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
                 lVerLevel = 170
@@ -664,7 +664,7 @@ Public Class frmOthSettings
             lVerLevel = 30
             If objProject Is Nothing Then
                 ' Attaches to the running Project instance.
-                objProject = CType(System.Runtime.InteropServices.Marshal.GetActiveObject("MSProject.Application"), Microsoft.Office.Interop.MSProject.Application)
+                objProject = CType(AddinModule.CurrentInstance.HostApplication, Microsoft.Office.Interop.MSProject.Application)
             End If
 
             lVerLevel = 40

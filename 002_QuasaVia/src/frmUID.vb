@@ -20,7 +20,7 @@ Public Class frmUID
         ' reference are released only then.
         If Not objProject Is Nothing Then
             AddinModule.CurrentInstance.bUIDOpen = False
-            ReleaseComObject(objProject)
+            If IsComObject(objProject) Then ReleaseComObject(objProject)
             Me.DialogResult = DialogResult.Abort
         End If
     End Sub
@@ -66,7 +66,7 @@ Public Class frmUID
         Try
             AddinModule.CurrentInstance.bUIDOpen = True
             If objProject Is Nothing Then
-                objProject = CType(GetActiveObject("MSProject.Application"), MSProject.Application)
+                objProject = CType(AddinModule.CurrentInstance.HostApplication, MSProject.Application)
             End If
             ' Reading the caption only tests that a schedule window is open. If none is open, or
             ' Project is not running, a COMException leads to the message below.

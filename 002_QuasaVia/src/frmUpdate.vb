@@ -168,7 +168,7 @@ Public Class frmUpdate
 320:
             ' The object is released and cleared so that the next call creates a fresh instance
             ' through the Nothing check.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(objActv)
+            If System.Runtime.InteropServices.Marshal.IsComObject(objActv) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objActv)
 
 330:
             objActv = Nothing

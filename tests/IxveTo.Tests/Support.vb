@@ -111,7 +111,7 @@ Friend Class Script
     End Function
 
     Public Sub Run(ByVal body As Action, Optional ByVal seconds As Integer = 20, Optional ByVal stepsOptional As Boolean = False)
-        Dim last As Form = Nothing, closing As New HashSet(Of Form)
+        Dim last As Form = Nothing, closing As New HashSet(Of Form), failure As Exception = Nothing
         Dim deadline As Date = Now.AddSeconds(seconds)
         Dim timer As New Timer() With {.Interval = 50}
         AddHandler timer.Tick,
@@ -128,15 +128,27 @@ Friend Class Script
                 If mSteps.Count = 0 OrElse top Is Nothing OrElse top Is last OrElse top.GetType().Name <> mSteps.Peek().Key Then Return
                 last = top
                 Seen.Add(Describe(top))
-                mSteps.Dequeue().Value.Invoke(top)
+                Try
+                    mSteps.Dequeue().Value.Invoke(top)
+                Catch ex As Exception
+                    failure = ex
+                    deadline = Now
+                End Try
             End Sub
         timer.Start()
         Try
             body()
+            ' a modeless form returns at once: keep the loop running until its steps are done
+            While mSteps.Count > 0 AndAlso Now < deadline
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
+            Application.DoEvents()
         Finally
             timer.Stop()
             timer.Dispose()
         End Try
+        If failure IsNot Nothing Then Throw New Exception("A step failed: " & failure.Message, failure)
         Xunit.Assert.True(stepsOptional OrElse mSteps.Count = 0, "Never shown: " & String.Join(", ", mSteps.Select(Function(s) s.Key)) & " | seen: " & String.Join(" | ", Seen))
     End Sub
 End Class

@@ -1,0 +1,49 @@
+Imports System.Reflection
+Imports MSP = Microsoft.Office.Interop.MSProject
+
+''' <summary>Starts the add-in in the Microsoft Project stand-in and answers its dialogs.</summary>
+Friend Module HostSupport
+
+    ''' <summary>Copies a schedule into the sandbox and opens it as the program does at start.</summary>
+    Public Function StartHost(ByVal schedule As String) As ProjectHost.frmProject
+        Dim src As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", schedule)
+        Dim dst As String = Path.Combine(Sandbox.Root, Path.GetFileNameWithoutExtension(schedule) & "_" & Guid.NewGuid().ToString("N").Substring(0, 6) & Path.GetExtension(schedule))
+        File.Copy(src, dst)
+        Dim host As New ProjectHost.frmProject()
+        host.OpenSchedule(dst)
+        host.Show()
+        Application.DoEvents()
+        Return host
+    End Function
+
+    ''' <summary>Clicks a ribbon button of the add-in, by caption.</summary>
+    Public Sub ClickRibbon(ByVal host As ProjectHost.frmProject, ByVal caption As String)
+        CType(host.Ribbon.Controls.Find(caption, True)(0), Button).PerformClick()
+    End Sub
+
+    Public Function RibbonEnabled(ByVal host As ProjectHost.frmProject, ByVal caption As String) As Boolean
+        host.SyncEnabled(Nothing, EventArgs.Empty)
+        Return host.Ribbon.Controls.Find(caption, True)(0).Enabled
+    End Function
+
+    ''' <summary>The licence check: HD_Serial's message, then the activation form's "Later".</summary>
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function Later(ByVal s As Script) As Script
+        Return s.Message().Answer("frmActivation", Sub(f) Click(f, "cmdLater"))
+    End Function
+
+    ''' <summary>A message box: its text goes to Seen and the named button closes it.</summary>
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function Box(ByVal s As Script, Optional ByVal button As String = "OK") As Script
+        Return s.Answer("MessageBoxForm", Sub(f)
+                                              s.Seen.Add("box: " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                                              Dim b As Button = f.Controls.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = button)
+                                              f.BeginInvoke(New MethodInvoker(AddressOf b.PerformClick))
+                                          End Sub)
+    End Function
+
+    Public Function Rows(ByVal host As ProjectHost.frmProject, ByVal column As String) As List(Of String)
+        Return host.Grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(column).Value)).ToList()
+    End Function
+
+End Module
