@@ -300,7 +300,7 @@ Namespace Microsoft.Office.Interop.MSProject
                 Return Raw("Duration")
             End Get
             Set(ByVal value As Object)
-                Store("Duration", CDbl(value))
+                Store("Duration", If(IsNumeric(value), CDbl(value), Fmt.ParseDuration(CStr(value), Proj)))
             End Set
         End Property
 

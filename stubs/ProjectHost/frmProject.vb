@@ -11,7 +11,7 @@ Public Class frmProject
     Public ReadOnly Ribbon As New FlowLayoutPanel()
     Public ReadOnly MainMenu As New MenuStrip()
     Public ReadOnly Toolbar As New ToolStrip()
-    Public ReadOnly StatusLabel As New ToolStripStatusLabel()
+    Public ReadOnly StatusLabel As New ToolStripStatusLabel("Ready")
     Private ReadOnly mEvents As New List(Of ADXProjectAppEvents)
     Private ReadOnly mShortcuts As New List(Of ADXKeyboardShortcut)
     Private ReadOnly mSync As New List(Of Action)
@@ -37,7 +37,7 @@ Public Class frmProject
         Controls.Add(status)
         MainMenuStrip = MainMenu
         AddHandler App.SheetChanged, AddressOf RefreshSheet
-        AddHandler App.StatusBarChanged, Sub() StatusLabel.Text = If(TypeOf App.StatusBar Is String, CStr(App.StatusBar), "Ready")
+        AddHandler App.StatusBarChanged, Sub() StatusLabel.Text = If(TypeOf App.StatusBar Is String AndAlso CStr(App.StatusBar) <> "", CStr(App.StatusBar), "Ready")
         AddHandler App.WindowActivateEvent, Sub(w) mEvents.ForEach(Sub(ev) ev.DoWindowActivate(w))
         AddHandler Grid.SelectionChanged, AddressOf Grid_SelectionChanged
         AddHandler Application.Idle, AddressOf SyncEnabled
@@ -74,28 +74,38 @@ Public Class frmProject
         Ribbon.Controls.Add(New Label With {.Text = tab.Caption, .AutoSize = True, .Font = New Font(Font, FontStyle.Bold)})
         For Each g As ADXComponent In tab.Controls
             Dim box As New GroupBox With {.Text = g.Caption, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
-            Dim flow As New FlowLayoutPanel With {.Location = New Point(6, 18), .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink, .FlowDirection = FlowDirection.TopDown, .MaximumSize = New Size(0, 100)}
-            box.Controls.Add(flow)
+            Dim buttons As New List(Of Button)
             For Each ctl As ADXComponent In g.Controls
-                AddRibbonButton(flow, CType(ctl, ADXRibbonControl), "")
+                AddRibbonButton(buttons, CType(ctl, ADXRibbonControl), "")
+            Next
+            ' three rows of buttons, column after column, as a ribbon group shows them
+            Dim x As Integer = 6
+            For i As Integer = 0 To buttons.Count - 1 Step 3
+                Dim col As List(Of Button) = buttons.Skip(i).Take(3).ToList()
+                Dim w As Integer = col.Max(Function(b) TextRenderer.MeasureText(b.Text, b.Font).Width + 16)
+                For j As Integer = 0 To col.Count - 1
+                    col(j).SetBounds(x, 18 + j * 28, w, 25)
+                    box.Controls.Add(col(j))
+                Next
+                x += w + 4
             Next
             Ribbon.Controls.Add(box)
         Next
     End Sub
 
-    Private Sub AddRibbonButton(ByVal flow As FlowLayoutPanel, ByVal ctl As ADXRibbonControl, ByVal prefix As String)
+    Private Sub AddRibbonButton(ByVal buttons As List(Of Button), ByVal ctl As ADXRibbonControl, ByVal prefix As String)
         If TypeOf ctl Is ADXRibbonMenu Then
             For Each child As ADXComponent In ctl.Controls
-                AddRibbonButton(flow, CType(child, ADXRibbonControl), ctl.Caption & ": ")
+                AddRibbonButton(buttons, CType(child, ADXRibbonControl), ctl.Caption & ": ")
             Next
             Return
         End If
-        Dim b As New Button With {.Text = prefix & ctl.Caption, .AutoSize = True, .Name = ctl.Caption}
+        Dim b As New Button With {.Text = prefix & ctl.Caption, .Name = ctl.Caption}
         AddHandler b.Click, Sub() ctl.DoClick()
-        flow.Controls.Add(b)
+        buttons.Add(b)
         mSync.Add(Sub() b.Enabled = ctl.Enabled)
         For Each child As ADXComponent In ctl.Controls
-            AddRibbonButton(flow, CType(child, ADXRibbonControl), ctl.Caption & " ")
+            AddRibbonButton(buttons, CType(child, ADXRibbonControl), ctl.Caption & " ")
         Next
     End Sub
 
