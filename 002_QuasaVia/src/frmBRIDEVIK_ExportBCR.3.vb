@@ -185,7 +185,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 
                     'check if not in AllowedEVTs list --- then add error
 1450:                   If Not (vIssue.GetField(objProject.FieldNametoFieldConstant(EVTFLD)) = "") Then
-1460:                       If InStr(AllowedEVTS, vIssue.GetField(objProject.FieldNametoFieldConstant(EVTFLD))) = 0 Then
+1460:                       If Array.IndexOf(Split(AllowedEVTS, "|"), vIssue.GetField(objProject.FieldNametoFieldConstant(EVTFLD))) = -1 Then
 1470:                           ReDim Preserve LogicIssues(lErrorCount)
 1480:                           LogicIssues(lErrorCount).ID = vIssue.ID
 1490:                           LogicIssues(lErrorCount).UID = vIssue.UniqueID
@@ -328,7 +328,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 2540:                                   If objProject.ActiveProject.Tasks(lSumID).Summary Then
 2550:                                       If IsMilestone(objProject.ActiveProject.Tasks(lSumID).ID) Then
 2560:                                           sPackageSum = objProject.ActiveProject.Tasks(lSumID).OutlineNumber
-2570:                                           lPackDetailsID = lSumID
+2570:                                           lPackDetailsID = lSumID + 1
 2580:                                           Do While InStr(objProject.ActiveProject.Tasks(lPackDetailsID).OutlineNumber, objProject.ActiveProject.Tasks(lSumID).OutlineNumber & ".") > 0
 2590:                                               If IsMilestone(objProject.ActiveProject.Tasks(lPackDetailsID).ID) Then
 2600:                                                   ReDim Preserve LogicIssues(lErrorCount)

@@ -71,12 +71,12 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 520:                If BaseWBSFLD = "Not" Then 'DO NOT LOCALIZE
 530:                    strBaseWBS = ""
 540:                Else
-550:                    strBaseWBS = EscapeChars(tskCurrent.GetField(objProject.FieldNametoFieldConstant(BaseWBSFLD)))
+550:                    strBaseWBS = tskCurrent.GetField(objProject.FieldNametoFieldConstant(BaseWBSFLD))
 560:                End If
 570:                If RISKFLD = "Not" Then 'DO NOT LOCALIZE
 580:                    strRisk = "NA"
 590:                Else
-600:                    strRisk = EscapeChars(tskCurrent.GetField(objProject.FieldNametoFieldConstant(RISKFLD)))
+600:                    strRisk = tskCurrent.GetField(objProject.FieldNametoFieldConstant(RISKFLD))
 610:                    If strRisk = "0" Then strRisk = "" 'DO NOT LOCALIZE
 620:                End If
 630:                strLineOut = """" & Trim(EscapeChars(txtBCRNum.Text)) & """,""" & _

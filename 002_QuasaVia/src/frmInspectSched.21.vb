@@ -204,7 +204,7 @@ Partial Public Class frmInspectSched
                     FieldName:="Summary", Test:="equals", Value:="Yes", ShowInMenu:=True, ShowSummaryTasks:=False)
 
 380:                objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, _
-                    FieldName:="", NewFieldName:=ExemptFLD, Test:="does not contain", Value:=sExemptCode, Operation:="And", ShowSummaryTasks:=False)
+                    FieldName:="", NewFieldName:=ExemptFLD, Test:="contains", Value:=sExemptCode, Operation:="And", ShowSummaryTasks:=False)
 
 390:                objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, _
                         FieldName:="", NewFieldName:="Predecessors", Test:="does not equal", Value:="", Operation:="And", ShowSummaryTasks:=False)

@@ -155,6 +155,66 @@ Partial Public Class frmInspectSched
     End Function
 
     ''' <summary>
+    ''' Out-of-sequence progress. Looks at started, non-summary tasks and their predecessor links:
+    ''' an FS predecessor with no Actual Finish or an SS predecessor with no Actual Start puts the
+    ''' task out of sequence; once the task has finished, so does an FF predecessor with no Actual
+    ''' Finish or an SF predecessor with no Actual Start. Each task is tagged and counted once.
+    ''' </summary>
+    Public Function check_BRIDEVIK_OutOfSeq(ByVal sKey As String, Optional ByVal sExemptCode As String = "") As Long
+10:     Dim tBar As MSP.Task = Nothing
+20:     Dim tDep As MSP.TaskDependency
+30:     Dim tkTasks As MSP.Tasks
+40:     Dim bOut As Boolean
+
+50:     Try
+60:         objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:="Actual Start", Test:="does not equal", Value:="NA", ShowSummaryTasks:=False, ShowInMenu:=False)
+70:         objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Summary", Test:="equals", Value:="No", Operation:="And", ShowSummaryTasks:=False)
+80:         If bProj10Pro = True Then
+                objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Active", Test:="equals", Value:="Yes", Operation:="And", ShowSummaryTasks:=False)
+            End If
+
+90:         SafeFilter(FILTERNAME)
+
+100:        objProject.SelectSheet()
+
+110:        tkTasks = objProject.ActiveSelection.Tasks
+
+120:        If Not tkTasks Is Nothing Then
+130:            For Each tBar In tkTasks
+140:                If Not tBar Is Nothing Then
+150:                    For Each tDep In tBar.TaskDependencies
+160:                        If tDep.From.ID <> tBar.ID Then
+170:                            Select Case CType(tDep.Type, Integer)
+                                Case 0 '(FF)
+180:                                    bOut = CStr(tBar.ActualFinish) <> "NA" And CStr(tDep.From.ActualFinish) = "NA"
+                                Case 1 '(FS)
+190:                                    bOut = CStr(tDep.From.ActualFinish) = "NA"
+                                Case 2 '(SF)
+200:                                    bOut = CStr(tBar.ActualFinish) <> "NA" And CStr(tDep.From.ActualStart) = "NA"
+                                Case Else '(SS)
+210:                                    bOut = CStr(tDep.From.ActualStart) = "NA"
+                            End Select
+220:                            If bOut Then
+230:                                check_BRIDEVIK_OutOfSeq += 1
+240:                                InsertCurrentTag(sKey, Nothing, tBar)
+250:                                Exit For
+                                End If
+                            End If
+                    Next tDep
+                End If
+            Next tBar
+        End If
+
+260:        SafeFilter("All Tasks")
+
+        Catch ex As Exception
+270:        ex.Data.Add("Procedure", "check_BRIDEVIK_OutOfSeq")
+280:        ex.Data.Add("ERL", Err.Erl.ToString)
+290:        Throw ex
+        End Try
+    End Function
+
+    ''' <summary>
     ''' Missing predecessor or successor check, goal 10. Pass one counts the denominator: tasks with
     ''' no Actual Finish, not summary, with an EVT value in AllowedEVTS other than LOE or AE. Exempt
     ''' tasks are dropped when bUseExempt is set. Pass two adds the missing-link test to that filter

@@ -112,7 +112,7 @@ Partial Public Class frmInspectSched
 540:                        If (Not bUseExempt) OrElse ((bUseExempt) And InStr(imsTask.GetField(objProject.FieldNameToFieldConstant(ExemptFLD)), sExemptCode) = 0) Then
 550:                            lliDeliAtRiskCount += 1
 
-560:                            InsertCurrentTag(sKey, Nothing, imsTask)
+560:                            InsertCurrentTag(sKey, Nothing, imsCurr.Tasks.UniqueID(imsTask.UniqueID))
 570:                        ElseIf (bUseExempt) AndAlso (InStr(imsTask.GetField(objProject.FieldNameToFieldConstant(ExemptFLD)), sExemptCode) > 0) Then
 580:                            lliInspectedTasksExempted += 1
 590:                        End If
@@ -171,13 +171,13 @@ Partial Public Class frmInspectSched
 900:                        If (MinsToDays(Math.Abs(imsTask.RemainingDuration - imsCurr.Tasks.UniqueID(imsTask.UniqueID).RemainingDuration), objProject.ActiveProject.HoursPerDay) <= 2) = True Then
                                 'check if this is an Exempt Task
 910:                            If ((Not bUseExempt) OrElse ((bUseExempt) AndAlso InStr(imsTask.GetField(objProject.FieldNameToFieldConstant(ExemptFLD)), sExemptCode) = 0)) And
-                                        (InStr(imsTask.GetField(objProject.FieldNameToFieldConstant(TagFLD)), sKey) = 0) Then
+                                        (InStr(imsCurr.Tasks.UniqueID(imsTask.UniqueID).GetField(objProject.FieldNameToFieldConstant(TagFLD)), sKey) = 0) Then
                                     'this task does not have a DECM tag yet, and is not exempt, so let's check it out
 920:                                lliDeliAtRiskCount += 1
 
-930:                                InsertCurrentTag(sKey, Nothing, imsTask)
+930:                                InsertCurrentTag(sKey, Nothing, imsCurr.Tasks.UniqueID(imsTask.UniqueID))
 940:                            ElseIf ((bUseExempt) AndAlso InStr(imsTask.GetField(objProject.FieldNameToFieldConstant(ExemptFLD)), sExemptCode) > 0) And
-                                        (InStr(imsTask.GetField(objProject.FieldNameToFieldConstant(TagFLD)), sKey) = 0) Then
+                                        (InStr(imsCurr.Tasks.UniqueID(imsTask.UniqueID).GetField(objProject.FieldNameToFieldConstant(TagFLD)), sKey) = 0) Then
                                     'if it's exempt, then record that, too
 950:                                lliInspectedTasksExempted += 1
 960:                            End If
@@ -207,6 +207,85 @@ Partial Public Class frmInspectSched
 1120:       Throw ex
 1130:   End Try
 
+    End Function
+
+    ''' <summary>
+    ''' 06A504a: tasks whose Actual Start in the prior period's schedule reads otherwise in the
+    ''' current one, matched by UniqueID. Denom is the tasks with an Actual Start in the prior
+    ''' schedule; goal 10. With no prior snapshot, Count, Exempt, Percentage and Score are -1.
+    ''' </summary>
+    Public Function check_DECM_PriorAS(ByVal sKey As String, Optional ByVal sExemptCode As String = "") As DCMACheck
+        Return PriorActualChange(sKey, sExemptCode, "Actual Start", "check_DECM_PriorAS")
+    End Function
+
+    ''' <summary>06A504b: as check_DECM_PriorAS, on Actual Finish.</summary>
+    Public Function check_DECM_PriorAF(ByVal sKey As String, Optional ByVal sExemptCode As String = "") As DCMACheck
+        Return PriorActualChange(sKey, sExemptCode, "Actual Finish", "check_DECM_PriorAF")
+    End Function
+
+    Private Function PriorActualChange(ByVal sKey As String, ByVal sExemptCode As String, ByVal sField As String, ByVal sProc As String) As DCMACheck
+10:     Dim dicPrior As New Dictionary(Of Integer, String)
+20:     Dim imsTasks As MSP.Tasks = Nothing
+30:     Dim imsTask As MSP.Task = Nothing
+40:     Dim lliChangedCount As Long = 0
+50:     Dim lliInspectedTasksExempted As Long = 0
+60:     Dim liDECMGoal As Long = 10
+
+70:     Try
+80:         If imsPrior Is Nothing Then
+90:             PriorActualChange.Count = -1
+100:            PriorActualChange.Exempt = -1
+110:            PriorActualChange.Percentage = -1
+120:            PriorActualChange.Score = "-1"
+130:            Exit Function
+140:        End If
+
+            ' PART ONE: the prior period's actual dates, by UniqueID
+150:        imsPrior.Activate()
+160:        objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:=sField, Test:="does not equal", Value:="NA", Operation:="And", ShowSummaryTasks:=False)
+170:        objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Summary", Test:="equals", Value:="No", Operation:="And", ShowSummaryTasks:=False)
+180:        If bProj10Pro Then objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Active", Test:="equals", Value:="Yes", Operation:="And", ShowSummaryTasks:=False)
+190:        SafeFilter(FILTERNAME)
+200:        objProject.SelectSheet()
+210:        imsTasks = objProject.ActiveSelection.Tasks
+220:        If imsTasks IsNot Nothing Then
+230:            For Each imsTask In imsTasks
+240:                dicPrior(imsTask.UniqueID) = imsTask.GetField(objProject.FieldNameToFieldConstant(sField))
+250:            Next
+260:        End If
+
+            ' PART TWO: the current tasks whose actual date no longer reads as it did
+270:        imsCurr.Activate()
+280:        objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:="Summary", Test:="equals", Value:="No", Operation:="And", ShowSummaryTasks:=False)
+290:        If bProj10Pro Then objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Active", Test:="equals", Value:="Yes", Operation:="And", ShowSummaryTasks:=False)
+300:        SafeFilter(FILTERNAME)
+310:        objProject.SelectSheet()
+320:        imsTasks = objProject.ActiveSelection.Tasks
+330:        If imsTasks IsNot Nothing Then
+340:            For Each imsTask In imsTasks
+350:                If dicPrior.ContainsKey(imsTask.UniqueID) AndAlso dicPrior(imsTask.UniqueID) <> imsTask.GetField(objProject.FieldNameToFieldConstant(sField)) Then
+360:                    If bUseExempt AndAlso InStr(imsTask.GetField(objProject.FieldNameToFieldConstant(ExemptFLD)), sExemptCode) > 0 Then
+370:                        lliInspectedTasksExempted += 1
+380:                    Else
+390:                        lliChangedCount += 1
+400:                        InsertCurrentTag(sKey, Nothing, imsTask)
+410:                    End If
+420:                End If
+430:            Next
+440:        End If
+
+            ' PART THREE: the return value
+450:        PriorActualChange.Count = lliChangedCount
+460:        PriorActualChange.Denom = dicPrior.Count
+470:        PriorActualChange.Exempt = If(bUseExempt, lliInspectedTasksExempted, -1)
+480:        PriorActualChange.Percentage = If(dicPrior.Count = 0, 0, lliChangedCount / dicPrior.Count * 100)
+490:        PriorActualChange.Goal = " <= " & liDECMGoal
+500:        PriorActualChange.Score = PriorActualChange.Percentage <= liDECMGoal
+510:    Catch ex As Exception
+520:        ex.Data.Add("Procedure", sProc)
+530:        ex.Data.Add("ERL", Err.Erl.ToString)
+540:        Throw ex
+550:    End Try
     End Function
 
 End Class

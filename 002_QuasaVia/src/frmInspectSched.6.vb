@@ -61,11 +61,11 @@ Partial Public Class frmInspectSched
                         ' cleared first.
                         Case "ALL"
 320:                        For Each lvwItm In lvwChecks.CheckedItems
-330:                            If lvwItm.Index >= 0 And lvwItm.Index < 13 Then
+330:                            If lvwItm.Index >= 0 And lvwItm.Index <= 13 Then
 340:                                bRunDCMAChecks = True
 350:                                lvwItm.SubItems(2).BackColor = Control.DefaultBackColor
 360:
-                                ElseIf lvwItm.Index >= ALLCFG_DECM And lvwItm.Index < 29 Then
+                                ElseIf lvwItm.Index >= ALLCFG_DECM And lvwItm.Index <= 29 Then
 370:                                bRunDECMChecks = True
 380:                                lvwItm.SubItems(2).BackColor = Control.DefaultBackColor
 390:

@@ -140,7 +140,8 @@ Namespace Microsoft.Office.Interop.MSProject
             Dim w As Window = ActiveWindow
             Dim r As Integer = If(Row Is Nothing, 0, CInt(Row))
             Dim target As Integer = If(CBool(RowRelative), w.ActiveRow + r, r - 1)
-            If target < 0 OrElse target >= w.Rows.Count Then Throw New COMException("The argument value is not valid.")
+            ' a sheet that shows no task still has its blank rows: selecting one selects no task
+            If target < 0 OrElse (target >= w.Rows.Count AndAlso w.Rows.Count > 0) Then Throw New COMException("The argument value is not valid.")
             w.SelectRows(target, If(Height Is Nothing, 1, CInt(Height)), CBool(Add))
             Return True
         End Function
@@ -175,7 +176,7 @@ Namespace Microsoft.Office.Interop.MSProject
             Loop
         End Function
 
-        Public Function FindEx(Optional ByVal Field As Object = Nothing, Optional ByVal Test As Object = Nothing, Optional ByVal Value As Object = Nothing, Optional ByVal [Next] As Object = True, Optional ByVal MatchCase As Object = False) As Boolean
+        Public Function FindEx(Optional ByVal Field As Object = Nothing, Optional ByVal Test As Object = Nothing, Optional ByVal Value As Object = Nothing, Optional ByVal [Next] As Object = True, Optional ByVal MatchCase As Object = False, Optional ByVal SearchAllFields As Object = Nothing) As Boolean
             Return Find(Field, Test, Value, [Next], MatchCase)
         End Function
 

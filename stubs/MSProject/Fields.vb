@@ -19,8 +19,8 @@ Namespace Microsoft.Office.Interop.MSProject
 
         Shared Sub New()
             Add(FieldKind.Number, "ID", "Unique ID", "Outline Level", "% Complete", "Physical % Complete", "Constraint Type", "Type", "Priority", "Cost", "Work")
-            Add(FieldKind.Text, "Name", "Outline Number", "WBS", "Notes", "Resource Names", "Task Calendar", "Predecessors", "Successors", "Unique ID Predecessors", "Unique ID Successors", "Project")
-            Add(FieldKind.Flag, "Summary", "Milestone", "Active", "Estimated", "Critical", "Marked")
+            Add(FieldKind.Text, "Name", "Outline Number", "WBS", "Notes", "Resource Names", "Task Calendar", "Predecessors", "Successors", "Unique ID Predecessors", "Unique ID Successors", "Project", "Task Mode")
+            Add(FieldKind.Flag, "Summary", "Milestone", "Active", "Estimated", "Critical", "Marked", "Effort Driven")
             Add(FieldKind.DateValue, "Start", "Finish", "Actual Start", "Actual Finish", "Baseline Start", "Baseline Finish", "Constraint Date", "Deadline")
             Add(FieldKind.Duration, "Duration", "Actual Duration", "Remaining Duration", "Baseline Duration", "Total Slack", "Free Slack")
             AddNumbered(FieldKind.Text, "Text", 30)

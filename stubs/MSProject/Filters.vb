@@ -61,13 +61,18 @@ Namespace Microsoft.Office.Interop.MSProject
         Friend Shared Function Passes(ByVal t As Task, ByVal field As String, ByVal test As String, ByVal value As Object, ByVal matchCase As Boolean) As Boolean
             Dim name As String = FieldInfo.Canonical(field, t.Proj)
             Dim kind As FieldKind = FieldInfo.KindOf(name)
-            Dim left As Object = t.Raw(name)
+            Dim left As Object = If(name = "Task Calendar", t.Calendar, t.Raw(name)) ' shown "None" when unset
             Dim right As Object
             Dim sVal As String = If(value Is Nothing, "", CStr(value))
+            ' a number field shown as text (Constraint Type, Type) is tested on that text
+            If kind = FieldKind.Number AndAlso sVal.Trim() <> "" AndAlso Not Double.TryParse(sVal.TrimEnd("%"c), NumberStyles.Float, CultureInfo.InvariantCulture, Nothing) Then
+                kind = FieldKind.Text
+                left = Fmt.FieldText(t, name)
+            End If
             If sVal.StartsWith("[") AndAlso sVal.EndsWith("]") Then
                 right = t.Raw(sVal.Substring(1, sVal.Length - 2))
             Else
-                Select Case kind
+                Select Case If(LCase(Trim(test)).Contains("contain"), FieldKind.Text, kind)
                     Case FieldKind.DateValue : right = Fmt.ParseDate(sVal)
                     Case FieldKind.Duration : right = Fmt.ParseDuration(sVal, t.Proj)
                     Case FieldKind.Flag : right = String.Equals(sVal, "Yes", StringComparison.OrdinalIgnoreCase) OrElse String.Equals(sVal, "True", StringComparison.OrdinalIgnoreCase)
