@@ -179,7 +179,7 @@ Partial Public Class frmInspectSched
 
         If Not oKey Is Nothing Then
             For Each sSubKey In oKey.GetSubKeyNames
-                If PROFTAG & sProfileName = sSubKey Then
+                If StrComp(PROFTAG & sProfileName, sSubKey, CompareMethod.Text) = 0 Then
                     ProfExists = True
                     ' The key is closed on both exit paths so no registry handle is left open.
                     oKey.Close()

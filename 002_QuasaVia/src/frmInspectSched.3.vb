@@ -576,8 +576,8 @@ Partial Public Class frmInspectSched
                         ' Compare each subkey value to the profile tag.
                         ' If it contains the correct value, then check its length.
                         ' The PROFTAG constant is assumed to be the last part of the profile subkey.
-4540:                   If ((InStr(tmpStr, PROFTAG) > 0) And (Len(Replace(tmpStr, PROFTAG, "")) > 0)) Then
-4550:                       cbProfile.Items.Add(Replace(tmpStr, PROFTAG, ""))
+4540:                   If ((InStr(1, tmpStr, PROFTAG, CompareMethod.Text) > 0) And (Len(Replace(tmpStr, PROFTAG, "", , , CompareMethod.Text)) > 0)) Then
+4550:                       cbProfile.Items.Add(Replace(tmpStr, PROFTAG, "", , , CompareMethod.Text))
 4560:
                         End If
 4570:
@@ -593,7 +593,7 @@ Partial Public Class frmInspectSched
 4640:
                     End If
 4650:               If tmpStr <> "" Then
-4660:                   cbProfile.SelectedItem = tmpStr
+4660:                   cbProfile.SelectedIndex = cbProfile.FindStringExact(tmpStr)
 4670:
                     Else
 4680:                   cbProfile.SelectedIndex = -1

@@ -384,11 +384,11 @@ Public Class frmNavTasks
                         Case MSP.PjTaskLinkType.pjFinishToFinish
                             'Calculate Past Due
 760:
-                            If ltaskLagDur > 0 Then
+                            If ltaskLagDur <> 0 Then
 770:
                                 If bTaskMoving Then
 780:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / objProject.ActiveProject.HoursPerDay), CDate(TaskDependency.From.Finish))
+                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(TaskDependency.From.Finish))
 790:
                                 Else
 800:
@@ -405,7 +405,7 @@ Public Class frmNavTasks
 840:
                                     Else
 850:
-                                        dGapDate = CDate(objProject.DateSubtract(CDate(TaskDependency.From.Finish), ltaskLagDur, objProject.ActiveProject.BaseCalendars(sWorkCalendar)))
+                                        dGapDate = CDate(objProject.DateSubtract(CDate(TaskDependency.From.Finish), ltaskLagDur * -1, objProject.ActiveProject.BaseCalendars(sWorkCalendar)))
 860:
                                     End If
 870:
@@ -435,11 +435,11 @@ Public Class frmNavTasks
 950:
                         Case MSP.PjTaskLinkType.pjFinishToStart
 960:
-                            If ltaskLagDur > 0 Then
+                            If ltaskLagDur <> 0 Then
 970:
                                 If bTaskMoving Then
 980:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / objProject.ActiveProject.HoursPerDay), CDate(TaskDependency.From.Finish))
+                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(TaskDependency.From.Finish))
 990:
                                 Else
 1000:
@@ -453,7 +453,7 @@ Public Class frmNavTasks
 1040:
                                     Else
 1050:
-                                        dGapDate = CDate(objProject.DateSubtract(CDate(TaskDependency.From.Finish), ltaskLagDur, objProject.ActiveProject.BaseCalendars(sWorkCalendar)))
+                                        dGapDate = CDate(objProject.DateSubtract(CDate(TaskDependency.From.Finish), ltaskLagDur * -1, objProject.ActiveProject.BaseCalendars(sWorkCalendar)))
 1060:
                                     End If
 1070:
@@ -476,11 +476,11 @@ Public Class frmNavTasks
 
                         Case MSP.PjTaskLinkType.pjStartToFinish
 1160:
-                            If ltaskLagDur > 0 Then
+                            If ltaskLagDur <> 0 Then
 1170:
                                 If bTaskMoving Then
 1180:
-                                    dGapDate = DateAdd("d", CDbl(ltaskLagDur / objProject.ActiveProject.HoursPerDay), CDate(TaskDependency.From.Start))
+                                    dGapDate = DateAdd("d", CDbl(ltaskLagDur / (24 * 60)), CDate(TaskDependency.From.Start))
 1190:
                                 Else
 1200:
@@ -494,7 +494,7 @@ Public Class frmNavTasks
 1240:
                                     Else
 1250:
-                                        dGapDate = CDate(objProject.DateSubtract(CDate(TaskDependency.From.Start), ltaskLagDur, objProject.ActiveProject.BaseCalendars(sWorkCalendar)))
+                                        dGapDate = CDate(objProject.DateSubtract(CDate(TaskDependency.From.Start), ltaskLagDur * -1, objProject.ActiveProject.BaseCalendars(sWorkCalendar)))
 1260:
                                     End If
 1270:
@@ -516,11 +516,11 @@ Public Class frmNavTasks
 1350:
                         Case MSP.PjTaskLinkType.pjStartToStart
 1360:
-                            If ltaskLagDur > 0 Then
+                            If ltaskLagDur <> 0 Then
 1370:
                                 If bTaskMoving Then
 1380:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / objProject.ActiveProject.HoursPerDay), CDate(TaskDependency.From.Start))
+                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(TaskDependency.From.Start))
 1390:
                                 Else
 1400:
@@ -534,7 +534,7 @@ Public Class frmNavTasks
 1440:
                                     Else
 1450:
-                                        dGapDate = CDate(objProject.DateSubtract(CDate(TaskDependency.From.Start), ltaskLagDur, objProject.ActiveProject.BaseCalendars(sWorkCalendar)))
+                                        dGapDate = CDate(objProject.DateSubtract(CDate(TaskDependency.From.Start), ltaskLagDur * -1, objProject.ActiveProject.BaseCalendars(sWorkCalendar)))
 1460:
                                     End If
 1470:
@@ -641,7 +641,7 @@ Public Class frmNavTasks
 1880:
                                 If bTaskMoving Then
 1890:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / objProject.ActiveProject.HoursPerDay), CDate(objSelectTask.Finish))
+                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(objSelectTask.Finish))
 1900:
                                 Else
 1910:
@@ -683,7 +683,7 @@ Public Class frmNavTasks
 2080:
                                 If bTaskMoving Then
 2090:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / objProject.ActiveProject.HoursPerDay), CDate(objSelectTask.Finish))
+                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(objSelectTask.Finish))
 2100:
                                 Else
 2110:
@@ -723,7 +723,7 @@ Public Class frmNavTasks
 2280:
                                 If bTaskMoving Then
 2290:
-                                    dGapDate = DateAdd("d", CDbl(ltaskLagDur / objProject.ActiveProject.HoursPerDay), CDate(objSelectTask.Start))
+                                    dGapDate = DateAdd("d", CDbl(ltaskLagDur / (24 * 60)), CDate(objSelectTask.Start))
 2300:
                                 Else
 2310:
@@ -764,7 +764,7 @@ Public Class frmNavTasks
 2480:
                                 If bTaskMoving Then
 2490:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / objProject.ActiveProject.HoursPerDay), CDate(objSelectTask.Start))
+                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(objSelectTask.Start))
 2500:
                                 Else
 2510:
@@ -891,6 +891,7 @@ Public Class frmNavTasks
 
         Dim mResult As MsgBoxResult
         Dim objTestTask As MSP.Task
+        Dim bIgnoring As Boolean = IgnoreProjEvents
 10:
 20:
 
@@ -919,7 +920,7 @@ Public Class frmNavTasks
 110:
 
                 ' Selection moves to the top first so Find searches the whole view.
-                objProject.SelectBeginning()
+                IgnoreProjEvents = True : objProject.SelectBeginning() : IgnoreProjEvents = bIgnoring
 120:
                 objProject.Find("Unique ID", "equals", sUID, True, False)
 
@@ -938,7 +939,7 @@ Public Class frmNavTasks
 170:
                         AddinModule.CurrentInstance.InitializeProject()
 180:
-                        objProject.SelectBeginning()
+                        IgnoreProjEvents = True : objProject.SelectBeginning() : IgnoreProjEvents = bIgnoring
 190:
                         objProject.Find("Unique ID", "equals", sUID, True, False)
 200:
@@ -963,7 +964,7 @@ Public Class frmNavTasks
                 End Try
 290:
 
-                objProject.SelectBeginning()
+                IgnoreProjEvents = True : objProject.SelectBeginning() : IgnoreProjEvents = bIgnoring
 300:
                 objProject.Find("ID", "equals", sID, True, False)
 
@@ -980,7 +981,7 @@ Public Class frmNavTasks
 350:
                         AddinModule.CurrentInstance.InitializeProject()
 360:
-                        objProject.SelectBeginning()
+                        IgnoreProjEvents = True : objProject.SelectBeginning() : IgnoreProjEvents = bIgnoring
 370:
                         objProject.Find("ID", "equals", sID, True, False)
 380:
@@ -1649,7 +1650,7 @@ Public Class frmNavTasks
     ''' Reloads only when exactly one task is selected in an accepted view and it is not the task
     ''' already shown. Events raised while Back or Forward are running are skipped.
     ''' </summary>
-    Private Sub objProject_WindowSelectionChange(Window As Microsoft.Office.Interop.MSProject.Window, sel As Microsoft.Office.Interop.MSProject.Selection, selType As Object)
+    Private Sub objProject_WindowSelectionChange(Window As Microsoft.Office.Interop.MSProject.Window, sel As Microsoft.Office.Interop.MSProject.Selection, selType As Object) Handles objProject.WindowSelectionChange
         'Bypass if not in Gantt Chart
         If (objProject.ActiveWindow.ActivePane.View().Screen = 5 Or objProject.ActiveWindow.ActivePane.View().Screen = 1) AndAlso
             Not objProject.ActiveSelection Is Nothing AndAlso
@@ -1676,10 +1677,12 @@ Public Class frmNavTasks
                 If Not e.RowIndex = -1 Then
                     ' History and grids change only when SelectTaskID confirms the task was
                     ' selected in Project.
+                    IgnoreProjEvents = True
                     If SelectTaskID(CStr(dgvPred.Rows(e.RowIndex).Cells("PCol_UID").Value), , True) Then
                         ClearFwdNav(CStr(dgvPred.Rows(e.RowIndex).Cells("PCol_UID").Value))
                         LoadTaskInfo(False)
                     End If
+                    IgnoreProjEvents = False
                 End If
             End If
         End If
@@ -1690,10 +1693,12 @@ Public Class frmNavTasks
         If TypeOf dgvSucc.Columns(e.ColumnIndex) Is DataGridViewLinkColumn Then
             If objProject.ActiveWindow.TopPane.View().Screen = 5 Or objProject.ActiveWindow.TopPane.View().Screen = 1 Then
                 If Not e.RowIndex = -1 Then
+                    IgnoreProjEvents = True
                     If SelectTaskID(CStr(dgvSucc.Rows(e.RowIndex).Cells("SCol_UID").Value), , True) Then
                         ClearFwdNav(CStr(dgvSucc.Rows(e.RowIndex).Cells("SCol_UID").Value))
                         LoadTaskInfo(False)
                     End If
+                    IgnoreProjEvents = False
                 End If
             End If
         End If
@@ -1703,10 +1708,12 @@ Public Class frmNavTasks
         'Validate that selection is in the Task Pane
         If objProject.ActiveWindow.TopPane.View().Screen = 5 Or objProject.ActiveWindow.TopPane.View().Screen = 1 Then
             If Not e.RowIndex = -1 Then
+                IgnoreProjEvents = True
                 If SelectTaskID(CStr(dgvPred.Rows(e.RowIndex).Cells("PCol_UID").Value), , True) Then
                     ClearFwdNav(CStr(dgvPred.Rows(e.RowIndex).Cells("PCol_UID").Value))
                     LoadTaskInfo(False)
                 End If
+                IgnoreProjEvents = False
             End If
         End If
     End Sub
@@ -1715,10 +1722,12 @@ Public Class frmNavTasks
         'Validate that selection is in the Task Pane
         If objProject.ActiveWindow.TopPane.View().Screen = 5 Or objProject.ActiveWindow.TopPane.View().Screen = 1 Then
             If Not e.RowIndex = -1 Then
+                IgnoreProjEvents = True
                 If SelectTaskID(CStr(dgvSucc.Rows(e.RowIndex).Cells("SCol_UID").Value), , True) Then
                     ClearFwdNav(CStr(dgvSucc.Rows(e.RowIndex).Cells("SCol_UID").Value))
                     LoadTaskInfo(False)
                 End If
+                IgnoreProjEvents = False
             End If
         End If
     End Sub
@@ -1757,7 +1766,7 @@ Public Class frmNavTasks
 
 #End Region
 
-    Private Sub objProject_ValueChange(pjProj As Microsoft.Office.Interop.MSProject.Project)
+    Private Sub objProject_ValueChange(pjProj As Microsoft.Office.Interop.MSProject.Project) Handles objActiveProj.Change
         Try
 
             If Me.Created Then

@@ -1,3 +1,4 @@
+Option Compare Text
 Public Class frmOthSettings
     '   'SECTION: DIM STATEMENTS********************************************************************************************************************************************************
     Private Const OTHSETTINGS_SAVE As String = "SharedFlds_OthUtils"
@@ -415,18 +416,18 @@ Public Class frmOthSettings
                 lVerLevel = 120
                 If sVals = "" Then
                     lVerLevel = 130
-                    ' Setting SelectedItem raises cbProfile_SelectedIndexChanged when the
+                    ' Setting SelectedIndex raises cbProfile_SelectedIndexChanged when the
                     ' selection changes, and that handler also loads the profile and records it as
                     ' last used.
-                    cbProfile.SelectedItem = "Default Profile"
+                    cbProfile.SelectedIndex = cbProfile.FindStringExact("Default Profile")
                     lVerLevel = 140
                 Else
                     lVerLevel = 150
-                    cbProfile.SelectedItem = Replace(sVals, PROFTAG, "")
+                    cbProfile.SelectedIndex = cbProfile.FindStringExact(Replace(sVals, PROFTAG, ""))
 
                     lVerLevel = 160
                     If cbProfile.SelectedItem = "" Then
-                        cbProfile.SelectedItem = "Default Profile"
+                        cbProfile.SelectedIndex = cbProfile.FindStringExact("Default Profile")
                         lVerLevel = 170
                     End If
                     lVerLevel = 180
@@ -794,10 +795,11 @@ Public Class frmOthSettings
                     DeleteSetting(OTHSETTINGS_SAVE, PROFTAG & cbProfile.Text, Nothing)
 
                     lVerLevel = 70
+                    SaveIndexes()
                     cbProfile.Items.Remove(cbProfile.Items(cbProfile.SelectedIndex))
 
                     lVerLevel = 80
-                    cbProfile.SelectedItem = "Default Profile"
+                    cbProfile.SelectedIndex = cbProfile.FindStringExact("Default Profile")
                     lVerLevel = 90
                     SaveSetting(OTHSETTINGS_SAVE, "LastUsedProf", "LastUsedProf", "Default Profile")
 
