@@ -27,7 +27,7 @@ Partial Class frmMilestoneSetRelease
         '
         Me.lblInfo.Location = New System.Drawing.Point(12, 9)
         Me.lblInfo.Name = "lblInfo"
-        Me.lblInfo.Size = New System.Drawing.Size(360, 40)
+        Me.lblInfo.Size = New System.Drawing.Size(360, 46)
         Me.lblInfo.Text = "Release the major event milestones (As Soon As Possible, no deadline), or set them to Finish No Later Than their baseline finish."
         '
         'btnRelease
