@@ -114,8 +114,8 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 
     Private Sub frmBRIDEVIK_ExportBCR_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            ' GetActiveObject throws COMException when Project is not running. Reading the window
-            ' caption also throws when no schedule is open, so both cases reach the message below.
+            ' Project's application is the one the add-in holds. Reading the window caption throws
+            ' COMException when no schedule is open, which reaches the message below.
             If objProject Is Nothing Then objProject = CType(AddinModule.CurrentInstance.HostApplication, MSProject.Application)
             Dim sTitle As String
             sTitle = CType(objProject.activewindow.caption, String)

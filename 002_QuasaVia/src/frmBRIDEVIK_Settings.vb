@@ -73,8 +73,8 @@ Public Class frmBRIDEVIK_Settings
 20:         Try
             'Grab a reference to Project
 30:             If objProject Is Nothing Then
-                ' GetActiveObject throws COMException when Project is not running. The load
-                ' handler catches it, shows the "valid schedule" message and force-closes.
+                ' Project's application is the one the add-in holds; with no schedule open the load
+                ' handler catches the COMException, shows the "valid schedule" message and force-closes.
                 ' objProject is declared Object, so calls such as CustomFieldGetName are
                 ' late-bound.
                 objProject = CType(AddinModule.CurrentInstance.HostApplication, MSP.Application)

@@ -201,8 +201,8 @@ Partial Public Class frmInspectSched
             AddinModule.CurrentInstance.bInspectSchedOpen = True
 40:
             If objProject Is Nothing Then
-                ' GetActiveObject throws a COMException when Project is not running, which the
-                ' handler below reports as no open schedule.
+                ' Project's application is the one the add-in holds; with no schedule open a COMException
+                ' follows, which the handler below reports as no open schedule.
                 objProject = CType(AddinModule.CurrentInstance.HostApplication, MSProject.Application)
             End If
 50:

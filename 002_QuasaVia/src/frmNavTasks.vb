@@ -96,8 +96,8 @@ Public Class frmNavTasks
             'Set Project object
 60:
             If objProject Is Nothing Then
-                ' GetActiveObject throws COMException when Project is not running. The first Catch
-                ' turns that into the "valid schedule" message and closes the form.
+                ' Project's application is the one the add-in holds; with no schedule open the first Catch
+                ' turns the COMException into the "valid schedule" message and closes the form.
                 objProject = CType(AddinModule.CurrentInstance.HostApplication, MSP.Application)
             End If
 
