@@ -42,6 +42,20 @@ Friend Module HostSupport
                                           End Sub)
     End Function
 
+    Public Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    ''' <summary>Answers the file dialog: the file's full path in the name box, then Open.</summary>
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function Pick(ByVal s As Script, ByVal file As String) As Script
+        Return s.Answer("DialogForm", Sub(f)
+                                          AllControls(f).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                          Dim open As Button = AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open")
+                                          f.BeginInvoke(New MethodInvoker(AddressOf open.PerformClick))
+                                      End Sub)
+    End Function
+
     Public Function Rows(ByVal host As ProjectHost.frmProject, ByVal column As String) As List(Of String)
         Return host.Grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(column).Value)).ToList()
     End Function

@@ -38,17 +38,6 @@ Public Class InspectScheduleTests
         Return form
     End Function
 
-    Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
-    Private Shared Function Pick(ByVal s As Script, ByVal file As String) As Script
-        Return s.Answer("DialogForm", Sub(f)
-                                          AllControls(f).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                          Dim open As Button = AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open")
-                                          f.BeginInvoke(New MethodInvoker(AddressOf open.PerformClick))
-                                      End Sub)
-    End Function
 
     ''' <summary>Row text -> Count|%|Goal|Exempt.</summary>
     Private Shared Function Results(ByVal lv As ListView) As Dictionary(Of String, String)

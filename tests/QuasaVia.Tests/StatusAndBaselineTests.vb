@@ -16,18 +16,6 @@ Public Class StatusAndBaselineTests
         Next
     End Sub
 
-    Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
-    ''' <summary>Answers the file dialog: the file's full path in the name box, then Open.</summary>
-    Private Shared Function Pick(ByVal s As Script, ByVal file As String) As Script
-        Return s.Answer("DialogForm", Sub(f)
-                                          AllControls(f).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                          Dim open As Button = AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open")
-                                          f.BeginInvoke(New MethodInvoker(AddressOf open.PerformClick))
-                                      End Sub)
-    End Function
 
     ''' <summary>A workbook with a header row and these rows from row 2 (Nothing leaves a cell empty).</summary>
     Private Shared Function Book(ByVal folder As String, ByVal ParamArray rows()() As Object) As String
