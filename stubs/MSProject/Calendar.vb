@@ -1,3 +1,4 @@
+' Stand-in for Microsoft Project's object model: base calendars, their working time, and the date arithmetic on them.
 Imports System.Runtime.InteropServices
 Imports Microsoft.VisualBasic
 

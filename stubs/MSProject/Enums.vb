@@ -1,3 +1,4 @@
+' Stand-in for Microsoft Project's object model: the enumerations the add-in names.
 Namespace Microsoft.Office.Interop.MSProject
 
     Public Enum PjTaskLinkType

@@ -1,3 +1,4 @@
+' Stand-in for Microsoft Project's object model: the task fields, their constants and their text as Project shows it.
 Imports System.Globalization
 Imports System.Runtime.InteropServices
 

@@ -1,3 +1,4 @@
+' Stand-in for Microsoft Project's object model: task filters (FilterEdit) and the tests they apply.
 Imports System.Globalization
 Imports System.Runtime.InteropServices
 

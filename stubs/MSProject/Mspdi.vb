@@ -1,3 +1,4 @@
+' Stand-in for Microsoft Project's object model: reading a schedule saved in Project's XML format.
 Imports System.Globalization
 Imports System.Runtime.InteropServices
 

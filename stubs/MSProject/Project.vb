@@ -1,3 +1,4 @@
+' Stand-in for Microsoft Project's object model: a project and its task collections.
 Imports System.Runtime.InteropServices
 Imports Microsoft.Office.Core
 

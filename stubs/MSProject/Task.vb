@@ -1,3 +1,4 @@
+' Stand-in for Microsoft Project's object model: tasks and the links between them.
 Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.MSProject

@@ -1,3 +1,4 @@
+' Stand-in for Microsoft Project's object model: the window, its task sheet, selection and active cell.
 Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.MSProject

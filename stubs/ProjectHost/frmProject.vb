@@ -1,3 +1,4 @@
+' Part of the program that plays Microsoft Project (see Program.vb): its main window.
 Imports AddinExpress.MSO
 Imports MSP = Microsoft.Office.Interop.MSProject
 

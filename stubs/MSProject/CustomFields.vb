@@ -1,3 +1,4 @@
+' Stand-in for Microsoft Project's object model: custom field formulas and properties, and the view options.
 Namespace Microsoft.Office.Interop.MSProject
 
     Partial Public Class Project
