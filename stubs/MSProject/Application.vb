@@ -183,7 +183,7 @@ Namespace Microsoft.Office.Interop.MSProject
         ' ---- fields and dates ----
 
         Public Function FieldNameToFieldConstant(ByVal FieldName As Object, Optional ByVal FieldType As Object = Nothing) As Integer
-            Return FieldInfo.IdOf(CStr(FieldName), ActiveProjectOrNothing())
+            Return FieldInfo.IdOf(CStr(FieldName), mActive)
         End Function
 
         Public Function CustomFieldGetName(ByVal FieldID As Object) As String
@@ -192,10 +192,6 @@ Namespace Microsoft.Office.Interop.MSProject
 
         Public Function DateFormat(ByVal [Date] As Object, Optional ByVal Format As Object = Nothing) As String
             Return Fmt.DateText([Date], If(Format Is Nothing OrElse CInt(Format) < 0, CInt(DefaultDateFormat), CInt(Format)))
-        End Function
-
-        Private Function ActiveProjectOrNothing() As Project
-            Return mActive
         End Function
 
         Public Function CalculateProject() As Boolean

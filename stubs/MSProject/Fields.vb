@@ -182,9 +182,14 @@ Namespace Microsoft.Office.Interop.MSProject
         End Function
 
         Friend Shared Function ParseField(ByVal t As Task, ByVal name As String, ByVal text As String) As Object
-            Select Case FieldInfo.KindOf(FieldInfo.Canonical(name, t.Proj))
+            Return ParseAs(FieldInfo.KindOf(FieldInfo.Canonical(name, t.Proj)), text, t.Proj)
+        End Function
+
+        ''' <summary>Typed text as a value of the kind: a date (Nothing for NA), minutes, a flag, a number or text.</summary>
+        Friend Shared Function ParseAs(ByVal kind As FieldKind, ByVal text As String, ByVal p As Project) As Object
+            Select Case kind
                 Case FieldKind.DateValue : Return ParseDate(text)
-                Case FieldKind.Duration : Return ParseDuration(text, t.Proj)
+                Case FieldKind.Duration : Return ParseDuration(text, p)
                 Case FieldKind.Flag : Return String.Equals(text, "Yes", StringComparison.OrdinalIgnoreCase) OrElse String.Equals(text, "True", StringComparison.OrdinalIgnoreCase)
                 Case FieldKind.Number : Return If(text.Trim() = "", 0.0, Double.Parse(text.TrimEnd("%"c), Inv))
                 Case Else : Return text

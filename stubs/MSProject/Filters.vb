@@ -73,13 +73,7 @@ Namespace Microsoft.Office.Interop.MSProject
             If sVal.StartsWith("[") AndAlso sVal.EndsWith("]") Then
                 right = t.Raw(sVal.Substring(1, sVal.Length - 2))
             Else
-                Select Case If(LCase(Trim(test)).Contains("contain"), FieldKind.Text, kind)
-                    Case FieldKind.DateValue : right = Fmt.ParseDate(sVal)
-                    Case FieldKind.Duration : right = Fmt.ParseDuration(sVal, t.Proj)
-                    Case FieldKind.Flag : right = String.Equals(sVal, "Yes", StringComparison.OrdinalIgnoreCase) OrElse String.Equals(sVal, "True", StringComparison.OrdinalIgnoreCase)
-                    Case FieldKind.Number : right = If(sVal.Trim() = "", 0.0, Double.Parse(sVal.TrimEnd("%"c), CultureInfo.InvariantCulture))
-                    Case Else : right = sVal
-                End Select
+                right = Fmt.ParseAs(If(LCase(Trim(test)).Contains("contain"), FieldKind.Text, kind), sVal, t.Proj)
             End If
             Dim op As String = LCase(Trim(test))
             If op = "contains" OrElse op = "does not contain" Then
