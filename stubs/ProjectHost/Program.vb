@@ -7,6 +7,9 @@ Public Module Program
     <STAThread()>
     Public Sub Main(ByVal args() As String)
         Application.EnableVisualStyles()
+        ' As on Windows, an exception that escapes a form's event handler is shown and the
+        ' program goes on, instead of ending the message loop.
+        AddHandler Application.ThreadException, Sub(sender, e) MessageBox.Show(e.Exception.Message, "Microsoft Project", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Dim f As New frmProject()
         If args.Length > 0 Then f.OpenSchedule(args(0))
         Application.Run(f)

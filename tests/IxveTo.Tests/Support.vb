@@ -111,13 +111,15 @@ Friend Class Script
     End Function
 
     Public Sub Run(ByVal body As Action, Optional ByVal seconds As Integer = 20, Optional ByVal stepsOptional As Boolean = False)
-        Dim last As Form = Nothing, closing As New HashSet(Of Form), failure As Exception = Nothing
+        Dim last As Form = Nothing, closing As New HashSet(Of Form), failure As Exception = Nothing, inBody As Boolean = True
         Dim deadline As Date = Now.AddSeconds(seconds)
         Dim timer As New Timer() With {.Interval = 50}
         AddHandler timer.Tick,
             Sub()
                 Dim open As List(Of Form) = Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToList()
                 If Now > deadline Then
+                    ' a message loop left running with no form (Application.Exit from a nested loop) is ended too
+                    If inBody AndAlso open.Count = 0 Then Throw New TimeoutException("A message loop went on with no form open | seen: " & String.Join(" | ", Seen))
                     For Each f As Form In open.Where(Function(x) closing.Add(x))
                         Seen.Add("left open: " & Describe(f))
                         f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
@@ -138,6 +140,7 @@ Friend Class Script
         timer.Start()
         Try
             body()
+            inBody = False
             ' a modeless form returns at once: keep the loop running until its steps are done
             While mSteps.Count > 0 AndAlso Now < deadline
                 Application.DoEvents()

@@ -42,6 +42,20 @@ Friend Module HostSupport
                                           End Sub)
     End Function
 
+    ''' <summary>
+    ''' A mouse click on a button, passed through the message dispatch of Mono's WinForms as a real
+    ''' click is: an exception its handler throws goes where a real click's would.
+    ''' </summary>
+    Public Sub MouseClick(ByVal f As Form, ByVal button As String)
+        Dim dispatch As MethodInfo = GetType(NativeWindow).GetMethod("WndProc", BindingFlags.Static Or BindingFlags.NonPublic)
+        Dim msg As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Msg")
+        Dim h As IntPtr = Ctl(f, button).Handle
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                            dispatch.Invoke(Nothing, {h, [Enum].ToObject(msg, &H201), New IntPtr(1), New IntPtr(&H50005)})
+                                            dispatch.Invoke(Nothing, {h, [Enum].ToObject(msg, &H202), IntPtr.Zero, New IntPtr(&H50005)})
+                                        End Sub))
+    End Sub
+
     Public Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function

@@ -116,6 +116,26 @@ Public Class StartAndSmallJobsTests
     End Sub
 
     <Fact>
+    Public Sub ShellLinks_FailHere_TheProgramShowsTheErrorAndGoesOn()
+        Dim schedule As String = Path.Combine(Sandbox.Root, "Links_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".xml")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "Sample.xml"), schedule)
+        Dim s As Script = New Script().Answer("frmProject", Sub(f) f.BeginInvoke(New MethodInvoker(Sub() ClickRibbon(CType(f, ProjectHost.frmProject), "Export Calendars")))).Message()
+        s.Answer("frmActivation", Sub(f) MouseClick(f, "cmdActViaInternet")).Answer("frmRegistration", Sub(f)
+                                                                                                   SetText(f, "txtName", "Test User")
+                                                                                                   SetText(f, "txtEmail", "user@vendor.example")
+                                                                                                   SetText(f, "txtSerial", "SN-0001")
+                                                                                                   Click(f, "cmdOK")
+                                                                                               End Sub).Box()
+        s.Answer("frmActivation", Sub(f) Click(f, "cmdActViaPhone")).Answer("frmPhoneActivation", Sub(f) MouseClick(f, "cmdEmail")).Message().Box()
+        s.Answer("frmPhoneActivation", Sub(f) f.BeginInvoke(New MethodInvoker(AddressOf f.Close)))
+        s.Answer("frmActivation", Sub(f) Click(f, "cmdLater")).Box()
+        s.Answer("frmProject", Sub(f) f.BeginInvoke(New MethodInvoker(AddressOf f.Close)))
+        s.Run(Sub() ProjectHost.Program.Main({schedule}), 60)
+        Assert.Equal(2, s.Seen.Where(Function(x) x.StartsWith("box: shell32")).Count())
+        Assert.Contains("box: Export Complete", s.Seen)
+    End Sub
+
+    <Fact>
     Public Sub Buttons_EnabledWithTasks_DisabledWithout_FormsClosedWithTheProgram()
         Dim empty As ProjectHost.frmProject = StartHost("Empty.xml")
         Assert.False(RibbonEnabled(empty, "Find UID"))
