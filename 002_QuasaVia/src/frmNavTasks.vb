@@ -354,7 +354,7 @@ Public Class frmNavTasks
 
 700:
                     ' The LagType codes in this list take the first branch, which adds the lag to
-                    ' the driving date as plain calendar days with DateAdd. All other codes go
+                    ' the driving date as plain calendar minutes with DateAdd. All other codes go
                     ' through a Project base calendar instead.
                     If TaskDependency.LagType = 8 OrElse
                        TaskDependency.LagType = 6 OrElse
@@ -388,7 +388,7 @@ Public Class frmNavTasks
 770:
                                 If bTaskMoving Then
 780:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(TaskDependency.From.Finish))
+                                    dGapDate = DateAdd(DateInterval.Minute, ltaskLagDur, CDate(TaskDependency.From.Finish))
 790:
                                 Else
 800:
@@ -439,7 +439,7 @@ Public Class frmNavTasks
 970:
                                 If bTaskMoving Then
 980:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(TaskDependency.From.Finish))
+                                    dGapDate = DateAdd(DateInterval.Minute, ltaskLagDur, CDate(TaskDependency.From.Finish))
 990:
                                 Else
 1000:
@@ -480,7 +480,7 @@ Public Class frmNavTasks
 1170:
                                 If bTaskMoving Then
 1180:
-                                    dGapDate = DateAdd("d", CDbl(ltaskLagDur / (24 * 60)), CDate(TaskDependency.From.Start))
+                                    dGapDate = DateAdd("n", ltaskLagDur, CDate(TaskDependency.From.Start))
 1190:
                                 Else
 1200:
@@ -520,7 +520,7 @@ Public Class frmNavTasks
 1370:
                                 If bTaskMoving Then
 1380:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(TaskDependency.From.Start))
+                                    dGapDate = DateAdd(DateInterval.Minute, ltaskLagDur, CDate(TaskDependency.From.Start))
 1390:
                                 Else
 1400:
@@ -641,7 +641,7 @@ Public Class frmNavTasks
 1880:
                                 If bTaskMoving Then
 1890:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(objSelectTask.Finish))
+                                    dGapDate = DateAdd(DateInterval.Minute, ltaskLagDur, CDate(objSelectTask.Finish))
 1900:
                                 Else
 1910:
@@ -683,7 +683,7 @@ Public Class frmNavTasks
 2080:
                                 If bTaskMoving Then
 2090:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(objSelectTask.Finish))
+                                    dGapDate = DateAdd(DateInterval.Minute, ltaskLagDur, CDate(objSelectTask.Finish))
 2100:
                                 Else
 2110:
@@ -723,7 +723,7 @@ Public Class frmNavTasks
 2280:
                                 If bTaskMoving Then
 2290:
-                                    dGapDate = DateAdd("d", CDbl(ltaskLagDur / (24 * 60)), CDate(objSelectTask.Start))
+                                    dGapDate = DateAdd("n", ltaskLagDur, CDate(objSelectTask.Start))
 2300:
                                 Else
 2310:
@@ -764,7 +764,7 @@ Public Class frmNavTasks
 2480:
                                 If bTaskMoving Then
 2490:
-                                    dGapDate = DateAdd(DateInterval.Day, CDbl(ltaskLagDur / (24 * 60)), CDate(objSelectTask.Start))
+                                    dGapDate = DateAdd(DateInterval.Minute, ltaskLagDur, CDate(objSelectTask.Start))
 2500:
                                 Else
 2510:

@@ -35,12 +35,17 @@ Public Class NavAndSettingsTests
         Raise(Ctl(f, box), "OnKeyDown", New KeyEventArgs(Keys.Return))
     End Sub
 
+    ''' <summary>Selects the row in Project and opens Navigate Tasks from the ribbon.</summary>
+    Private Shared Function OpenNav(ByVal host As ProjectHost.frmProject, ByVal row As Integer) As Form
+        host.App.SelectRow(Row:=row, RowRelative:=False)
+        Call New Script().Later().Run(Sub() ClickRibbon(host, "Navigate Tasks"), 60)
+        Return Application.OpenForms.Cast(Of Form)().First(Function(x) x.GetType().Name = "frmNavTasks")
+    End Function
+
     <Fact>
     Public Sub NavigateTasks_ShowsLinksGapsAndFlags_FollowsSelectionLinksHistoryAndEdits()
         Dim host As ProjectHost.frmProject = StartHost("NavLinks.xml")
-        host.App.SelectRow(Row:=2, RowRelative:=False)
-        Call New Script().Later().Run(Sub() ClickRibbon(host, "Navigate Tasks"), 60)
-        Dim nav As Form = Application.OpenForms.Cast(Of Form)().First(Function(x) x.GetType().Name = "frmNavTasks")
+        Dim nav As Form = OpenNav(host, 2)
         Assert.Equal("Alpha", Shown(nav))
         Assert.Equal({"Start FS 0"}, Links(nav, "P"))
         ' SS +2 days, FS -1 day (a lead), FS +2 edays (elapsed) and SF: all in sequence
@@ -74,6 +79,16 @@ Public Class NavAndSettingsTests
         Assert.Equal({"Alpha FS 0"}, Links(nav, "P"))               ' FS -1 day: the lead is counted
         CType(Ctl(nav, "btnNavBack"), Button).PerformClick()
         Assert.Equal("Zeta", Shown(nav))
+        nav.Close()
+        host.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NavigateTasks_ElapsedLagInHours_CountsThePartOfADay()
+        Dim host As ProjectHost.frmProject = StartHost("NavLinks.xml")
+        Dim nav As Form = OpenNav(host, 9)
+        Assert.Equal({"Supply FF 0.875"}, Links(nav, "P"))      ' FF +16 ehrs: 1/19 17:00 drives 1/20 9:00
+        Assert.Equal({"Handover SF 1"}, Links(nav, "S"))        ' SF +12 ehrs: 1/20 8:00 drives 1/20 20:00
         nav.Close()
         host.Close()
     End Sub
