@@ -906,6 +906,7 @@ DisplayError:
         Dim sDateFormat As String
         Dim sActualStart As String
         Dim sActualFinish As String
+        Dim dicCodeRows As New Dictionary(Of String, String)
 
 10:
 20:
@@ -1111,17 +1112,12 @@ DisplayError:
                                 InsertExpErr("Task UID [" & tskCur.UniqueID & "]: Cost Contract Code field didn't contain a value.", iError)
 1000:
                             ElseIf sCost <> sDateFormat And sDateFormat <> "" Then
-                                'All the output CSV's are gathered first and printed at end, so this code will only trigger for changing CC Codes to print to CSV
+                                'All the output CSV's are gathered first and printed at end, so this code will only trigger for changing CC Codes to gather the rows per code
 1010:
-                                If iError = 0 Then
-1020:
-                                    StatusBar("Exporting file for Cost Contract Code [" & sCost & "]")
-1030:
-                                    File.WriteAllText(objProject.ActiveProject.Path & "\[" & sDateFormat & "] " & Path.GetFileNameWithoutExtension(objProject.ActiveProject.Name) & "-BRIDEVIK_STATUS.csv", DelimString)
-1040:
-                                End If
+                                dicCodeRows(sDateFormat) = DelimString
 1050:
                                 DelimString = ""
+                                If dicCodeRows.ContainsKey(sCost) Then DelimString = dicCodeRows(sCost)
 1060:
 1070:
                             End If
@@ -1299,7 +1295,11 @@ GetNextTask:
 1810:
                 If lCONTGRPINGFld <> -1 Then
 1820:
-                    File.WriteAllText(objProject.ActiveProject.path & "\[" & sCost & "] " & Path.GetFileNameWithoutExtension(objProject.ActiveProject.Name) & "-BRIDEVIK_STATUS.csv", DelimString)
+                    dicCodeRows(sCost) = DelimString
+                    For Each sCost In dicCodeRows.Keys
+                        StatusBar("Exporting file for Cost Contract Code [" & sCost & "]")
+                        File.WriteAllText(objProject.ActiveProject.path & "\[" & sCost & "] " & Path.GetFileNameWithoutExtension(objProject.ActiveProject.Name) & "-BRIDEVIK_STATUS.csv", dicCodeRows(sCost))
+                    Next
 1830:
                 Else
 1840:

@@ -87,15 +87,17 @@ Public Class StatusAndBaselineTests
     Public Sub ExportStatus_Bridevik_WritesOneFileForEachContractCode()
         SaveRoles("Options")
         Dim host As ProjectHost.frmProject = StartHost("EVStatus.xml")
+        ' the codes run A, A, B, B, A: the last row joins the first two
+        host.App.ActiveProject.Tasks.UniqueID(5).SetField(host.App.FieldNameToFieldConstant("Text3"), "A")
         Dim s As Script = New Script().Later().Answer("frmBRIDEVIK_Status", Sub(f)
                                                                                 CType(Ctl(f, "cbExpFormat"), ComboBox).SelectedIndex = 1
                                                                                 Click(f, "btnRun")
                                                                             End Sub).Box()
         s.Run(Sub() ClickRibbon(host, "Export Status"), 60)
         Assert.Contains("box: Process Complete! Export is in the same folder as the project file.", s.Seen)
-        Assert.Equal({"CA1-WP1,0,2026-01-05,2026-01-07,2026-01-05,2026-01-07,100", "CA1-WP2,0,2026-01-08,2026-01-14,2026-01-08,,40"},
+        Assert.Equal({"CA1-WP1,0,2026-01-05,2026-01-07,2026-01-05,2026-01-07,100", "CA1-WP2,0,2026-01-08,2026-01-14,2026-01-08,,40", "CA2-WP3,7,2026-01-23,2026-01-23,,,0"},
                      Output(host, "[A] ", "-BRIDEVIK_STATUS.csv"))
-        Assert.Equal({"CA2-WP3,0,2026-01-15,2026-01-23,,,0", "CA2-WP3,0,2026-01-15,2026-01-22,,,0", "CA2-WP3,7,2026-01-23,2026-01-23,,,0"},
+        Assert.Equal({"CA2-WP3,0,2026-01-15,2026-01-23,,,0", "CA2-WP3,0,2026-01-15,2026-01-22,,,0"},
                      Output(host, "[B] ", "-BRIDEVIK_STATUS.csv"))
         host.Close()
     End Sub
