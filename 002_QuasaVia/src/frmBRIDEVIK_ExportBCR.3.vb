@@ -262,6 +262,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 2100:                               GoTo SkipTask
                             End If
 2120:                           lSumID = vIssue.ID + 1
+                            sPackageSum = "Unused"
 2130:                           sOutNumSumNew = vIssue.OutlineNumber & "."
 2140:                           sCASum = vIssue.GetField(objProject.FieldNametoFieldConstant(CAFLD))
 2150:                           sPackageIDSum = vIssue.GetField(objProject.FieldNametoFieldConstant(WPFLD))

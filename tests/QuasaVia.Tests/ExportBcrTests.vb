@@ -55,13 +55,14 @@ Public Class ExportBcrTests
         Dim form As New List(Of Form)
         Open("7654321", "btnExport", form).Run(Sub() ClickRibbon(host, "Export BCR"), 60)
         Dim grid As DataGridView = CType(Ctl(form(0), "dgvIssues"), DataGridView)
+        ' Package C, a weighted package after Package B's milestone summary, finds its own milestone: no row
         Assert.Equal({"9 9 ERROR Detail activities of a milestone summary cannot be milestones.", "10 10 ERROR Detail activities of a milestone summary cannot be milestones.",
                       "11 11 ERROR Activity with an unknown, invalid EVT.", "12 12 ERROR Invalid Baseline Start.", "13 13 WARNING Milestone ID does not equal activity UID."},
                      grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))))
         Assert.Equal("Please resolve the identified errors and revalidate", CType(Ctl(form(0), "StatusStrip"), StatusStrip).Items(0).Text)
         Assert.False(Ctl(form(0), "btnExport").Enabled)
         Assert.False(IO.File.Exists(CsvFile(host, "7654321")))
-        Assert.Equal(13, Rows(host, "ID").Count)
+        Assert.Equal(15, Rows(host, "ID").Count)
 
         GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellEventArgs(1, 3)})
         Assert.Equal(12, CInt(host.App.ActiveCell.Task.UniqueID))
@@ -91,7 +92,7 @@ Public Class ExportBcrTests
         s.Run(Sub() ClickRibbon(host, "Export BCR"), 60)
         Assert.Equal("box: The BCR number provided was not found in the active project. Please check field Text7 to ensure the BCR number is valid.", s.Seen.Last())
         Assert.Equal("All Tasks", host.App.ActiveProject.CurrentFilter)
-        Assert.Equal(13, Rows(host, "ID").Count)
+        Assert.Equal(15, Rows(host, "ID").Count)
         Assert.False(IO.File.Exists(CsvFile(host, "9999999")))
         form(0).Close()
         host.Close()
