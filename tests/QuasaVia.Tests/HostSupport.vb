@@ -4,13 +4,18 @@ Imports MSP = Microsoft.Office.Interop.MSProject
 ''' <summary>Starts the add-in in the Microsoft Project stand-in and answers its dialogs.</summary>
 Friend Module HostSupport
 
-    ''' <summary>Copies a schedule into the sandbox and opens it as the program does at start.</summary>
-    Public Function StartHost(ByVal schedule As String) As ProjectHost.frmProject
+    ''' <summary>Copies a schedule of data/ into the sandbox under a new name, and returns its path.</summary>
+    Public Function CopySchedule(ByVal schedule As String) As String
         Dim src As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", schedule)
         Dim dst As String = Path.Combine(Sandbox.Root, Path.GetFileNameWithoutExtension(schedule) & "_" & Guid.NewGuid().ToString("N").Substring(0, 6) & Path.GetExtension(schedule))
         File.Copy(src, dst)
+        Return dst
+    End Function
+
+    ''' <summary>Copies a schedule into the sandbox and opens it as the program does at start.</summary>
+    Public Function StartHost(ByVal schedule As String) As ProjectHost.frmProject
         Dim host As New ProjectHost.frmProject()
-        host.OpenSchedule(dst)
+        host.OpenSchedule(CopySchedule(schedule))
         host.Show()
         Application.DoEvents()
         Return host

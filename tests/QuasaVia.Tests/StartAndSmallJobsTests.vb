@@ -117,8 +117,6 @@ Public Class StartAndSmallJobsTests
 
     <Fact>
     Public Sub ShellLinks_FailHere_TheProgramShowsTheErrorAndGoesOn()
-        Dim schedule As String = Path.Combine(Sandbox.Root, "Links_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".xml")
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "Sample.xml"), schedule)
         Dim s As Script = New Script().Answer("frmProject", Sub(f) f.BeginInvoke(New MethodInvoker(Sub() ClickRibbon(CType(f, ProjectHost.frmProject), "Export Calendars")))).Message()
         s.Answer("frmActivation", Sub(f) MouseClick(f, "cmdActViaInternet")).Answer("frmRegistration", Sub(f)
                                                                                                    SetText(f, "txtName", "Test User")
@@ -130,7 +128,7 @@ Public Class StartAndSmallJobsTests
         s.Answer("frmPhoneActivation", Sub(f) f.BeginInvoke(New MethodInvoker(AddressOf f.Close)))
         s.Answer("frmActivation", Sub(f) Click(f, "cmdLater")).Box()
         s.Answer("frmProject", Sub(f) f.BeginInvoke(New MethodInvoker(AddressOf f.Close)))
-        s.Run(Sub() ProjectHost.Program.Main({schedule}), 60)
+        s.Run(Sub() ProjectHost.Program.Main({CopySchedule("Sample.xml")}), 60)
         Assert.Equal(2, s.Seen.Where(Function(x) x.StartsWith("box: shell32")).Count())
         Assert.Contains("box: Export Complete", s.Seen)
     End Sub
