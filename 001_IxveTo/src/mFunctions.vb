@@ -180,7 +180,7 @@ Module mFunctions
 
 	Private Declare Function InternetOpen Lib "wininet.dll" Alias "InternetOpenA" (ByVal lpszAgent As String, ByVal dwAccessType As Long, ByVal lpszProxyName As String, ByVal lpszProxyBypass As String, ByVal dwFlags As Long) As Long
 	Private Declare Function InternetOpenUrl Lib "wininet.dll" Alias "InternetOpenUrlA" (ByVal hInet As Long, ByVal lpszUrl As String, ByVal lpszHeaders As String, ByVal dwHeadersLength As Long, ByVal dwFlags As Long, ByVal dwContext As Long) As Long
-	Private Declare Function InternetReadFile Lib "wininet.dll" (ByVal hFile As Long, ByVal sBuffer As String, ByVal lNumBytesToRead As Long, ByVal lNumberOfBytesRead As Long) As Integer
+	Private Declare Function InternetReadFile Lib "wininet.dll" (ByVal hFile As Long, ByVal sBuffer As String, ByVal lNumBytesToRead As Long, ByRef lNumberOfBytesRead As Long) As Integer
 	Private Declare Function InternetCloseHandle Lib "wininet.dll" (ByVal hInet As Long) As Long
 
 	Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Long, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Long) As Long
@@ -376,14 +376,16 @@ L0:
         hSession = InternetOpen(tAGENT, INTERNET_OPEN_TYPE_PRECONFIG, vbNullString, vbNullString, 0)
         If hSession Then hURL = InternetOpenUrl(hSession, tURL, vbNullString, 0, succFlags, 0)
         If hURL Then
+            str = Space(BUFFER_LEN)
             x = InternetReadFile(hURL, str, BUFFER_LEN, bRead)
-            str2 = str
+            str2 = Mid(str, 1, bRead)
             Do While bRead <> 0
                 x = InternetReadFile(hURL, str, BUFFER_LEN, bRead)
                 str2 = str2 & Mid(str, 1, bRead)
             Loop
         End If
         x = InternetCloseHandle(hURL)
+        x = InternetCloseHandle(hSession)
         If InStr(str2, ">Ok<") > 0 Then
             IsConnectedToInternet = True
         Else
