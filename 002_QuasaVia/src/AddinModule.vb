@@ -1001,7 +1001,7 @@ Public Class AddinModule
 230:        lngDateCtr = CInt(DateDiff("d", varStartDate, varEndDate) + 365)
 240:        mycals = Me.HostApplication.ActiveProject.BaseCalendars
 250:        For Each mycal In mycals
-260:            strCalName = Replace(mycal.Name, "'", "'''")
+260:            strCalName = Replace(mycal.Name, doubleQuote, doubleQuote & doubleQuote)
 270:            For counter = 0 To lngDateCtr
 280:                Me.HostApplication.StatusBar = (mycal.Name + " - Day " + CStr(counter) + " of " + CStr(lngDateCtr))
 290:                calDate = Me.HostApplication.DateFormat(DateAdd("d", CDbl(counter), varStartDate), 20)
@@ -1014,9 +1014,11 @@ Public Class AddinModule
 360:        Me.HostApplication.StatusBar = ""
 370:        MsgBox("Export Complete", MsgBoxStyle.Information, "Export Calendar for BRIDEVIK")
 380:    Catch ex As System.Runtime.InteropServices.COMException
+385:        If Not objFso Is Nothing Then objFso.Close()
 390:        MsgBox("You must have a valid schedule open to use the utilities.", MsgBoxStyle.Critical, "BRIDEVIK Utilities - Export Calendars")
 400:        Exit Sub
 410:    Catch ex As Exception
+415:        If Not objFso Is Nothing Then objFso.Close()
 420:        MsgBox("The ExportCalendars routine encountered a runtime error. Please close your file without saving and contact OBTEREL with the error information below." & vbCrLf & _
                 "Module: AddinModule.vb" & vbCrLf & _
                 "Procedure: RunExportCalendars" & vbCrLf & _
