@@ -182,6 +182,10 @@ Public Class frmUpdate
                 "Line Number: " & Err.Erl & vbCrLf & _
                 "Error Number: " & Err.Number & vbCrLf & _
                 "Description: " & Err.Description, vbCritical, "BRIDEVIK Utilities Help")
+352:
+            If System.Runtime.InteropServices.Marshal.IsComObject(objActv) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objActv)
+354:
+            objActv = Nothing
 360:
         End Try
     End Sub
