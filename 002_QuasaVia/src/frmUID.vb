@@ -59,6 +59,11 @@ Public Class frmUID
                 txtUID.Text = ""
             End If
         Catch ex As Exception
+            MsgBox("The utility encountered a runtime error. Please close your file without saving and contact OBTEREL with the error information below." & vbCrLf & _
+                "Module: " & "frmUID.vb" & vbCrLf & _
+                "Procedure: " & "FindUID" & vbCrLf & _
+                "Error Number: " & Err.Number & vbCrLf & _
+                "Description: " & Err.Description, MsgBoxStyle.Critical, sApp)
         End Try
     End Sub
 
