@@ -183,7 +183,7 @@ Public Class frmUpdate
                 "Error Number: " & Err.Number & vbCrLf & _
                 "Description: " & Err.Description, vbCritical, "BRIDEVIK Utilities Help")
 352:
-            If System.Runtime.InteropServices.Marshal.IsComObject(objActv) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objActv)
+            If Not objActv Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(objActv) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objActv)
 354:
             objActv = Nothing
 360:
