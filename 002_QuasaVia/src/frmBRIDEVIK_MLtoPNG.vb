@@ -95,6 +95,7 @@ Public Class frmBRIDEVIK_MLtoPNG
 370:                                    MsgBox("The file [" & sName & "] could not be saved as an '.emf' (Windows Enhanced Media File) type by Milestones Professional. " & _
                                            "This file will be skipped; please contact OBTEREL for assistance.", MsgBoxStyle.Critical, sApp)
 380:                                    objMiles.Close("NoSave")
+385:                                    objMiles = Nothing
 390:                                    Exit For
                                 End Try
 410:                                ExportedImage = Image.FromFile(sName)
@@ -105,7 +106,7 @@ Public Class frmBRIDEVIK_MLtoPNG
 460:                                Kill(sName)
 470:
                             Next
-480:                            objMiles.Close("NoSave")
+480:                            If objMiles IsNot Nothing Then objMiles.Close("NoSave")
 490:
                         Else
 500:                            MsgBox("The file [" & sEMF2Convert & "] no longer exists. This file will be skipped.", MsgBoxStyle.Critical, sApp)
