@@ -188,7 +188,8 @@ Public Class frmBRIDEVIK_MLtoPNG
 190:
                     ' A page number replaces ".ext" with "_P<n>.emf": "plan.mlp", page 2, export
                     ' "C:\out" gives "C:\out\plan_P2.emf". Page 0 swaps the extension for "emf".
-                    ' Doubled backslashes are then collapsed.
+                    ' Doubled backslashes are then collapsed, all but the leading "\\" of a
+                    ' network path.
                     Case "ToEMF"
 200:                    FileNameManip = Strings.Right(sFName, Len(sFName) - InStrRev(sFName, "\"))
 210:                    If iPageNumber = 0 Then
@@ -202,12 +203,12 @@ Public Class frmBRIDEVIK_MLtoPNG
 270:                        Return "INVALID"
                         End If
 290:                    FileNameManip = txtExportLoc.Text & "\" & FileNameManip
-300:                    FileNameManip = Replace(FileNameManip, "\\", "\")
+300:                    FileNameManip = Strings.Left(FileNameManip, 1) & Replace(FileNameManip, "\\", "\", 2)
 310:
                     ' Collapses the "\\" that appears when the folder cell already ends in a
-                    ' backslash.
+                    ' backslash, and keeps the leading "\\" of a network path.
                     Case "CombinePathName"
-320:                    FileNameManip = Replace(sFName, "\\", "\")
+320:                    FileNameManip = Strings.Left(sFName, 1) & Replace(sFName, "\\", "\", 2)
 330:
                 End Select
 340:
