@@ -390,13 +390,13 @@ Public Class frmBRIDEVIK_MLtoPNG
                     Else
 200:                    sCP2x = "CriticalPath2013"
 210:                    sSetting = iBetCPType.GetValue("DefaultProfile")
-220:
+220:                    iBetCPType.Close()
                     End If
 230:
                 Else
 240:                sCP2x = "CriticalPath"
 250:                sSetting = iBetCPType.GetValue("DefaultProfile")
-260:
+260:                iBetCPType.Close()
                 End If
 270:            iBetCPType = My.Computer.Registry.CurrentUser.OpenSubKey("Software\OBTEREL\" & sCP2x & "\Profiles\" & sSetting)
 280:            If iBetCPType Is Nothing Then
@@ -404,7 +404,7 @@ Public Class frmBRIDEVIK_MLtoPNG
 300:
                 Else
 310:                txtImportLoc.Text = iBetCPType.GetValue("fldSaveLoc")
-320:
+320:                iBetCPType.Close()
                 End If
 330:
             Else
@@ -529,6 +529,7 @@ Public Class frmBRIDEVIK_MLtoPNG
             ' A match has already returned, so reaching here always means no match in the first
             ' key.
             If isMilesInstalled = False Then
+                rkAppsKey.Close()
                 rkAppsKey = My.Computer.Registry.LocalMachine.OpenSubKey("Software\WOW6432Node\Microsoft\Windows\CurrentVersion\Uninstall", False)
                 For Each sAppKeyName In rkAppsKey.GetSubKeyNames
                     skWord = rkAppsKey.OpenSubKey(sAppKeyName, False) 'this registry object represents an uninstall entry in the registry for a given application
@@ -542,8 +543,10 @@ Public Class frmBRIDEVIK_MLtoPNG
                                 Return True
                             End If
                         End If
+                        skWord.Close()
                     End If
                 Next sAppKeyName
+                rkAppsKey.Close()
             End If
         Catch
             ' Any registry error, such as a missing uninstall key, is treated as not installed.
