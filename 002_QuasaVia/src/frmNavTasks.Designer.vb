@@ -494,6 +494,7 @@ Partial Class frmNavTasks
         'dgvPred
         '
         Me.dgvPred.AllowUserToAddRows = False
+        Me.dgvPred.AllowUserToDeleteRows = False
         Me.dgvPred.AllowUserToResizeRows = False
         DataGridViewCellStyle27.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(243, Byte), Integer), CType(CType(243, Byte), Integer))
         DataGridViewCellStyle27.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(243, Byte), Integer), CType(CType(243, Byte), Integer))

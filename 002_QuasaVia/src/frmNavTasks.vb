@@ -210,6 +210,7 @@ Public Class frmNavTasks
 
 150:
             If Not CheckforTaskView() Then
+                ProcessRunning = False
 160:
                 Return
             End If
@@ -311,14 +312,14 @@ Public Class frmNavTasks
 520:
                         .Cells("PCol_Start").Value = objProject.DateFormat(TaskDependency.From.Start, iUserDateFmt)
 530:
-                        ' The hidden sort column gets a real Date parsed back from the formatted
-                        ' text. This makes header sorting follow the calendar rather than the text
-                        ' of the chosen date format.
-                        .Cells("PCol_StartSort").Value = CDate(objProject.DateFormat(TaskDependency.From.Start, iUserDateFmt))
+                        ' The hidden sort column gets the task's own Date. This makes header
+                        ' sorting follow the calendar rather than the text of the chosen date
+                        ' format.
+                        .Cells("PCol_StartSort").Value = CDate(TaskDependency.From.Start)
 540:
                         .Cells("PCol_Finish").Value = objProject.DateFormat(TaskDependency.From.Finish, iUserDateFmt)
 550:
-                        .Cells("PCol_FinishSort").Value = CDate(objProject.DateFormat(TaskDependency.From.Finish, iUserDateFmt))
+                        .Cells("PCol_FinishSort").Value = CDate(TaskDependency.From.Finish)
 560:
                         .Cells("PCol_Dur").Value = MinsToDays(TaskDependency.From.Duration)
 570:
@@ -337,7 +338,7 @@ Public Class frmNavTasks
 630:
                             .Cells("PCol_ConstrDate").Value = objProject.DateFormat(TaskDependency.From.ConstraintDate, iUserDateFmt)
 640:
-                            .Cells("PCol_ConstrDateSort").Value = CDate(objProject.DateFormat(TaskDependency.From.ConstraintDate, iUserDateFmt))
+                            .Cells("PCol_ConstrDateSort").Value = CDate(TaskDependency.From.ConstraintDate)
 650:
                         Else
 660:
@@ -574,11 +575,11 @@ Public Class frmNavTasks
 1630:
                         .Cells("SCol_Start").Value = objProject.DateFormat(TaskDependency.To.Start, iUserDateFmt)
 1640:
-                        .Cells("SCol_StartSort").Value = CDate(objProject.DateFormat(TaskDependency.To.Start, iUserDateFmt))
+                        .Cells("SCol_StartSort").Value = CDate(TaskDependency.To.Start)
 1650:
                         .Cells("SCol_Finish").Value = objProject.DateFormat(TaskDependency.To.Finish, iUserDateFmt)
 1660:
-                        .Cells("SCol_FinishSort").Value = CDate(objProject.DateFormat(TaskDependency.To.Finish, iUserDateFmt))
+                        .Cells("SCol_FinishSort").Value = CDate(TaskDependency.To.Finish)
 1670:
                         .Cells("SCol_Dur").Value = MinsToDays(TaskDependency.To.Duration)
 1680:
@@ -593,7 +594,7 @@ Public Class frmNavTasks
 1720:
                             .Cells("SCol_ConstrDate").Value = objProject.DateFormat(TaskDependency.To.ConstraintDate, iUserDateFmt)
 1730:
-                            .Cells("SCol_ConstrDateSort").Value = CDate(objProject.DateFormat(TaskDependency.To.ConstraintDate, iUserDateFmt))
+                            .Cells("SCol_ConstrDateSort").Value = CDate(TaskDependency.To.ConstraintDate)
 1740:
                         Else
 1750:
@@ -942,6 +943,7 @@ Public Class frmNavTasks
                         IgnoreProjEvents = True : objProject.SelectBeginning() : IgnoreProjEvents = bIgnoring
 190:
                         objProject.Find("Unique ID", "equals", sUID, True, False)
+                        SelectTaskID = objProject.ActiveCell.Task.UniqueID = CDbl(sUID)
 200:
                     End If
 210:
@@ -984,6 +986,7 @@ Public Class frmNavTasks
                         IgnoreProjEvents = True : objProject.SelectBeginning() : IgnoreProjEvents = bIgnoring
 370:
                         objProject.Find("ID", "equals", sID, True, False)
+                        SelectTaskID = objProject.ActiveCell.Task.ID = CDbl(sID)
 380:
 
                     End If

@@ -37,6 +37,7 @@ Namespace Microsoft.Office.Interop.MSProject
     Public Enum PjDateFormat
         pjDate_mm_dd_yy_hh_mmAM = 0
         pjDate_mm_dd_yy = 1
+        pjDate_ddd_dd = 17
         pjDate_mm_dd_yyyy = 20
     End Enum
 

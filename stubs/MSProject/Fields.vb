@@ -85,6 +85,7 @@ Namespace Microsoft.Office.Interop.MSProject
             Select Case format
                 Case PjDateFormat.pjDate_mm_dd_yy_hh_mmAM : Return CDate(d).ToString("M/d/yy h:mm tt", Inv)
                 Case PjDateFormat.pjDate_mm_dd_yyyy : Return CDate(d).ToString("M/d/yyyy", Inv)
+                Case PjDateFormat.pjDate_ddd_dd : Return CDate(d).ToString("ddd d", Inv)
                 Case Else : Return CDate(d).ToString("M/d/yy", Inv)
             End Select
         End Function

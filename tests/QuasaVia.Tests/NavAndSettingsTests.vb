@@ -45,14 +45,21 @@ Public Class NavAndSettingsTests
     <Fact>
     Public Sub NavigateTasks_ShowsLinksGapsAndFlags_FollowsSelectionLinksHistoryAndEdits()
         Dim host As ProjectHost.frmProject = StartHost("NavLinks.xml")
+        ' dates shown as weekday and day; Beta filtered out of the task sheet
+        host.App.DefaultDateFormat = Microsoft.Office.Interop.MSProject.PjDateFormat.pjDate_ddd_dd
+        host.App.FilterEdit(Name:="NoBeta", TaskFilter:=True, Create:=True, FieldName:="Name", Test:="does not equal", Value:="Beta")
+        host.App.FilterApply(Name:="NoBeta")
         Dim nav As Form = OpenNav(host, 2)
         Assert.Equal("Alpha", Shown(nav))
+        Assert.Equal("Mon 12", CStr(Grid(nav, "dgvCurr").Rows(0).Cells("CCol_Start").Value))
         Assert.Equal({"Start FS 0"}, Links(nav, "P"))
         ' SS +2 days, FS -1 day (a lead), FS +2 edays (elapsed) and SF: all in sequence
         Assert.Equal({"Beta SS 0", "Delta FS 0", "Epsilon FS 0", "Zeta SF 1"}, Links(nav, "S"))
 
-        ' clicking a successor goes to it; the FF +1 day successor finishes a day too early
-        Raise(Grid(nav, "dgvSucc"), "OnCellContentClick", New DataGridViewCellEventArgs(Grid(nav, "dgvSucc").Columns("SCol_Name").Index, 0))
+        ' clicking a successor goes to it, the filter removed; the FF +1 day successor finishes a day too early
+        Dim hidden As Script = New Script().Box("Yes")
+        hidden.Run(Sub() Raise(Grid(nav, "dgvSucc"), "OnCellContentClick", New DataGridViewCellEventArgs(Grid(nav, "dgvSucc").Columns("SCol_Name").Index, 0)))
+        Assert.Contains("box: The task is currently hidden. Do you want the utility to remove filters and expand outline levels?", hidden.Seen)
         Assert.Equal(3, CInt(host.App.ActiveCell.Task.UniqueID))
         Assert.Equal({"Gamma FF -1 OOS"}, Links(nav, "S"))
         CType(Ctl(nav, "btnNavBack"), Button).PerformClick()
