@@ -625,8 +625,9 @@ Public Class frmOthSettings
                     lVerLevel = 60
                     If MB = vbYes Then
                         lVerLevel = 70
-                        ' The close is not cancelled here, whatever SaveSettings returns.
-                        SaveSettings()
+                        ' A save that fails validation cancels the close, so the edits stay on
+                        ' the form for the user to correct.
+                        If SaveSettings() = False And bForceClose = False Then e.Cancel = True
                         lVerLevel = 80
                     End If
                     lVerLevel = 90
@@ -641,10 +642,10 @@ Public Class frmOthSettings
             lVerLevel = 130
         Finally
             lVerLevel = 140
-            If Not objProject Is Nothing Then
+            If Not objProject Is Nothing And e.Cancel = False Then
                 lVerLevel = 150
                 ' Releases the reference taken in Load. The Abort result is set only when that
-                ' reference existed.
+                ' reference existed and the close goes ahead.
                 If System.Runtime.InteropServices.Marshal.IsComObject(objProject) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objProject)
                 lVerLevel = 160
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
@@ -741,6 +742,11 @@ Public Class frmOthSettings
             ' Selecting it raises SelectedIndexChanged, which offers to save the previous profile
             ' and then loads the new name, whose lookups all come back empty.
             cbProfile.SelectedIndex = cbProfile.Items.Count - 1
+            ' The switch stays on the previous profile when its pending edits failed to save.
+            If cbProfile.SelectedIndex <> cbProfile.Items.Count - 1 Then
+                cbProfile.Items.RemoveAt(cbProfile.Items.Count - 1)
+                Exit Sub
+            End If
 
             lVerLevel = 120
             cbCAMPC.SelectedIndex = -1
@@ -927,8 +933,14 @@ Public Class frmOthSettings
                 If MB = vbYes Then
                     lVerLevel = 60
                     ' cbProfile already shows the newly chosen profile, so pending edits are
-                    ' written to sCurrProf, the profile that was showing before the switch.
-                    SaveSettings(sCurrProf)
+                    ' written to sCurrProf, the profile that was showing before the switch. A save
+                    ' that fails validation goes back to that profile and keeps the edits.
+                    If SaveSettings(sCurrProf) = False Then
+                        RemoveHandler cbProfile.SelectedIndexChanged, AddressOf cbProfile_SelectedIndexChanged
+                        cbProfile.SelectedIndex = cbProfile.FindStringExact(sCurrProf)
+                        AddHandler cbProfile.SelectedIndexChanged, AddressOf cbProfile_SelectedIndexChanged
+                        Exit Sub
+                    End If
                     lVerLevel = 70
                 End If
                 lVerLevel = 80
@@ -967,6 +979,8 @@ Public Class frmOthSettings
         Dim keyname As String
 
         ProfExists = False
+        ' A profile listed but not saved yet has no registry key, and its name is taken too.
+        If cbProfile.FindStringExact(sProfileName) <> -1 Then Return True
 
         lKE = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\VB and VBA Program Settings\SharedFlds_OthUtils")
         If Not lKE Is Nothing Then
