@@ -1661,7 +1661,7 @@ Public Class frmNavTasks
             objProject.ActiveSelection.Tasks.Count = 1 And Me.Created AndAlso
             Not objProject.ActiveCell Is Nothing AndAlso
             Not objProject.ActiveCell.Task Is Nothing AndAlso
-            objProject.ActiveCell.Task.UniqueID <> dgvCurr.Rows(0).Cells("CCol_UID").Value AndAlso
+            (dgvCurr.Rows.Count = 0 OrElse objProject.ActiveCell.Task.UniqueID <> dgvCurr.Rows(0).Cells("CCol_UID").Value) AndAlso
            Not IgnoreProjEvents Then
 
             ' History is cut and extended before the reload, which passes False so the UID is not
@@ -1772,7 +1772,7 @@ Public Class frmNavTasks
     Private Sub objProject_ValueChange(pjProj As Microsoft.Office.Interop.MSProject.Project) Handles objActiveProj.Change
         Try
 
-            If Me.Created Then
+            If Me.Created AndAlso dgvCurr.Rows.Count > 0 Then
                 ' The task is reloaded by the ID shown in the grid rather than by the current
                 ' selection, so the same row number stays on screen after edits.
                 LoadTaskInfo(False, CLng(dgvCurr.Rows(0).Cells("CCol_ID").Value))
