@@ -275,7 +275,13 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 2210:
                             End If
 
-2220:                           Do While (InStr(objProject.ActiveProject.Tasks(lSumID).OutlineNumber, sOutNumSumNew) > 0 Or objProject.ActiveProject.Tasks(lSumID).OutlineNumber = sOutNumSumNew)
+2220:                           Do While objProject.ActiveProject.Tasks(lSumID) Is Nothing OrElse (InStr(objProject.ActiveProject.Tasks(lSumID).OutlineNumber, sOutNumSumNew) > 0 Or objProject.ActiveProject.Tasks(lSumID).OutlineNumber = sOutNumSumNew)
+                                'Skip blank rows
+                                If objProject.ActiveProject.Tasks(lSumID) Is Nothing Then
+                                    lSumID = lSumID + 1
+                                    If lSumID > objProject.ActiveProject.Tasks.Count Then Exit Do
+                                    Continue Do
+                                End If
                                 'Check Package ID
 2230:                               If objProject.ActiveProject.Tasks(lSumID).GetField(objProject.FieldNametoFieldConstant(WPFLD)) <> sPackageIDSum Then
 2240:                                   ReDim Preserve LogicIssues(lErrorCount)
@@ -330,8 +336,8 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 2550:                                       If IsMilestone(objProject.ActiveProject.Tasks(lSumID).ID) Then
 2560:                                           sPackageSum = objProject.ActiveProject.Tasks(lSumID).OutlineNumber
 2570:                                           lPackDetailsID = lSumID + 1
-2580:                                           Do While InStr(objProject.ActiveProject.Tasks(lPackDetailsID).OutlineNumber, objProject.ActiveProject.Tasks(lSumID).OutlineNumber & ".") > 0
-2590:                                               If IsMilestone(objProject.ActiveProject.Tasks(lPackDetailsID).ID) Then
+2580:                                           Do While objProject.ActiveProject.Tasks(lPackDetailsID) Is Nothing OrElse InStr(objProject.ActiveProject.Tasks(lPackDetailsID).OutlineNumber, objProject.ActiveProject.Tasks(lSumID).OutlineNumber & ".") > 0
+2590:                                               If Not objProject.ActiveProject.Tasks(lPackDetailsID) Is Nothing AndAlso IsMilestone(objProject.ActiveProject.Tasks(lPackDetailsID).ID) Then
 2600:                                                   ReDim Preserve LogicIssues(lErrorCount)
 2610:                                                   LogicIssues(lErrorCount).ID = objProject.ActiveProject.Tasks(lPackDetailsID).ID
 2620:                                                   LogicIssues(lErrorCount).UID = objProject.ActiveProject.Tasks(lPackDetailsID).UniqueID

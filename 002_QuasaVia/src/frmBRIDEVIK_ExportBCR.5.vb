@@ -50,11 +50,11 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 320:            If Not tskCurrent Is Nothing Then
 330:                SetStat("Exporting activity [UID: " & tskCurrent.UniqueID & "]") 'DO NOT LOCALIZE
                     'handle summary tasks with outline numbering outside of existing outline number
-340:                If tskCurrent.OutlineNumber <> strCurrentOutline And InStr(tskCurrent.OutlineNumber, strCurrentOutline & ".") = 0 Then
+340:                If tskCurrent.OutlineNumber <> strCurrentOutline And InStr(tskCurrent.OutlineNumber, strCurrentOutline & ".") <> 1 Then
 350:                    strCurrentOutline = tskCurrent.OutlineNumber
 360:                    intCurrentOutline = tskCurrent.OutlineLevel
 370:                    lngCurrentTask = tskCurrent.ID
-380:                    While InStr(objProject.ActiveProject.Tasks(lngCurrentTask).OutlineNumber, strCurrentOutline) > 0 Or objProject.ActiveProject.Tasks(lngCurrentTask).OutlineNumber = strCurrentOutline
+380:                    While Not objProject.ActiveProject.Tasks(lngCurrentTask) Is Nothing AndAlso (InStr(objProject.ActiveProject.Tasks(lngCurrentTask).OutlineNumber, strCurrentOutline) > 0 Or objProject.ActiveProject.Tasks(lngCurrentTask).OutlineNumber = strCurrentOutline)
 390:                        If objProject.ActiveProject.tasks(lngCurrentTask).OutlineLevel < intCurrentOutline Then
 400:                            intCurrentOutline = objProject.ActiveProject.Tasks(lngCurrentTask).OutlineLevel
 410:                        End If

@@ -37,12 +37,14 @@ Public Class ExportBcrTests
         s.Run(Sub() ClickRibbon(host, "Export BCR"), 60)
         Dim file As String = CsvFile(host, "1234567")
         Assert.Contains("box: Export Complete! Export Location: " & file, s.Seen)
+        ' Touch-up (13.1, under summary 13 of no BCR, after Rework 3) starts its own level; a blank row follows it
         Assert.Equal({"""BCR Number"",""Level"",""Control Account"",""ID"",""UID"",""Package ID"",""Description"",""EVT"",""CAM %C"",""Base WBS"",""Milestone ID"",""Milestone Wgt"",""Baseline Start"",""Baseline Finish"",""Actual Start"",""Actual Finish"",""UID Predecessors"",""UID Successors"",""Exemption"",""Task Calendar"",""Risk ID""",
                       """1234567"",""0"",""CA1"",""1"",""1"",""CA1-1"",""Package A"",""MW"",""0"","""",""0"",""0"",""2026-02-02"",""2026-02-05"",""NA"",""NA"","""","""","""",""Standard"",""""",
                       """1234567"",""1"",""CA1"",""2"",""2"",""CA1-1"",""Design review"","""",""0"","""",""2"",""40"",""2026-02-03"",""2026-02-03"",""NA"",""NA"","""","""","""",""Standard"",""""",
                       """1234567"",""1"",""CA1"",""3"",""3"",""CA1-1"",""Design approved"","""",""0"","""",""3"",""60"",""2026-02-05"",""2026-02-05"",""NA"",""NA"","""","""","""",""Standard"",""""",
                       """1234567"",""0"",""CA1"",""4"",""4"",""CA1-4"",""Fabricate"",""50/50"",""0.4"","""",""0"",""0"",""2026-02-09"",""2026-02-13"",""2026-02-09"",""NA"","""",""5"","""",""Standard"",""R""""7""",
-                      """1234567"",""0"",""CA1"",""5"",""5"",""CA1-5"",""Rework"",""AE"",""0"",""1.2 """"B"""""",""0"",""0"",""2026-02-16"",""2026-02-17"",""NA"",""NA"",""4"","""","""",""Standard"","""""},
+                      """1234567"",""0"",""CA1"",""5"",""5"",""CA1-5"",""Rework"",""AE"",""0"",""1.2 """"B"""""",""0"",""0"",""2026-02-16"",""2026-02-17"",""NA"",""NA"",""4"","""","""",""Standard"",""""",
+                      """1234567"",""0"",""CA1"",""21"",""21"",""CA1-21"",""Touch-up"",""0/100"",""0"","""",""0"",""0"",""2026-02-16"",""2026-02-17"",""NA"",""NA"","""","""","""",""Standard"","""""},
                      IO.File.ReadAllLines(file))
         form(0).Close()
         host.Close()
@@ -56,13 +58,14 @@ Public Class ExportBcrTests
         Open("7654321", "btnExport", form).Run(Sub() ClickRibbon(host, "Export BCR"), 60)
         Dim grid As DataGridView = CType(Ctl(form(0), "dgvIssues"), DataGridView)
         ' Package C, a weighted package after Package B's milestone summary, finds its own milestone: no row
-        Assert.Equal({"9 9 ERROR Detail activities of a milestone summary cannot be milestones.", "10 10 ERROR Detail activities of a milestone summary cannot be milestones.",
-                      "11 11 ERROR Activity with an unknown, invalid EVT.", "12 12 ERROR Invalid Baseline Start.", "13 13 WARNING Milestone ID does not equal activity UID."},
+        ' A blank row (ID 10) between Gate A and Gate B is passed over by both scans of Package B; the IDs after it are one higher than the UIDs
+        Assert.Equal({"9 9 ERROR Detail activities of a milestone summary cannot be milestones.", "11 10 ERROR Detail activities of a milestone summary cannot be milestones.",
+                      "12 11 ERROR Activity with an unknown, invalid EVT.", "13 12 ERROR Invalid Baseline Start.", "14 13 WARNING Milestone ID does not equal activity UID."},
                      grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))))
         Assert.Equal("Please resolve the identified errors and revalidate", CType(Ctl(form(0), "StatusStrip"), StatusStrip).Items(0).Text)
         Assert.False(Ctl(form(0), "btnExport").Enabled)
         Assert.False(IO.File.Exists(CsvFile(host, "7654321")))
-        Assert.Equal(15, Rows(host, "ID").Count)
+        Assert.Equal(21, Rows(host, "ID").Count)
 
         GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellEventArgs(1, 3)})
         Assert.Equal(12, CInt(host.App.ActiveCell.Task.UniqueID))
@@ -92,7 +95,7 @@ Public Class ExportBcrTests
         s.Run(Sub() ClickRibbon(host, "Export BCR"), 60)
         Assert.Equal("box: The BCR number provided was not found in the active project. Please check field Text7 to ensure the BCR number is valid.", s.Seen.Last())
         Assert.Equal("All Tasks", host.App.ActiveProject.CurrentFilter)
-        Assert.Equal(15, Rows(host, "ID").Count)
+        Assert.Equal(21, Rows(host, "ID").Count)
         Assert.False(IO.File.Exists(CsvFile(host, "9999999")))
         form(0).Close()
         host.Close()
