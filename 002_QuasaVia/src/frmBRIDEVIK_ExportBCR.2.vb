@@ -32,7 +32,7 @@ Private Function CheckInput() As Boolean
 
 60:     SetStat("Checking user input")
 
-70:     If (Not IsNumeric(txtBCRNum.Text)) Or (Not Len(txtBCRNum.Text) = 7) Or (InStr(txtBCRNum.Text, ".") > 0) Or (InStr(txtBCRNum.Text, ",") > 0) Then
+70:     If (Not txtBCRNum.Text Like "#######") Or (Not Len(txtBCRNum.Text) = 7) Or (InStr(txtBCRNum.Text, ".") > 0) Or (InStr(txtBCRNum.Text, ",") > 0) Then
 80:         MsgBox("Please check that the BCR Number you entered is valid. It must be a numeric, 7-digit code.", vbCritical, sApp)
 90:         SetStat("")
 100:        CheckInput = False

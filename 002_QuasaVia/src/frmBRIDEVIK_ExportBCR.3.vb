@@ -171,7 +171,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 
                     'Check Base WBS field for "ae" check
 1340:                   If BaseWBSFLD <> "Not" Then
-1350:                       If vIssue.GetField(objProject.FieldNametoFieldConstant(BaseWBSFLD)) <> "" And vIssue.GetField(objProject.FieldNametoFieldConstant(EVTFLD)) <> "AE" Then
+1350:                       If vIssue.GetField(objProject.FieldNametoFieldConstant(BaseWBSFLD)) <> "" And Trim(UCase(vIssue.GetField(objProject.FieldNametoFieldConstant(EVTFLD)))) <> "AE" Then
 1360:                           ReDim Preserve LogicIssues(lErrorCount)
 1370:                           LogicIssues(lErrorCount).ID = vIssue.ID
 1380:                           LogicIssues(lErrorCount).UID = vIssue.UniqueID

@@ -82,7 +82,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
     ''' </summary>
     Private Function IsValidDecimal(ByVal Value As Double) As Boolean
 10:     Try
-20:         Dim sValue As String = Value.ToString
+20:         Dim sValue As String = Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
 30:         Dim iLength As Integer = 0
 40:         Dim iLenDec As Integer = 0
 50:         If InStr(sValue, ".") = 0 And Len(sValue) <= 16 Then
