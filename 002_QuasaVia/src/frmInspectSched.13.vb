@@ -157,8 +157,8 @@ Partial Public Class frmInspectSched
 
     Dim objTasks As Tasks
     Dim objTask As Task
-    ' TaskDependencies holds both predecessor and successor links. The loop stops at the first
-    ' link whose From is this task, so only the links listed before it are counted.
+    ' TaskDependencies holds both predecessor and successor links. Links whose From is this task
+    ' are successor links and are passed over, wherever they are listed.
     Dim oDependency As TaskDependency
 
     ' The non-exempt predecessor links, used as the denominator. Count reports the links that are
@@ -235,7 +235,7 @@ Partial Public Class frmInspectSched
 460:               nCount = nCount + 1
 470:             End If
 480:           Else
-490:             Exit For
+490:
                End If
 500:         Next
 
@@ -247,7 +247,7 @@ Partial Public Class frmInspectSched
 
 530:   check_DCMA_FSRels.Count = CLng(nCount - nActTsks)
 540:   check_DCMA_FSRels.Denom = CLng(nCount)
-550:   check_DCMA_FSRels.Percentage = (nActTsks / nCount) * 100
+550:   If nCount <> 0 Then check_DCMA_FSRels.Percentage = (nActTsks / nCount) * 100
 560:   check_DCMA_FSRels.Goal = " >= " & CStr(nGoal)
 570:   check_DCMA_FSRels.Score = check_DCMA_FSRels.Percentage >= nGoal
 580:   Exit Function

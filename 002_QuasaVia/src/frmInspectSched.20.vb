@@ -101,11 +101,11 @@ Partial Public Class frmInspectSched
                     bHasProperLinks = False
                     errFunction = 260
 
-                    sEVT = taskTotal.GetField((objProject.FieldNameToFieldConstant(EVTFLD)))
                     errFunction = 270
                     If taskTotal Is Nothing Then
                         errFunction = 280
                     Else
+                        sEVT = taskTotal.GetField((objProject.FieldNameToFieldConstant(EVTFLD)))
                         ' InStr does a substring match on the pipe-delimited list, so any fragment
                         ' of it passes. AE and LOE are in the list but are still skipped here, so
                         ' they never enter the count or the denominator.
@@ -147,7 +147,6 @@ Partial Public Class frmInspectSched
                                         errFunction = 400
                                     Else
                                         errFunction = 410
-                                        Exit For
                                     End If
                                     errFunction = 430
                                 Next

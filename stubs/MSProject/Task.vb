@@ -433,11 +433,16 @@ Namespace Microsoft.Office.Interop.MSProject
             Return l
         End Function
 
-        ''' <summary>Predecessor and successor links, as Project lists them for a task.</summary>
+        ''' <summary>Predecessor and successor links, as Project lists them for a task: in the order the file gives the links.</summary>
         Public ReadOnly Property TaskDependencies As TaskDependencies
             Get
-                Dim l As New List(Of TaskDependency)(PredLinks)
-                l.AddRange(SuccLinks())
+                Dim l As New List(Of TaskDependency)
+                For Each t As Task In Proj.AllTasks
+                    If t Is Nothing Then Continue For
+                    For Each d As TaskDependency In t.PredLinks
+                        If d.To Is Me OrElse d.From Is Me Then l.Add(d)
+                    Next
+                Next
                 Return New TaskDependencies(Me, l)
             End Get
         End Property
