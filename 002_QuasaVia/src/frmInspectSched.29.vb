@@ -92,7 +92,7 @@ Partial Public Class frmInspectSched
         Dim sep As String = ","
 20:
         ' When no tag field is configured, the view is left unfiltered.
-        If TagFLD Is Nothing Then
+        If TagFLD = "" Then
 30:
             Exit Sub
         End If

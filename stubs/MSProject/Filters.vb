@@ -111,6 +111,8 @@ Namespace Microsoft.Office.Interop.MSProject
         Public Function FilterEdit(ByVal Name As String, ByVal TaskFilter As Boolean, Optional ByVal Create As Object = False, Optional ByVal OverwriteExisting As Object = False, Optional ByVal Parenthesis As Object = False, Optional ByVal NewName As Object = Nothing, Optional ByVal FieldName As Object = Nothing, Optional ByVal NewFieldName As Object = Nothing, Optional ByVal Test As Object = Nothing, Optional ByVal Value As Object = Nothing, Optional ByVal Operation As Object = Nothing, Optional ByVal ShowInMenu As Object = Nothing, Optional ByVal ShowSummaryTasks As Object = Nothing) As Boolean
             Dim p As Project = ActiveProject
             Dim f As FilterDef = Nothing
+            ' a new filter needs a field for its first row
+            If CBool(Create) AndAlso CStr(If(NewFieldName, "")) = "" AndAlso CStr(If(FieldName, "")) = "" Then Throw New COMException("The argument value is not valid.")
             If CBool(Create) Then
                 If p.Filters.ContainsKey(Name) AndAlso Not CBool(OverwriteExisting) Then Throw New COMException("The filter """ & Name & """ already exists.")
                 f = New FilterDef()

@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Inspect Schedule: the checks that walk each task's links, whatever the order of the links.</summary>
+''' <summary>Inspect Schedule: the checks that walk each task's links, and a profile that names no tag field.</summary>
 Public Class InspectChecksTests
     Inherits LibTest
 
@@ -60,6 +60,27 @@ Public Class InspectChecksTests
         Assert.Equal("1||", Result(lv, "SNET within 1WK of Pred Finish"))
         Assert.Equal({"Coat"}, ClickRow(host, lv, "SNET within 1WK of Pred Finish"))
         lv.FindForm().Close()
+        host.Close()
+    End Sub
+
+    ''' <summary>After a run, the user picks a profile that names no tag field and runs again, then clicks a result.</summary>
+    <Fact>
+    Public Sub Bridevik_ProfileWithNoTagField_AsksForSettings_AResultClickLeavesTheView()
+        SaveProfile("No Tag", False)
+        SaveProfile("Checks", True)
+        Dim host As ProjectHost.frmProject = StartHost("InspectChecks.xml")
+        Dim lv As ListView = RunConfig(host, "BRIDEVIK", New List(Of String), "SNET within 1WK")
+        Dim f As Form = lv.FindForm()
+        Dim cb As ComboBox = CType(Ctl(f, "cbProfile"), ComboBox)
+        cb.SelectedIndex = cb.FindStringExact("No Tag")
+        Dim s As Script = New Script().Box()
+        s.Run(Sub() Click(f, "btn_RunChecks"))
+        Assert.Contains("box: Please check your settings to ensure that they match your active project file. Process cannot continue without valid settings.", s.Seen)
+        Dim onRow As New Script()
+        onRow.Run(Sub() ClickRow(host, lv, "SNET within 1WK of Pred Finish"), 5)
+        Assert.Empty(onRow.Seen)
+        Assert.True(f.Visible)
+        f.Close()
         host.Close()
     End Sub
 
