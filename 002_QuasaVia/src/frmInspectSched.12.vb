@@ -164,7 +164,7 @@ Partial Public Class frmInspectSched
 570:                For Each tskSel In tsksSel
 
 580:                    If tskSel Is Nothing Then
-590:                        Exit For
+590:                        Continue For
 
 600:                    End If
 

@@ -376,6 +376,7 @@ Partial Public Class frmInspectSched
 
 490:
                 objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Successors", Test:="does not equal", Value:="", Operation:="And", ShowSummaryTasks:=False)
+                objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Actual Finish", Test:="equals", Value:="NA", Operation:="And", ShowSummaryTasks:=False)
 
 500:
                 Call SafeFilter(FILTERNAME)

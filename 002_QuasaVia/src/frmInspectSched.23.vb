@@ -340,7 +340,7 @@ Partial Public Class frmInspectSched
 660:        check_DECM_MissPredSucc.Count = tNum
 670:        check_DECM_MissPredSucc.Denom = tDenom
 
-680:        check_DECM_MissPredSucc.Percentage = (tNum / tDenom * 100)
+680:        If tDenom <> 0 Then check_DECM_MissPredSucc.Percentage = (tNum / tDenom * 100)
 690:        check_DECM_MissPredSucc.Goal = " <= " & CStr(goal)
 
 700:        check_DECM_MissPredSucc.Score = (check_DECM_MissPredSucc.Percentage <= goal)
