@@ -155,7 +155,7 @@ Partial Public Class frmInspectSched
                                 If Not bHasProperLinks Then
                                     errFunction = 450
                                     'Pred is wrong...check the exempt code for successor
-                                    If bUseExempt AndAlso taskTotal.GetField(objProject.FieldNameToFieldConstant(ExemptFLD)) = sExemptCode Then
+                                    If bUseExempt AndAlso InStr(taskTotal.GetField(objProject.FieldNameToFieldConstant(ExemptFLD)), sExemptCode) > 0 Then
                                         errFunction = 460
                                         lExempt = lExempt + 1
                                         errFunction = 470
@@ -213,7 +213,7 @@ Partial Public Class frmInspectSched
                                 If Not bHasProperLinks Then
                                     errFunction = 640
 
-                                    If bUseExempt AndAlso taskTotal.GetField(objProject.FieldNameToFieldConstant(ExemptFLD)) = sExemptCode Then
+                                    If bUseExempt AndAlso InStr(taskTotal.GetField(objProject.FieldNameToFieldConstant(ExemptFLD)), sExemptCode) > 0 Then
                                         errFunction = 650
                                         lExempt = lExempt + 1
                                         errFunction = 660

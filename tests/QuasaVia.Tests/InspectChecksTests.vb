@@ -16,10 +16,11 @@ Public Class InspectChecksTests
     End Sub
 
     ''' <summary>Opens Inspect Schedule from the ribbon, ticks the rows named and runs them; returns the check list.</summary>
-    Private Shared Function RunConfig(ByVal host As ProjectHost.frmProject, ByVal caption As String, ByVal seen As List(Of String), ByVal ParamArray rows() As String) As ListView
+    Private Shared Function RunConfig(ByVal host As ProjectHost.frmProject, ByVal caption As String, ByVal exempt As Boolean, ByVal seen As List(Of String), ByVal ParamArray rows() As String) As ListView
         Dim lv As ListView = Nothing
         Dim s As Script = New Script().Later().Answer("frmInspectSched", Sub(f)
                                                                               lv = CType(Ctl(f, "lvwChecks"), ListView)
+                                                                              CType(Ctl(f, "chkExempt"), CheckBox).Checked = exempt
                                                                               For Each it As ListViewItem In lv.Items
                                                                                   it.Checked = rows.Any(Function(r) it.Text.Contains(r))
                                                                               Next
@@ -32,7 +33,7 @@ Public Class InspectChecksTests
 
     Private Shared Function Result(ByVal lv As ListView, ByVal row As String) As String
         Dim i As ListViewItem = lv.Items.Cast(Of ListViewItem)().First(Function(x) x.Text = row)
-        Return String.Join("|", Enumerable.Range(1, 3).Select(Function(n) i.SubItems(n).Text))
+        Return String.Join("|", Enumerable.Range(1, 4).Select(Function(n) i.SubItems(n).Text))
     End Function
 
     ''' <summary>Clicks a result row as the user does and returns the names the task sheet then shows.</summary>
@@ -45,19 +46,19 @@ Public Class InspectChecksTests
 
     ''' <summary>
     ''' Cut's successor link (Fit, listed above it) comes before its own predecessor link, and
-    ''' Coat's first predecessor is start-to-start with a finish-to-start one after it.
+    ''' Coat's first predecessor is start-to-start with a finish-to-start one after it. Begin, dangling,
+    ''' is exempt from that check among others.
     ''' </summary>
     <Fact>
     Public Sub All_LinkChecks_ReadEveryLinkOfATask_WhateverItsOrder()
         SaveProfile("Checks", True)
         Dim host As ProjectHost.frmProject = StartHost("InspectChecks.xml")
         Dim seen As New List(Of String)
-        Dim lv As ListView = RunConfig(host, "ALL", seen, "Dangling", "FS Relationship Types", "SNET within 1WK")
+        Dim lv As ListView = RunConfig(host, "ALL", True, seen, "Dangling", "FS Relationship Types", "SNET within 1WK")
         Assert.Contains("box: Process complete!", seen)
-        Assert.Equal("1|20| = 0", Result(lv, "(06A204b) Dangling Starts Or Finishes"))
-        Assert.Equal({"Begin"}, ClickRow(host, lv, "(06A204b) Dangling Starts Or Finishes"))
-        Assert.Equal("2|50| >= 90", Result(lv, "4.  FS Relationship Types"))
-        Assert.Equal("1||", Result(lv, "SNET within 1WK of Pred Finish"))
+        Assert.Equal("0|0| = 0|1", Result(lv, "(06A204b) Dangling Starts Or Finishes"))
+        Assert.Equal("2|50| >= 90|0", Result(lv, "4.  FS Relationship Types"))
+        Assert.Equal("1|||", Result(lv, "SNET within 1WK of Pred Finish"))
         Assert.Equal({"Coat"}, ClickRow(host, lv, "SNET within 1WK of Pred Finish"))
         lv.FindForm().Close()
         host.Close()
@@ -69,7 +70,7 @@ Public Class InspectChecksTests
         SaveProfile("No Tag", False)
         SaveProfile("Checks", True)
         Dim host As ProjectHost.frmProject = StartHost("InspectChecks.xml")
-        Dim lv As ListView = RunConfig(host, "BRIDEVIK", New List(Of String), "SNET within 1WK")
+        Dim lv As ListView = RunConfig(host, "BRIDEVIK", False, New List(Of String), "SNET within 1WK")
         Dim f As Form = lv.FindForm()
         Dim cb As ComboBox = CType(Ctl(f, "cbProfile"), ComboBox)
         cb.SelectedIndex = cb.FindStringExact("No Tag")
