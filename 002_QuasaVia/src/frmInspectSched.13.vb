@@ -235,7 +235,7 @@ Partial Public Class frmInspectSched
 460:               nCount = nCount + 1
 470:             End If
 480:           Else
-490:
+490:             Continue For
                End If
 500:         Next
 

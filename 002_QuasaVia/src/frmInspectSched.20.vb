@@ -147,6 +147,7 @@ Partial Public Class frmInspectSched
                                         errFunction = 400
                                     Else
                                         errFunction = 410
+                                        Continue For
                                     End If
                                     errFunction = 430
                                 Next

@@ -98,7 +98,7 @@ Partial Public Class frmInspectSched
                         End If
 270:
                      Else
-280:
+280:                    Continue For
                      End If
 300:
                   End If
