@@ -100,7 +100,9 @@ Partial Public Class frmInspectSched
 510:        If tsks IsNot Nothing Then
 520:            For Each tsk In tsks
 530:                sOutline = tsk.OutlineNumber
-540:                sNextOutline = Strings.Left(sOutline, InStrRev(sOutline, ".")) & CStr(CLng(Strings.Right(sOutline, Len(sOutline) - InStrRev(sOutline, "."))) + 1)
+                ' Outline numbers compare as text, and "/" follows "." there, so the range from
+                ' "1.9" to "1.9/" holds exactly the tasks below 1.9 (1.9.1 ...), not 1.10 or 1.90.
+540:                sNextOutline = sOutline & "/"
 550:                objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:="Outline Number", Test:="is greater than", Value:=sOutline, ShowInMenu:=False, ShowSummaryTasks:=False)
 560:                objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Outline Number", Test:="is less than", Value:=sNextOutline, Operation:="And", ShowSummaryTasks:=False)
 570:                SafeFilter(FILTERNAME)

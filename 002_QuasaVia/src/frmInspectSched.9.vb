@@ -26,7 +26,8 @@ Partial Public Class frmInspectSched
 
     ''' <summary>
     ''' Counts summary tasks whose own Baseline Start or Baseline Finish differs from the value the
-    ''' scratch date field rolls up from their subtasks. A task that already fails the start pass is
+    ''' scratch date field rolls up from their subtasks (the earliest Baseline Start, the latest
+    ''' Baseline Finish). A task that already fails the start pass is
     ''' not counted or tagged again in the finish pass.
     ''' </summary>
     Public Function check_BRIDEVIK_BSLSummAlign(ByVal sKey As String, Optional ByVal sExemptCode As String = "") As Long
@@ -40,14 +41,14 @@ Partial Public Class frmInspectSched
         ' instead of piling up. For example, at task 50 of 200 it adds " ... 25% - BSL Start".
         Dim sStatusTxt As String
 
-        ' Pipe-separated UniqueIDs flagged in the start pass. The finish pass checks this list so
-        ' it does not count those tasks twice.
+        ' UniqueIDs flagged in the start pass, each between pipes ("|112|12|"). The finish pass checks
+        ' this list so it does not count those tasks twice.
         Dim msg As String
 
 10:
 20:
 30:     lRetVal = 0
-40:     msg = ""
+40:     msg = "|"
 50:
 60:     lTaskCnt = 0
 70:     sStatusTxt = tsslStatus.Text
@@ -69,7 +70,7 @@ Partial Public Class frmInspectSched
 140:            objProject.CustomFieldSetFormula(FieldID:=objProject.FieldNameToFieldConstant(EmptyDateFLD), _
                     Formula:="[Baseline Start]")
 150:            objProject.CustomFieldPropertiesEx(FieldID:=objProject.FieldNameToFieldConstant(EmptyDateFLD), _
-                    Attribute:=1, SummaryCalc:=CType(1, MSProject.PjSummaryCalc), _
+                    Attribute:=1, SummaryCalc:=CType(2, MSProject.PjSummaryCalc), _
                     GraphicalIndicators:=False, AutomaticallyRolldownToAssn:=False)
 
 160:            objProject.CalculateProject()
@@ -128,7 +129,7 @@ Partial Public Class frmInspectSched
 370:            objProject.CustomFieldSetFormula(FieldID:=objProject.FieldNameToFieldConstant(EmptyDateFLD), _
                     Formula:="[Baseline Finish]")
 380:            objProject.CustomFieldPropertiesEx(FieldID:=objProject.FieldNameToFieldConstant(EmptyDateFLD), _
-                        Attribute:=1, SummaryCalc:=CType(0, MSProject.PjSummaryCalc), _
+                        Attribute:=1, SummaryCalc:=CType(1, MSProject.PjSummaryCalc), _
                         GraphicalIndicators:=False, AutomaticallyRolldownToAssn:=False)
 
 390:            objProject.CalculateProject()
@@ -156,7 +157,7 @@ Partial Public Class frmInspectSched
 490:                        If objProject.DateFormat(objTask.BaselineFinish, objProject.DefaultDateFormat) <> _
                                 objProject.DateFormat(objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD)), objProject.DefaultDateFormat) Then
 
-500:                            If InStr(msg, objTask.UniqueID & "|") = 0 Then
+500:                            If InStr(msg, "|" & objTask.UniqueID & "|") = 0 Then
 510:                                lRetVal = lRetVal + 1
 
 520:                                Call InsertCurrentTag(sKey, Nothing, objTask)
@@ -170,7 +171,7 @@ Partial Public Class frmInspectSched
 550:
                         Else
 560:                        If CStr(objTask.BaselineFinish) <> objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD)) Then
-570:                            If InStr(msg, objTask.UniqueID & "|") = 0 Then
+570:                            If InStr(msg, "|" & objTask.UniqueID & "|") = 0 Then
 580:                                lRetVal = lRetVal + 1
 
 590:                                Call InsertCurrentTag(sKey, Nothing, objTask)

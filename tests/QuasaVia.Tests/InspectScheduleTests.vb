@@ -75,6 +75,8 @@ Public Class InspectScheduleTests
                                                            "? Durations", "Multiple Calendars", "Elapsed Durations"}.Select(Function(k) r(k).Split("|"c)(0)))
         Assert.Equal({"Wire"}, ClickRow(host, lv, "Out Of Sequence Tasks"))
         Assert.Equal({"Paint"}, ClickRow(host, lv, "Tasks Needing Status"))
+        ' Phase and Support start at their earliest subtask and finish at their latest; Area (UID 113) starts early, Zone (UID 13) finishes late
+        Assert.Equal({"Area", "Zone"}, ClickRow(host, lv, "Baseline Summary Alignment"))
         Close(host, lv)
     End Sub
 
@@ -86,6 +88,7 @@ Public Class InspectScheduleTests
         Dim lv As ListView = RunConfig(host, "DCMA 14-Point", False, Nothing, seen)
         Dim r As Dictionary(Of String, String) = Results(lv)
         Assert.Equal("0|0| <= 5|-", r("1.  Missing Logic"))
+        ' Admin, below the LOE summary Support (1.9), is left out of the counts as Slab and the summaries are
         Assert.Equal("1|25| <= 5|-", r("5.  Hard Constraints"))
         Assert.Equal("-|FAIL|PASS|NA", r("12. Critical Path Test"))
         Assert.Equal(Drawing.Color.PaleGreen, lv.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "1.  Missing Logic").SubItems(2).BackColor)
@@ -104,8 +107,8 @@ Public Class InspectScheduleTests
         Assert.Contains("DialogForm: Select the previous consecutive period IMS file for DECMs requiring trending data.", seen)
         Assert.Equal("2|66.67| <= 10|-", r("(06A504a) Prior Month Actual Start Change"))
         Assert.Equal("1|100| <= 10|-", r("(06A504b) Prior Month Actual Finish Change"))
-        Assert.Equal("2|25| <= 1|-", r("(06A212a) Out Of Sequence"))
-        Assert.Equal("1|20| <= 1|-", r("(06A506c) Forecast Dates Riding the Status Date"))
+        Assert.Equal("2|20| <= 1|-", r("(06A212a) Out Of Sequence"))
+        Assert.Equal("1|14.29| <= 1|-", r("(06A506c) Forecast Dates Riding the Status Date"))
         Assert.Equal(1, host.App.Projects.Count)
         Assert.Equal({"Build", "Paint"}, ClickRow(host, lv, "(06A504a) Prior Month Actual Start Change"))
         Assert.Equal({"Build"}, ClickRow(host, lv, "(06A506c) Forecast Dates Riding the Status Date"))
@@ -163,7 +166,7 @@ Public Class InspectScheduleTests
         app.FilterEdit(Name:="F", TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:="Summary", Test:="equals", Value:="Yes")
         app.FilterEdit(Name:="F", TaskFilter:=True, FieldName:="", NewFieldName:="Milestone", Test:="equals", Value:="Yes", Operation:="Or")
         app.FilterEdit(Name:="F", TaskFilter:=True, FieldName:="", NewFieldName:="Actual Finish", Test:="does not equal", Value:="NA", Operation:="And")
-        Assert.Equal({"Phase", "Kickoff"}, Shown(app))
+        Assert.Equal({"Phase", "Area", "Zone", "Support", "Kickoff"}, Shown(app))
         app.FilterEdit(Name:="F", TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:="Name", Test:="equals", Value:="Nobody")
         Assert.Null(Shown(app))
         host.Close()
@@ -179,7 +182,7 @@ Public Class InspectScheduleTests
                       Return Shown(app)
                   End Function
         ' "NA" sorts after every date, so only "does not equal NA" keeps unstarted tasks out of a later-than test
-        Assert.Equal({"Paint", "Test", "Handover"}, one("Actual Start", "is greater than", app.ActiveProject.StatusDate))
+        Assert.Equal({"Paint", "Test", "Handover", "Slab", "Admin"}, one("Actual Start", "is greater than", app.ActiveProject.StatusDate))
         Assert.Equal({"Design", "Build", "Wire", "Docs", "Kickoff"}, one("Actual Start", "does not equal", "NA"))
         Assert.Equal({"Test"}, one("Constraint Type", "equals", "Must Start On"))
         Assert.Equal({"Wire"}, one("Type", "does not equal", "Fixed Duration"))
