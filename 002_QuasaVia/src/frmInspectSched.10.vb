@@ -180,7 +180,8 @@ Partial Public Class frmInspectSched
             'This resyncs the project data.
 220:        AddinModule.CurrentInstance.InitializeProject()
 
-            'Find total slack < 0. If there is, tell user results are not valid until the issue is addressed.
+            'Find total slack < 0 among all tasks. If there is, tell user results are not valid until the issue is addressed.
+225:        SafeFilter("All Tasks")
 230:        objProject.FindEx(Field:="Total Slack", Test:="is less than", Value:="0", [Next]:=True, MatchCase:=False, SearchAllFields:=False)
 240:        If objProject.ActiveCell.Task.totalslack < 0 Then
 250:            MsgBox("The DCMA Critical Path check found negative slack in your schedule. Please resolve this in " & _
@@ -225,6 +226,7 @@ Partial Public Class frmInspectSched
 480:        AddinModule.CurrentInstance.SetCustomDocumentProperty("CPT_Date", Format(objProject.ActiveProject.StatusDate, EXPDATEFMT), Microsoft.Office.Core.MsoDocProperties.msoPropertyTypeDate)
 
 490:        objProject.ActiveCell.Task.Duration = objProject.ActiveCell.Task.Duration - DaystoMins(600, objProject.ActiveProject.HoursPerDay)
+495:        setLastMilestone = False
 
             'Once finished, reset status date, reset filter, delete milestones created in this Module, then recalculate the project for integrity.
 500:        ResetMilestones(lastMileStone)
@@ -235,6 +237,7 @@ Partial Public Class frmInspectSched
 530:        SafeFilter("All Tasks")
 540:    Catch excError As Exception
 550:        If Not objProject Is Nothing And setLastMilestone Then objProject.ActiveCell.Task.Duration = objProject.ActiveCell.Task.Duration - DaystoMins(600, objProject.ActiveProject.HoursPerDay)
+560:        If Not lastMileStone Is Nothing Then ResetMilestones(lastMileStone)
 580:        excError.Data.Add("Procedure", "check_BRIDEVIK_DCMACritPath")
 590:        excError.Data.Add("ERL", Err.Erl.ToString)
 600:        Throw excError

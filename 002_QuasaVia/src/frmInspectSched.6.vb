@@ -162,6 +162,13 @@ Partial Public Class frmInspectSched
 890:                                            lvwItm.ToolTipText = ItmDCMA.Count & " out of " & ItmDCMA.Denom & " (" & Math.Round(ItmDCMA.Percentage, 2) & "%)"
 900:
                                             End If
+970:                                        If ItmDCMA.Score = True Then
+980:                                            lvwItm.SubItems(2).BackColor = Color.PaleGreen
+990:
+                                            Else
+1000:                                           lvwItm.SubItems(2).BackColor = Color.PaleVioletRed
+1010:
+                                            End If
 910:
                                         Else
 920:                                        lvwItm.SubItems(1).Text = "NA"
@@ -171,13 +178,6 @@ Partial Public Class frmInspectSched
 960:
                                         End If
 
-970:                                    If ItmDCMA.Score = True Then
-980:                                        lvwItm.SubItems(2).BackColor = Color.PaleGreen
-990:
-                                        Else
-1000:                                       lvwItm.SubItems(2).BackColor = Color.PaleVioletRed
-1010:
-                                        End If
 1020:
                                     ' Critical path checks report only pass or fail, so count is
                                     ' "-" and the goal column reads "PASS". For other checks a
