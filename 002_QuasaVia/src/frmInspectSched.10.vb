@@ -133,11 +133,11 @@ Partial Public Class frmInspectSched
     ''' Runs the critical-path test and returns "PASS" or "FAIL". CPT_Result is set to 2 first, so
     ''' any exit before the pass branch leaves a non-zero result on the document. Milestones (tasks
     ''' with a value in the MjEvFLD field) are stored and released before the analysis and restored
-    ''' on the normal path and the negative-slack path. The expected finish is the project finish
-    ''' plus 600 working days. The earliest-starting unfinished critical task gets the same 600-day
+    ''' on the normal path, the negative-slack path and in the error handler. The expected finish is
+    ''' the project finish plus 600 working days. The earliest-starting unfinished critical task gets the same 600-day
     ''' pad. The check passes only if the recalculated finish lands exactly on that date. CPT_Date
-    ''' records the status date whether the check passes or fails. setLastMilestone turns true only
-    ''' after the pad is added, so the error handler removes the pad only when it exists. It removes
+    ''' records the status date whether the check passes or fails. setLastMilestone is true only
+    ''' while the pad is on, so the error handler removes the pad only when it exists. It removes
     ''' it from whatever task is then the active cell.
     ''' </summary>
     Public Function check_BRIDEVIK_DCMACritPath(sKey As String, Optional ByVal sExemptCode As String = "") As String
@@ -180,8 +180,7 @@ Partial Public Class frmInspectSched
             'This resyncs the project data.
 220:        AddinModule.CurrentInstance.InitializeProject()
 
-            'Find total slack < 0 among all tasks. If there is, tell user results are not valid until the issue is addressed.
-225:        SafeFilter("All Tasks")
+            'Find total slack < 0. If there is, tell user results are not valid until the issue is addressed.
 230:        objProject.FindEx(Field:="Total Slack", Test:="is less than", Value:="0", [Next]:=True, MatchCase:=False, SearchAllFields:=False)
 240:        If objProject.ActiveCell.Task.totalslack < 0 Then
 250:            MsgBox("The DCMA Critical Path check found negative slack in your schedule. Please resolve this in " & _
