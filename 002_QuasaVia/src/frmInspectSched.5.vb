@@ -105,7 +105,7 @@ Partial Public Class frmInspectSched
 
 540:        ex.Data.Add("Procedure", "DECMChecksPrep")
 550:        ex.Data.Add("ERL", Err.Erl.ToString)
-560:        Throw ex
+560:        Throw
 
         End Try
     End Sub
