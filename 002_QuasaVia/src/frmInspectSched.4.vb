@@ -17,6 +17,7 @@ Partial Public Class frmInspectSched
 20:     Try
 30:         StatusBar("Gathering required preliminary data for DCMA checks")
 40:         DCMAFilterPrep()
+45:         If bForceClose Then Exit Sub
 50:         objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:=TagFLD, Test:="does not contain", Value:=DCMAXNAF, ShowSummaryTasks:=False)
 60:         SafeFilter(FILTERNAME)
 70:         objProject.SelectSheet()

@@ -89,6 +89,7 @@ Partial Public Class frmInspectSched
 410:                End If
 420:            End If
 430:        Next
+435:        oDialogOpenFile.Dispose()
 
 440:        If bPriorMissing Then
                 ' Uncheck DECMs that required trending

@@ -88,6 +88,7 @@ Partial Public Class frmInspectSched
 480:
                     End Select
 
+485:                If bForceClose = True Then objProject.DefaultDateFormat = iCurrDateFormat
 490:                If bForceClose = True Then GoTo PROC_EXIT
 
 500:                For Each lvwItm In lvwChecks.CheckedItems
