@@ -98,6 +98,25 @@ Public Class InspectScheduleTests
     End Sub
 
     <Fact>
+    Public Sub Dcma_CriticalPathFailingPartWay_PutsTheMajorEventsConstraintAndDeadlineBack()
+        SaveProfile()
+        ' every task has a day of slack, so no task is on the critical path and the check fails after the milestones are released
+        Dim sched As String = Path.Combine(Sandbox.Root, "InspectSlack.xml")
+        File.WriteAllText(sched, File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "InspectCurrent.xml")).Replace("</Task>", "<TotalSlack>4800</TotalSlack></Task>"))
+        Dim host As ProjectHost.frmProject = StartHost(sched)
+        Dim handover As MSP.Task = host.App.ActiveProject.Tasks.UniqueID(12)
+        handover.ConstraintType = MSP.PjConstraint.pjFNLT
+        handover.ConstraintDate = #1/23/2026 5:00:00 PM#
+        handover.Deadline = #1/23/2026 5:00:00 PM#
+        Dim seen As New List(Of String)
+        RunConfig(host, "DCMA 14-Point", False, Nothing, seen, "Critical Path")
+        Assert.Contains(seen, Function(m) m.StartsWith("box: The btn_RunChecks procedure encountered a runtime error."))
+        handover = host.App.ActiveProject.Tasks.UniqueID(12)
+        Assert.Equal(New Object() {CInt(MSP.PjConstraint.pjFNLT), #1/23/2026 5:00:00 PM#, #1/23/2026 5:00:00 PM#}, New Object() {CInt(handover.ConstraintType), handover.ConstraintDate, handover.Deadline})
+        host.Close()
+    End Sub
+
+    <Fact>
     Public Sub Decm_TrendChecksCompareThePriorSchedule_TagTheCurrentTasks_CloseThePrior()
         SaveProfile()
         Dim host As ProjectHost.frmProject = StartHost("InspectCurrent.xml")
