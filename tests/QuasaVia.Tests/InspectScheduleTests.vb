@@ -7,12 +7,12 @@ Public Class InspectScheduleTests
 
     Private Const OTH As String = "SharedFlds_OthUtils"
 
-    ''' <summary>The profile of data/InspectCurrent.xml, saved as Other Utility Settings saves it.</summary>
-    Private Shared Sub SaveProfile()
-        SaveSetting(OTH, "LastUsedProf", "LastUsedProf", "Insp")
+    ''' <summary>The profile of data/InspectCurrent.xml, saved as Other Utility Settings saves it; withTag False leaves the tag field unsaved.</summary>
+    Private Shared Sub SaveProfile(Optional ByVal name As String = "Insp", Optional ByVal withTag As Boolean = True)
+        SaveSetting(OTH, "LastUsedProf", "LastUsedProf", name)
         For Each kv As String() In {({"cbTag", "Text10"}), ({"cbCAMPC", "Number3 (CAMPC)"}), ({"cbMjrEvents", "Text9"}), ({"cbEVT", "Text2 (EVT)"}),
                                     ({"cbEmptyDate", "Date1"}), ({"cbExempt", "Text5 (Exempt)"}), ({"ckRestoreFilter", "True"})}
-            SaveSetting(OTH, "Profile: Insp", kv(0), kv(1))
+            If withTag OrElse kv(0) <> "cbTag" Then SaveSetting(OTH, "Profile: " & name, kv(0), kv(1))
         Next
     End Sub
 
@@ -158,6 +158,46 @@ Public Class InspectScheduleTests
         Dim seen As New List(Of String)
         Dim lv As ListView = RunConfig(host, "ALL", False, Nothing, seen, "Baseline Execution Index")
         Assert.Equal("-|0.5| >= 0.95|-", Results(lv)("14. Baseline Execution Index"))
+        Close(host, lv)
+    End Sub
+
+    ''' <summary>
+    ''' data/InspectChecks.xml: Cut's successor link (Fit, listed above it) comes before its own
+    ''' predecessor link, and Coat's first predecessor is start-to-start with a finish-to-start one
+    ''' after it. Begin, dangling, is exempt from that check among others.
+    ''' </summary>
+    <Fact>
+    Public Sub All_LinkChecks_ReadEveryLinkOfATask_WhateverItsOrder()
+        SaveProfile()
+        Dim host As ProjectHost.frmProject = StartHost("InspectChecks.xml")
+        Dim seen As New List(Of String)
+        Dim lv As ListView = RunConfig(host, "ALL", True, Nothing, seen, "Dangling", "FS Relationship Types", "SNET within 1WK")
+        Dim r As Dictionary(Of String, String) = Results(lv)
+        Assert.Contains("box: Process complete!", seen)
+        Assert.Equal("0|0| = 0|1", r("(06A204b) Dangling Starts Or Finishes"))
+        Assert.Equal("2|50| >= 90|0", r("4.  FS Relationship Types"))
+        Assert.Equal("1|||", r("SNET within 1WK of Pred Finish"))
+        Assert.Equal({"Coat"}, ClickRow(host, lv, "SNET within 1WK of Pred Finish"))
+        Close(host, lv)
+    End Sub
+
+    ''' <summary>After a run, the user picks a profile that names no tag field and runs again, then clicks a result.</summary>
+    <Fact>
+    Public Sub Bridevik_ProfileWithNoTagField_AsksForSettings_AResultClickLeavesTheView()
+        SaveProfile("No Tag", False)
+        SaveProfile()
+        Dim host As ProjectHost.frmProject = StartHost("InspectChecks.xml")
+        Dim lv As ListView = RunConfig(host, "BRIDEVIK", False, Nothing, New List(Of String), "SNET within 1WK")
+        Dim f As Form = lv.FindForm()
+        Dim cb As ComboBox = CType(Ctl(f, "cbProfile"), ComboBox)
+        cb.SelectedIndex = cb.FindStringExact("No Tag")
+        Dim s As Script = New Script().Box()
+        s.Run(Sub() Click(f, "btn_RunChecks"))
+        Assert.Contains("box: Please check your settings to ensure that they match your active project file. Process cannot continue without valid settings.", s.Seen)
+        Dim onRow As New Script()
+        onRow.Run(Sub() ClickRow(host, lv, "SNET within 1WK of Pred Finish"), 5)
+        Assert.Empty(onRow.Seen)
+        Assert.True(f.Visible)
         Close(host, lv)
     End Sub
 
