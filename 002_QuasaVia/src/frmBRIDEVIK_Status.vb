@@ -1059,7 +1059,7 @@ DisplayError:
 730:
                         End If
 740:
-                        If Not tskCur.Summary Then
+                        If Not tskCur.Summary AndAlso IsDate(objProject.ActiveProject.StatusDate) Then
 750:
                             If tskCur.Start < objProject.ActiveProject.StatusDate And Not IsDate(tskCur.ActualStart) Then
 760:
@@ -1525,9 +1525,10 @@ GetNextTask:
 830:
                 End If
 840:
-                ' Summary tasks are exempt from the status-date checks. Non-summary tasks fail on
-                ' the first rule they break and are not exported.
-                If Not objTask.Summary Then
+                ' Summary tasks, and all tasks while the schedule has no status date, are exempt
+                ' from the status-date checks. Non-summary tasks fail on the first rule they break
+                ' and are not exported.
+                If Not objTask.Summary AndAlso IsDate(objProject.ActiveProject.StatusDate) Then
 850:
                     If objTask.Start < objProject.ActiveProject.StatusDate And Not IsDate(objTask.ActualStart) Then
 860:

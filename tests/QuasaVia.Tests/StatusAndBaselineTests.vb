@@ -80,6 +80,16 @@ Public Class StatusAndBaselineTests
                       """CA2-WP3"",""7"",,,,,""1/23/2026"",""N"",0"}, Output(host, "{B} ", "-MST_STATUS.csv"))
         Assert.Equal({"""CA1-WP2"",""202601"",""40"","}, Output(host, "{A} ", "-BCWP_STATUS.csv"))
         Assert.False(File.Exists(Path.Combine(host.App.ActiveProject.Path, "{B} " & Path.GetFileNameWithoutExtension(host.App.ActiveProject.Name) & "-BCWP_STATUS.csv")))
+        ' no status date: the tasks are not held against one, and the period is typed in
+        host.App.ActiveProject.StatusDate = "NA"
+        File.Delete(Path.Combine(host.App.ActiveProject.Path, "{A} " & Path.GetFileNameWithoutExtension(host.App.ActiveProject.Name) & "-MST_STATUS.csv"))
+        s = New Script().Answer("frmBRIDEVIK_Status", Sub(f) Click(f, "btnRun")).Answer("Form", Sub(f)
+                                                                                                      AllControls(f).OfType(Of TextBox)().First().Text = "202601"
+                                                                                                      f.BeginInvoke(New MethodInvoker(AddressOf AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick))
+                                                                                                  End Sub).Box()
+        s.Run(Sub() ClickRibbon(host, "Export Status"), 60)
+        Assert.Contains("box: Export Process Complete", s.Seen)
+        Assert.Equal(4, Output(host, "{A} ", "-MST_STATUS.csv").Length)
         host.Close()
     End Sub
 
@@ -99,6 +109,13 @@ Public Class StatusAndBaselineTests
                      Output(host, "[A] ", "-BRIDEVIK_STATUS.csv"))
         Assert.Equal({"CA2-WP3,0,2026-01-15,2026-01-23,,,0", "CA2-WP3,0,2026-01-15,2026-01-22,,,0"},
                      Output(host, "[B] ", "-BRIDEVIK_STATUS.csv"))
+        ' no status date: the tasks are not held against one
+        host.App.ActiveProject.StatusDate = "NA"
+        File.Delete(Path.Combine(host.App.ActiveProject.Path, "[B] " & Path.GetFileNameWithoutExtension(host.App.ActiveProject.Name) & "-BRIDEVIK_STATUS.csv"))
+        s = New Script().Answer("frmBRIDEVIK_Status", Sub(f) Click(f, "btnRun")).Box()
+        s.Run(Sub() ClickRibbon(host, "Export Status"), 60)
+        Assert.Contains("box: Process Complete! Export is in the same folder as the project file.", s.Seen)
+        Assert.Equal(2, Output(host, "[B] ", "-BRIDEVIK_STATUS.csv").Length)
         host.Close()
     End Sub
 
