@@ -54,7 +54,8 @@ Public Class frmBRIDEVIK_Settings
             If CheckForChanges() = True Then
                 Select Case MsgBox("You have unsaved changes that will be lost upon exiting. Save your changes now?", MsgBoxStyle.YesNo, "Close Settings?")
                     Case MsgBoxResult.Yes
-                        SaveSettings()
+                        ' A save that fails its checks keeps the form open with the user's entries.
+                        If SaveSettings() = False AndAlso bForceClose = False Then e.Cancel = True
                     Case Else
                 End Select
             End If
@@ -403,11 +404,6 @@ PopulateDropDowns_Error:
 60:             SaveSettings = True
 70:             If txtSettingsProf.Text <> vbNullString Then
 80:                 sBRIDEVIK_Profile = txtSettingsProf.Text
-90:                 If CStr(AddinModule.CurrentInstance.GetCustomDocumentProperty("BRIDEVIK_Profile")) <> sBRIDEVIK_Profile Then
-100:                    AddinModule.CurrentInstance.SetCustomDocumentProperty("BRIDEVIK_Profile", sBRIDEVIK_Profile, Microsoft.Office.Core.MsoDocProperties.msoPropertyTypeString)
-110:                    MsgBox("Please note that you must save your Project file in order for your new Settings profile name to take effect.", MsgBoxStyle.Information, sApp)
-120:
-                End If
 130:
             Else
 140:                sBRIDEVIK_Profile = "Options"
@@ -453,6 +449,12 @@ PopulateDropDowns_Error:
                 Next inxCompare
 420:
             Next i
+            ' The document takes the new profile name only once every setting has passed.
+421:        If txtSettingsProf.Text <> vbNullString AndAlso CStr(AddinModule.CurrentInstance.GetCustomDocumentProperty("BRIDEVIK_Profile")) <> sBRIDEVIK_Profile Then
+422:            AddinModule.CurrentInstance.SetCustomDocumentProperty("BRIDEVIK_Profile", sBRIDEVIK_Profile, Microsoft.Office.Core.MsoDocProperties.msoPropertyTypeString)
+423:            MsgBox("Please note that you must save your Project file in order for your new Settings profile name to take effect.", MsgBoxStyle.Information, sApp)
+424:
+            End If
             '-----------------------------------------------------------
 430:            SaveSetting(IPMSETTINGS_SAVE, sBRIDEVIK_Profile, "cbCONTGRPING", cbCONTGRPING.Text)
 440:            SaveSetting(IPMSETTINGS_SAVE, sBRIDEVIK_Profile, "cbExemptions", cbExemptions.Text)
@@ -478,9 +480,8 @@ PopulateDropDowns_Error:
 630:            Exit Function
         End Try
 
-' Validation failures land here with SaveSettings = False and nothing written to the registry. By
-' this point the BRIDEVIK_Profile document property may already have been changed, because that step
-' runs before validation.
+' Validation failures land here with SaveSettings = False, nothing written to the registry and the
+' BRIDEVIK_Profile document property unchanged.
 SaveSettings_Exit:
         Exit Function
     End Function

@@ -48,14 +48,22 @@ Public Class StatusAndBaselineTests
         Dim roles() As String = {"cbEVT", "Text2 (EVT)", "cbWorkPackage", "Text1 (WP)", "cbMileID", "Number1 (MSID)", "cbMileWgt", "Number2 (MSWgt)",
                                  "cbBaseWBS", "Text4 (BaseWBS)", "cbExemptions", "Text5 (Exempt)", "cbCAMPC", "Number3 (CAMPC)", "cbTag", "Text6",
                                  "cbCONTGRPING", "Text3 (CC)", "cbChangeCtrl", "Text7", "cbCA", "Text8", "cbMjrEvents", "Text9", "cbRiskID", "Not Applicable"}
+        Dim tag As String = ""
+        ' first closed with cbRiskID, the last role, still blank: Yes to saving fails, and the form stays open
         Dim s As Script = New Script().Later().Answer("frmBRIDEVIK_Settings", Sub(f)
-                                                                                  For i As Integer = 0 To roles.Length - 1 Step 2
+                                                                                  For i As Integer = 0 To roles.Length - 3 Step 2
                                                                                       CType(Ctl(f, roles(i)), ComboBox).SelectedItem = roles(i + 1)
                                                                                   Next
                                                                                   SetText(f, "txtSettingsProf", "EVTest")
-                                                                                  Click(f, "btnSaveSettings")
-                                                                              End Sub).Box()
+                                                                                  f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                                                                              End Sub).Box("Yes").Box().Answer("frmBRIDEVIK_Settings", Sub(f)
+                                                                                                                                        tag = QuasaVia.AddinModule.CurrentInstance.GetProfileTag()
+                                                                                                                                        CType(Ctl(f, "cbRiskID"), ComboBox).SelectedItem = "Not Applicable"
+                                                                                                                                        Click(f, "btnSaveSettings")
+                                                                                                                                    End Sub).Box()
         s.Run(Sub() ClickRibbon(host, "BRIDEVIK Settings"), 60)
+        Assert.Contains("box: A setting was left blank, and your changes will not be saved. Please fill in all settings and try again.", s.Seen)
+        Assert.Equal("Options", tag)
         Assert.Contains("box: Please note that you must save your Project file in order for your new Settings profile name to take effect.", s.Seen)
         Assert.Equal("EVTest", QuasaVia.AddinModule.CurrentInstance.GetProfileTag())
         For i As Integer = 0 To roles.Length - 1 Step 2
