@@ -285,6 +285,7 @@ L0:
 L0:
 
         DisplayUnknownError("CheckSettings", Err.Erl, Err.Number, Err.Description)
+        CheckSettings = False
         Close()
     End Function
 

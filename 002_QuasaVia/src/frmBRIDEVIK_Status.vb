@@ -456,6 +456,7 @@ DisplayError:
 DisplayError:
 620:
         DisplayUnknownError("CheckSettings", Err.Erl, Err.Number, Err.Description)
+        CheckSettings = False
 630:
         Me.Close()
 

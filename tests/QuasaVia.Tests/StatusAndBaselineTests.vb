@@ -193,7 +193,12 @@ Public Class StatusAndBaselineTests
                                   {6, "CA2-WP4", "PC", Nothing, Nothing, "1.2.3", "X1"},
                                   {42, "CA9-WP9", "PC"},
                                   {5, "CA2-WP3", Nothing, 8, "heavy"})
-        Dim s As Script = New Script().Later().Answer("frmBRIDEVIK_Baseline", Sub(f) Click(f, "btnRun"))
+        ' Keywords hold an old-style profile with no name: its settings can't be read, so nothing is imported
+        host.App.ActiveProject.BuiltinDocumentProperties("Keywords").Value = "BRIDEVIK:"
+        Dim s0 As Script = New Script().Later().Answer("frmBRIDEVIK_Baseline", Sub(f) Click(f, "btnRun")).Box().Box()
+        s0.Run(Sub() ClickRibbon(host, "Import Baseline EV Data"), 60)
+        Assert.Contains("box: Settings are not valid. Please check the BRIDEVIK Utilities Settings and make corrections as necessary.", s0.Seen)
+        Dim s As Script = New Script().Answer("frmBRIDEVIK_Baseline", Sub(f) Click(f, "btnRun"))
         Pick(s, file).Box()
         s.Run(Sub() ClickRibbon(host, "Import Baseline EV Data"), 60)
         Assert.Contains("box: Baseline EV data was imported for 2 task(s). These errors were found:" & vbNewLine & "Row 3: No task has the UID '42'." &
