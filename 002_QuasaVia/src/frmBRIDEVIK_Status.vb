@@ -973,7 +973,7 @@ DisplayError:
                     sMul = tskCur.GetField(CInt(lEVTFld))
                     'Check for valid EVT.
 330:
-                    If InStr(AllowedEVTS, sMul) = 0 Then
+                    If sMul <> "" AndAlso Array.IndexOf(Split(AllowedEVTS, "|"), sMul) = -1 Then
 340:
                         iError = iError + 1
 350:
@@ -1289,6 +1289,14 @@ DisplayError:
                 End If
 GetNextTask:
             Next
+            ' The last MW/MWPC summary has no later MW/MWPC task to check it, so it is checked here.
+1795:
+            If bCheckMilFinish = True And Not (fMilestone Is Nothing) AndAlso IsDate(fMilestone.ActualFinish) = True Then
+                If fMilestone.ActualFinish <> dHighestActualFini Then
+                    iError = iError + 1
+                    InsertExpErr("Task UID [" & fMilestone.UniqueID & "]: MW/MWPC Summary's Actual Finish doesn't match latest Actual Finish of its detail", iError)
+                End If
+            End If
 1800:
             ' The final file is written only when no errors at all were logged. Otherwise the form
             ' stays open to show the error list.
@@ -1460,9 +1468,9 @@ GetNextTask:
                 ' form.
                 sEVT = objTask.GetField(lEVTFld)
 540:
-                ' AllowedEVTS is searched as a substring with InStr, not split on "|". So any
-                ' piece of that list passes this test.
-                If InStr(AllowedEVTS, sEVT) = 0 Then
+                ' AllowedEVTS is split on "|" and only a whole entry, or no EVT at all, passes
+                ' this test.
+                If sEVT <> "" AndAlso Array.IndexOf(Split(AllowedEVTS, "|"), sEVT) = -1 Then
 550:
                     MsgBox("An invalid earned value technique was assigned for task UID:" & objTask.UniqueID & ". Process cannot continue.", vbCritical, sApp)
 560:
