@@ -111,7 +111,7 @@ Friend Class Script
     End Function
 
     Public Sub Run(ByVal body As Action, Optional ByVal seconds As Integer = 20, Optional ByVal stepsOptional As Boolean = False)
-        Dim last As Form = Nothing, closing As New HashSet(Of Form), failure As Exception = Nothing, inBody As Boolean = True
+        Dim last As Form = Nothing, closing As New Dictionary(Of Form, Date), failure As Exception = Nothing, inBody As Boolean = True
         Dim deadline As Date = Now.AddSeconds(seconds)
         Dim timer As New Timer() With {.Interval = 50}
         AddHandler timer.Tick,
@@ -120,7 +120,9 @@ Friend Class Script
                 If Now > deadline Then
                     ' a message loop left running with no form (Application.Exit from a nested loop) is ended too
                     If inBody AndAlso open.Count = 0 Then Throw New TimeoutException("A message loop went on with no form open | seen: " & String.Join(" | ", Seen))
-                    For Each f As Form In open.Where(Function(x) closing.Add(x))
+                    ' a form whose close was cancelled (a save that failed) is closed again two seconds on
+                    For Each f As Form In open.Where(Function(x) Not closing.ContainsKey(x) OrElse Now > closing(x).AddSeconds(2)).ToList()
+                        closing(f) = Now
                         Seen.Add("left open: " & Describe(f))
                         f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
                     Next
