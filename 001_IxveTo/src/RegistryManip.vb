@@ -63,14 +63,13 @@ Module RegistryManip
 
         Try
             If Key Is Nothing Then
-                Registry.CurrentUser.CreateSubKey(sSubFolder).Close()
+                Registry.CurrentUser.CreateSubKey(sSubFolder)
                 ' Reopened with write access, because SetValue needs a writable key.
                 Key = Registry.CurrentUser.OpenSubKey(sSubFolder, True)
             End If
             Key.SetValue(sSettingName, Value)
             Key.Close()
         Catch ex As Exception
-            If Not Key Is Nothing Then Key.Close()
             MsgBox("Hi There")
         End Try
 
@@ -90,7 +89,6 @@ Module RegistryManip
             If GetRegSetting Is Nothing Then
                 GetRegSetting = sNotFound
             End If
-            accessKey.Close()
         Else
             GetRegSetting = sNotFound
         End If
