@@ -18,7 +18,11 @@ Friend Module Sandbox
     Public Sub Ensure()
         If mRoot IsNot Nothing Then Return
         For Each old As String In Directory.GetDirectories(Path.GetTempPath(), "IxveTo.Tests.*")
-            If Directory.GetLastWriteTime(old) < Now.AddHours(-1) Then Directory.Delete(old, True)
+            ' the other test project, run at the same time, may be deleting the same folder
+            Try
+                If Directory.GetLastWriteTime(old) < Now.AddHours(-1) Then Directory.Delete(old, True)
+            Catch ex As IOException
+            End Try
         Next
         Dim root As String = Path.Combine(Path.GetTempPath(), "IxveTo.Tests." & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(root)
