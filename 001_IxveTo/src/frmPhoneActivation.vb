@@ -1,7 +1,4 @@
 Imports Microsoft.VisualBasic
-Imports Microsoft.Win32
-Imports System.Management
-Imports System.Drawing.Printing
 
 
 Public Class frmPhoneActivation
