@@ -31,7 +31,9 @@ Public Class AddinModule
 
     ''' <summary>
     ''' This is a late-bound object, and Option Strict Off is what allows the member calls on it in
-    ''' CheckActivation.
+    ''' CheckActivation. It is released and cleared at the end of a successful check, so it is
+    ''' non-Nothing only when an earlier check stopped between creation and release, and then the
+    ''' old object is reused.
     ''' </summary>
     Private objActv As Object
     ''' <summary>
@@ -89,11 +91,6 @@ Public Class AddinModule
     Friend WithEvents adxProjectEvents As AddinExpress.MSO.ADXProjectAppEvents
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents AdxShortcut_Ctrl_Shift_F As AddinExpress.MSO.ADXKeyboardShortcut
-    ''' <summary>
-    ''' objActv is released and cleared at the end of a successful check. So it is non-Nothing here
-    ''' only when an earlier check stopped between creation and release. In that case the old object
-    ''' is reused.
-    ''' </summary>
     Friend WithEvents rbnbtn_BRIDEVIK_Settings As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents cmdbtn_BRIDEVIK_Settings As AddinExpress.MSO.ADXCommandBarButton
     Friend WithEvents cmdbtn_OPD_InspSched As AddinExpress.MSO.ADXCommandBarButton
@@ -114,10 +111,6 @@ Public Class AddinModule
     Friend WithEvents AdxMainMenu As AddinExpress.MSO.ADXMainMenu
     Friend WithEvents rbnbtn_OPD_NavTasks As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents cmdbtn_OPD_NavTasks As AddinExpress.MSO.ADXCommandBarButton
-    ''' <summary>
-    ''' Creation failing with HRES_ACTOBJ64 sets bActivated to True and skips the rest of the check.
-    ''' Any other creation error is rethrown to the outer Catch.
-    ''' </summary>
     Friend WithEvents btn_OPD_NavTasks As AddinExpress.MSO.ADXCommandBarButton
     Friend WithEvents AdxRibbonGroup1 As AddinExpress.MSO.ADXRibbonGroup
     Friend WithEvents rbnbtn_About As AddinExpress.MSO.ADXRibbonButton
