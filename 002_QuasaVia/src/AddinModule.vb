@@ -971,8 +971,8 @@ Public Class AddinModule
     Private Sub RunExportCalendars()
 10:     Dim mycal As MSProject.Calendar
 20:     Dim mycals As MSProject.Calendars
-30:     Dim objFso As System.IO.StreamWriter
-40:     Dim lngDateCtr As Integer
+30:     Dim csvWriter As System.IO.StreamWriter
+40:     Dim iLastDay As Integer
 50:     Dim counter As Integer
 60:     Dim varStartDate As Date
 70:     Dim varEndDate As Date
@@ -987,31 +987,31 @@ Public Class AddinModule
 160:        Me.HostApplication.StatusBar = "Creating .csv file"
 170:        strOutfileName = Me.HostApplication.ActiveProject.path & "\" & System.IO.Path.GetFileNameWithoutExtension(Me.HostApplication.ActiveProject.Name) & "-MSPCalendars.csv"
 180:        If System.IO.File.Exists(strOutfileName) Then Kill(strOutfileName)
-190:        objFso = New System.IO.StreamWriter(strOutfileName, True)
+190:        csvWriter = New System.IO.StreamWriter(strOutfileName, True)
 200:        Me.HostApplication.statusbar = "Gathering necessary date information"
 210:        varStartDate = Me.HostApplication.ActiveProject.ProjectStart
 220:        varEndDate = Me.HostApplication.ActiveProject.ProjectFinish
-230:        lngDateCtr = CInt(DateDiff("d", varStartDate, varEndDate) + 365)
+230:        iLastDay = CInt(DateDiff("d", varStartDate, varEndDate) + 365)
 240:        mycals = Me.HostApplication.ActiveProject.BaseCalendars
 250:        For Each mycal In mycals
 260:            strCalName = Replace(mycal.Name, doubleQuote, doubleQuote & doubleQuote)
-270:            For counter = 0 To lngDateCtr
-280:                Me.HostApplication.StatusBar = (mycal.Name + " - Day " + CStr(counter) + " of " + CStr(lngDateCtr))
+270:            For counter = 0 To iLastDay
+280:                Me.HostApplication.StatusBar = (mycal.Name + " - Day " + CStr(counter) + " of " + CStr(iLastDay))
 290:                calDate = Me.HostApplication.DateFormat(DateAdd("d", CDbl(counter), varStartDate), 20)
 300:                If Not mycal.Period(calDate).Working Then
-310:                    objFso.WriteLine(doubleQuote & Format(calDate, "yyyy-MM-dd") & doubleQuote & "," & doubleQuote & strCalName & doubleQuote)
+310:                    csvWriter.WriteLine(doubleQuote & Format(calDate, "yyyy-MM-dd") & doubleQuote & "," & doubleQuote & strCalName & doubleQuote)
 320:                End If
 330:            Next counter
 340:        Next mycal
-350:        objFso.Close()
+350:        csvWriter.Close()
 360:        Me.HostApplication.StatusBar = ""
 370:        MsgBox("Export Complete", MsgBoxStyle.Information, "Export Calendar for BRIDEVIK")
 380:    Catch ex As System.Runtime.InteropServices.COMException
-385:        If Not objFso Is Nothing Then objFso.Close()
+385:        If Not csvWriter Is Nothing Then csvWriter.Close()
 390:        MsgBox("You must have a valid schedule open to use the utilities.", MsgBoxStyle.Critical, "BRIDEVIK Utilities - Export Calendars")
 400:        Exit Sub
 410:    Catch ex As Exception
-415:        If Not objFso Is Nothing Then objFso.Close()
+415:        If Not csvWriter Is Nothing Then csvWriter.Close()
 420:        MsgBox("The ExportCalendars routine encountered a runtime error. Please close your file without saving and contact OBTEREL with the error information below." & vbCrLf & _
                 "Module: AddinModule.vb" & vbCrLf & _
                 "Procedure: RunExportCalendars" & vbCrLf & _
