@@ -997,7 +997,7 @@ Public Class AddinModule
 260:            strCalName = Replace(mycal.Name, doubleQuote, doubleQuote & doubleQuote)
 270:            For counter = 0 To iLastDay
 280:                Me.HostApplication.StatusBar = (mycal.Name + " - Day " + CStr(counter) + " of " + CStr(iLastDay))
-290:                calDate = Me.HostApplication.DateFormat(DateAdd("d", CDbl(counter), varStartDate), 20)
+290:                calDate = Me.HostApplication.DateFormat(DateAdd("d", CDbl(counter), varStartDate), MSProject.PjDateFormat.pjDate_mm_dd_yyyy)
 300:                If Not mycal.Period(calDate).Working Then
 310:                    csvWriter.WriteLine(doubleQuote & Format(calDate, "yyyy-MM-dd") & doubleQuote & "," & doubleQuote & strCalName & doubleQuote)
 320:                End If
