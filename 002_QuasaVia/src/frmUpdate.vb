@@ -84,9 +84,8 @@ Public Class frmUpdate
     ''' manual-check message. Any other error reaches the outer handler's message box.
     ''' </summary>
     Private Sub CheckForUpdate()
-        ' This local shadows the field of the same name. The field changes only through Me.URL
-        ' when an update is found.
-        Dim sURL As String
+        ' The field behind URL changes only when an update is found.
+        Dim sNewURL As String
 10:
 20:
 
@@ -146,12 +145,12 @@ Public Class frmUpdate
 
 230:
             ' Setting the returned URL is what lets btnDownload_Click start a download.
-            sURL = objActv.UpdateAvailable()
+            sNewURL = objActv.UpdateAvailable()
 
 240:
-            If sURL <> "" And sURL <> "Not Connected" Then
+            If sNewURL <> "" And sNewURL <> "Not Connected" Then
 250:
-                Me.URL = sURL
+                Me.URL = sNewURL
 260:
                 btnDownload.Enabled = True
 270:
