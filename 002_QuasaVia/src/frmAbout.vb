@@ -3,7 +3,7 @@ Public Class frmAbout
     ''' Prefixed to the link text so that Process.Start hands the address to the default mail
     ''' client.
     ''' </summary>
-    Private EMAIL As String = "mailto:"
+    Private MAILTO As String = "mailto:"
     Private Sub frmAboutHelp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblVersion.Text = String.Format("{0}.{1}.{2}", My.Application.Info.Version.Major.ToString, My.Application.Info.Version.Minor.ToString, My.Application.Info.Version.Revision.ToString)
     End Sub
@@ -14,7 +14,7 @@ Public Class frmAbout
         Try
 20:         Cursor.Current = Cursors.AppStarting
 
-30:         System.Diagnostics.Process.Start(EMAIL & lnklbl_Email.Text)
+30:         System.Diagnostics.Process.Start(MAILTO & lnklbl_Email.Text)
 40:
 
         Catch ex As Exception
