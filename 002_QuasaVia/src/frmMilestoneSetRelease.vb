@@ -18,7 +18,7 @@ Public Class frmMilestoneSetRelease
     Private Sub frmMilestoneSetRelease_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             objProject = CType(AddinModule.CurrentInstance.HostApplication, MSP.Application)
-            Dim sCaption As String = CStr(objProject.ActiveWindow.Caption)
+            Dim sCaption As String = objProject.ActiveWindow.Caption
         Catch ex As COMException
             MsgBox("You must have a valid schedule open to use the utilities.", MsgBoxStyle.Critical, sApp)
             Me.Close()
