@@ -42,9 +42,9 @@ Public Class frmBRIDEVIK_MLtoPNG
         ' This is late bound, so GetNumberOfPages, setcurrentpage, SaveEMF and Close resolve only
         ' at run time.
         Dim objMiles As Object
-        Dim sEMF2Convert As String
+        Dim sMLFile As String
         Dim sPNGFile As String
-        Dim sName As String
+        Dim sEMFFile As String
         Dim drFile As DataGridViewRow
         Dim iPgCount As Integer
         ' Pages are numbered from 1 to the count the file reports, and a count of 0 exports
@@ -71,45 +71,45 @@ Public Class frmBRIDEVIK_MLtoPNG
 
 180:                For Each drFile In dgvFoundFiles.Rows
 190:                    If CBool(drFile.Cells("Col_Select").Value) Then
-200:                        sEMF2Convert = FileNameManip(drFile.Cells("Col_Folder").Value & "\" & drFile.Cells("Col_Name").Value, "CombinePathName")
-210:                        SetStat("Exporting file [" & FileNameManip(sEMF2Convert, "Filename") & "]...")
-220:                        If File.Exists(sEMF2Convert) = True Then
+200:                        sMLFile = FileNameManip(drFile.Cells("Col_Folder").Value & "\" & drFile.Cells("Col_Name").Value, "CombinePathName")
+210:                        SetStat("Exporting file [" & FileNameManip(sMLFile, "Filename") & "]...")
+220:                        If File.Exists(sMLFile) = True Then
 230:                            Try
-240:                                objMiles = GetObject(sEMF2Convert)
+240:                                objMiles = GetObject(sMLFile)
 250:
                             Catch ex As Exception
-260:                                MsgBox("The file [" & sEMF2Convert & "] was not recognized as a " & _
+260:                                MsgBox("The file [" & sMLFile & "] was not recognized as a " & _
                                        "Milestones Professional file. Please ensure you have Milestones Professional installed and that this file is valid. " & _
                                        "The file will be skipped; please contact OBTEREL for assistance.", MsgBoxStyle.Critical, sApp)
 270:                                Continue For
                             End Try
 290:                            iPgCount = objMiles.GetNumberOfPages
 300:                            For iPg = 1 To iPgCount
-310:                                SetStat("Exporting file [" & FileNameManip(sEMF2Convert, "Filename") & "]; Page " & iPg & " of " & iPgCount)
+310:                                SetStat("Exporting file [" & FileNameManip(sMLFile, "Filename") & "]; Page " & iPg & " of " & iPgCount)
 320:                                objMiles.setcurrentpage(iPg)
-330:                                sName = FileNameManip(sEMF2Convert, "ToEMF", iPg)
+330:                                sEMFFile = FileNameManip(sMLFile, "ToEMF", iPg)
 340:                                Try
-350:                                    objMiles.SaveEMF(sName)
+350:                                    objMiles.SaveEMF(sEMFFile)
 360:
                                 Catch ex As Exception
-370:                                    MsgBox("The file [" & sName & "] could not be saved as an '.emf' (Windows Enhanced Media File) type by Milestones Professional. " & _
+370:                                    MsgBox("The file [" & sEMFFile & "] could not be saved as an '.emf' (Windows Enhanced Media File) type by Milestones Professional. " & _
                                            "This file will be skipped; please contact OBTEREL for assistance.", MsgBoxStyle.Critical, sApp)
 380:                                    objMiles.Close("NoSave")
 385:                                    objMiles = Nothing
 390:                                    Exit For
                                 End Try
-410:                                ExportedImage = Image.FromFile(sName)
-420:                                sPNGFile = FileNameManip(sName, "ToPNG")
+410:                                ExportedImage = Image.FromFile(sEMFFile)
+420:                                sPNGFile = FileNameManip(sEMFFile, "ToPNG")
 430:                                ExportedImage.Save(sPNGFile)
 440:                                ExportedImage.Dispose()
 450:                                ExportedImage = Nothing
-460:                                Kill(sName)
+460:                                Kill(sEMFFile)
 470:
                             Next
 480:                            If objMiles IsNot Nothing Then objMiles.Close("NoSave")
 490:
                         Else
-500:                            MsgBox("The file [" & sEMF2Convert & "] no longer exists. This file will be skipped.", MsgBoxStyle.Critical, sApp)
+500:                            MsgBox("The file [" & sMLFile & "] no longer exists. This file will be skipped.", MsgBoxStyle.Critical, sApp)
 510:                            Continue For
                         End If
 530:
@@ -368,43 +368,43 @@ Public Class frmBRIDEVIK_MLtoPNG
     ''' </summary>
     Private Sub frmMLtoPNG_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 10:     Dim sSetting As String
-20:     Dim sCP2x As String
-30:     Dim iBetCPType As RegistryKey
-40:     sCP2x = ""
+20:     Dim sCPProduct As String
+30:     Dim rkCritPath As RegistryKey
+40:     sCPProduct = ""
 50:     Try
 60:         sSetting = GetSetting(IPMSETTINGS_SAVE, AddinModule.CurrentInstance.GetProfileTag, "ImportLoc", "")
 70:         If sSetting = "" Then
-80:             iBetCPType = My.Computer.Registry.CurrentUser.OpenSubKey("Software\OBTEREL\CriticalPath\Options", False)
-90:             If iBetCPType Is Nothing Then
-100:                iBetCPType = My.Computer.Registry.CurrentUser.OpenSubKey("Software\OBTEREL\CriticalPath2013\Options", False)
-110:                If iBetCPType Is Nothing Then
-120:                    iBetCPType = My.Computer.Registry.CurrentUser.OpenSubKey("Software\OBTEREL\CriticalPath2011\Options", False)
-130:                    If iBetCPType IsNot Nothing Then
-140:                        sCP2x = "CriticalPath2011"
-150:                        sSetting = iBetCPType.GetValue("DefaultProfile")
-160:                        iBetCPType.Close()
-170:                        iBetCPType = Nothing
+80:             rkCritPath = My.Computer.Registry.CurrentUser.OpenSubKey("Software\OBTEREL\CriticalPath\Options", False)
+90:             If rkCritPath Is Nothing Then
+100:                rkCritPath = My.Computer.Registry.CurrentUser.OpenSubKey("Software\OBTEREL\CriticalPath2013\Options", False)
+110:                If rkCritPath Is Nothing Then
+120:                    rkCritPath = My.Computer.Registry.CurrentUser.OpenSubKey("Software\OBTEREL\CriticalPath2011\Options", False)
+130:                    If rkCritPath IsNot Nothing Then
+140:                        sCPProduct = "CriticalPath2011"
+150:                        sSetting = rkCritPath.GetValue("DefaultProfile")
+160:                        rkCritPath.Close()
+170:                        rkCritPath = Nothing
 180:
                         End If
 190:
                     Else
-200:                    sCP2x = "CriticalPath2013"
-210:                    sSetting = iBetCPType.GetValue("DefaultProfile")
-220:                    iBetCPType.Close()
+200:                    sCPProduct = "CriticalPath2013"
+210:                    sSetting = rkCritPath.GetValue("DefaultProfile")
+220:                    rkCritPath.Close()
                     End If
 230:
                 Else
-240:                sCP2x = "CriticalPath"
-250:                sSetting = iBetCPType.GetValue("DefaultProfile")
-260:                iBetCPType.Close()
+240:                sCPProduct = "CriticalPath"
+250:                sSetting = rkCritPath.GetValue("DefaultProfile")
+260:                rkCritPath.Close()
                 End If
-270:            iBetCPType = My.Computer.Registry.CurrentUser.OpenSubKey("Software\OBTEREL\" & sCP2x & "\Profiles\" & sSetting)
-280:            If iBetCPType Is Nothing Then
+270:            rkCritPath = My.Computer.Registry.CurrentUser.OpenSubKey("Software\OBTEREL\" & sCPProduct & "\Profiles\" & sSetting)
+280:            If rkCritPath Is Nothing Then
 290:                txtImportLoc.Text = "Select the folder you would like to save the images to"
 300:
                 Else
-310:                txtImportLoc.Text = iBetCPType.GetValue("fldSaveLoc")
-320:                iBetCPType.Close()
+310:                txtImportLoc.Text = rkCritPath.GetValue("fldSaveLoc")
+320:                rkCritPath.Close()
                 End If
 330:
             Else
@@ -500,7 +500,7 @@ Public Class frmBRIDEVIK_MLtoPNG
     Private Function isMilesInstalled() As Boolean
         Try
             Dim rkAppsKey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Uninstall", False)
-            Dim skWord As RegistryKey
+            Dim rkUninstallEntry As RegistryKey
             Dim sAppKeyName As String
             Dim svSoftware As Object
             Dim sSoftName As String = "MILESTONES PROFESSIONAL"
@@ -512,18 +512,18 @@ Public Class frmBRIDEVIK_MLtoPNG
             'Step 3:  If found to be FALSE, check the other UNINSTALL reg key for OS compatibility
 
             For Each sAppKeyName In rkAppsKey.GetSubKeyNames
-                skWord = rkAppsKey.OpenSubKey(sAppKeyName, False) 'this registry object represents an uninstall entry in the registry for a given application
-                If skWord IsNot Nothing Then
-                    svSoftware = skWord.GetValue("DisplayName")
+                rkUninstallEntry = rkAppsKey.OpenSubKey(sAppKeyName, False) 'this registry object represents an uninstall entry in the registry for a given application
+                If rkUninstallEntry IsNot Nothing Then
+                    svSoftware = rkUninstallEntry.GetValue("DisplayName")
                     If Not svSoftware Is Nothing Then
                         sAppName = svSoftware.ToString
                         If InStr(UCase(sAppName), sSoftName) > 0 Then
                             rkAppsKey.Close()
-                            skWord.Close()
+                            rkUninstallEntry.Close()
                             Return True
                         End If
                     End If
-                    skWord.Close()
+                    rkUninstallEntry.Close()
                 End If
             Next sAppKeyName
             ' A match has already returned, so reaching here always means no match in the first
@@ -532,18 +532,18 @@ Public Class frmBRIDEVIK_MLtoPNG
                 rkAppsKey.Close()
                 rkAppsKey = My.Computer.Registry.LocalMachine.OpenSubKey("Software\WOW6432Node\Microsoft\Windows\CurrentVersion\Uninstall", False)
                 For Each sAppKeyName In rkAppsKey.GetSubKeyNames
-                    skWord = rkAppsKey.OpenSubKey(sAppKeyName, False) 'this registry object represents an uninstall entry in the registry for a given application
-                    If skWord IsNot Nothing Then
-                        svSoftware = skWord.GetValue("DisplayName")
+                    rkUninstallEntry = rkAppsKey.OpenSubKey(sAppKeyName, False) 'this registry object represents an uninstall entry in the registry for a given application
+                    If rkUninstallEntry IsNot Nothing Then
+                        svSoftware = rkUninstallEntry.GetValue("DisplayName")
                         If Not svSoftware Is Nothing Then
                             sAppName = svSoftware.ToString
                             If InStr(UCase(sAppName), sSoftName) > 0 Then
                                 rkAppsKey.Close()
-                                skWord.Close()
+                                rkUninstallEntry.Close()
                                 Return True
                             End If
                         End If
-                        skWord.Close()
+                        rkUninstallEntry.Close()
                     End If
                 Next sAppKeyName
                 rkAppsKey.Close()
