@@ -14,14 +14,14 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 '             Also creates the filter for later processes.
 ' ---------------------------------------------------------------------------------------
 Private Function CheckInput() As Boolean
-    Dim iMatchCount As Integer
+    Dim iField As Integer
     ' Slot N holds the Nth field read below, and the matching Case N compares it with that same
     ' setting key, so index, field and key must stay aligned.
-    Dim aMissingVariables() As String
+    Dim aFieldNames() As String
     Dim sErrorString As String
 
 10:
-20: ReDim aMissingVariables(9)
+20: ReDim aFieldNames(9)
 30:
 40:
     ' Order matters: the number and view are checked first, settings are read only after
@@ -72,30 +72,30 @@ Private Function CheckInput() As Boolean
 
 320:    RISKFLD = Split(GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbRiskID", ""), " ")(0)
 
-330:    aMissingVariables(0) = BCRFLD
+330:    aFieldNames(0) = BCRFLD
 
-340:    aMissingVariables(1) = CAFLD
+340:    aFieldNames(1) = CAFLD
 
-350:    aMissingVariables(2) = WPFLD
+350:    aFieldNames(2) = WPFLD
 
-360:    aMissingVariables(3) = BaseWBSFLD
+360:    aFieldNames(3) = BaseWBSFLD
 
-370:    aMissingVariables(4) = EXMPFLD
+370:    aFieldNames(4) = EXMPFLD
 
-380:    aMissingVariables(5) = CAMPCFLD
+380:    aFieldNames(5) = CAMPCFLD
 
-390:    aMissingVariables(6) = EVTFLD
+390:    aFieldNames(6) = EVTFLD
 
-400:    aMissingVariables(7) = MSWtFLD
+400:    aFieldNames(7) = MSWtFLD
 
-410:    aMissingVariables(8) = MSIDFLD
+410:    aFieldNames(8) = MSIDFLD
 
-420:    aMissingVariables(9) = RISKFLD
+420:    aFieldNames(9) = RISKFLD
 
 430:    sErrorString = "One of the settings provided was invalid. Please try checking your settings to ensure the correct fields were entered."
 
-440:    For iMatchCount = LBound(aMissingVariables) To UBound(aMissingVariables)
-450:        If aMissingVariables(iMatchCount) = "" Then
+440:    For iField = LBound(aFieldNames) To UBound(aFieldNames)
+450:        If aFieldNames(iField) = "" Then
 460:            CheckInput = False
 
 470:            MsgBox(sErrorString, vbCritical, sApp)
@@ -103,18 +103,18 @@ Private Function CheckInput() As Boolean
 480:            SetStat("")
 
 490:            Exit Function
-            ElseIf aMissingVariables(iMatchCount) = "Not" Then
+            ElseIf aFieldNames(iField) = "Not" Then
 510:            'Nothing further needed here
 
             Else
-530:            Select Case iMatchCount
+530:            Select Case iField
                     ' A saved setting is either "Field" or "Field (Custom name)", and only its
                     ' first word is kept. The check rebuilds the display text and needs an exact
                     ' match. With "Text5 (BCR)", it passes only while Text5 is still named BCR in
                     ' this project. A blank setting splits to "" and fails, and a first word of
                     ' "Not" skips the check.
                     Case 0
-540:                    If Not GetFieldDisplayText(aMissingVariables(iMatchCount)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbChangeCtrl", "") Then
+540:                    If Not GetFieldDisplayText(aFieldNames(iField)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbChangeCtrl", "") Then
 550:                        CheckInput = False
 560:                        MsgBox(sErrorString, vbCritical, sApp)
 
@@ -124,7 +124,7 @@ Private Function CheckInput() As Boolean
 
                     ' Index 1 is CAFLD and the cbCA key.
                     Case 1
-600:                    If Not GetFieldDisplayText(aMissingVariables(iMatchCount)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbCA", "") Then
+600:                    If Not GetFieldDisplayText(aFieldNames(iField)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbCA", "") Then
 610:                        CheckInput = False
 620:                        MsgBox(sErrorString, vbCritical, sApp)
 
@@ -133,7 +133,7 @@ Private Function CheckInput() As Boolean
 650:
 
                     Case 2
-660:                    If Not GetFieldDisplayText(aMissingVariables(iMatchCount)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbWorkPackage", "") Then
+660:                    If Not GetFieldDisplayText(aFieldNames(iField)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbWorkPackage", "") Then
 670:                        CheckInput = False
 680:                        MsgBox(sErrorString, vbCritical, sApp)
 
@@ -142,7 +142,7 @@ Private Function CheckInput() As Boolean
 710:
 
                     Case 3
-720:                    If Not GetFieldDisplayText(aMissingVariables(iMatchCount)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbBaseWBS", "") Then
+720:                    If Not GetFieldDisplayText(aFieldNames(iField)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbBaseWBS", "") Then
 730:                        CheckInput = False
 740:                        MsgBox(sErrorString, vbCritical, sApp)
 
@@ -151,7 +151,7 @@ Private Function CheckInput() As Boolean
 770:
 
                     Case 4
-780:                    If Not GetFieldDisplayText(aMissingVariables(iMatchCount)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbExemptions", "") Then
+780:                    If Not GetFieldDisplayText(aFieldNames(iField)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbExemptions", "") Then
 790:                        CheckInput = False
 800:                        MsgBox(sErrorString, vbCritical, sApp)
 
@@ -160,7 +160,7 @@ Private Function CheckInput() As Boolean
 830:
 
                     Case 5
-840:                    If Not GetFieldDisplayText(aMissingVariables(iMatchCount)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbCAMPC", "") Then
+840:                    If Not GetFieldDisplayText(aFieldNames(iField)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbCAMPC", "") Then
 850:                        CheckInput = False
 860:                        MsgBox(sErrorString, vbCritical, sApp)
 
@@ -169,7 +169,7 @@ Private Function CheckInput() As Boolean
 890:
 
                     Case 6
-900:                    If Not GetFieldDisplayText(aMissingVariables(iMatchCount)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbEVT", "") Then
+900:                    If Not GetFieldDisplayText(aFieldNames(iField)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbEVT", "") Then
 910:                        CheckInput = False
 920:                        MsgBox(sErrorString, vbCritical, sApp)
 
@@ -178,7 +178,7 @@ Private Function CheckInput() As Boolean
 950:
 
                     Case 7
-960:                    If Not GetFieldDisplayText(aMissingVariables(iMatchCount)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbMileWgt", "") Then
+960:                    If Not GetFieldDisplayText(aFieldNames(iField)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbMileWgt", "") Then
 970:                        CheckInput = False
 980:                        MsgBox(sErrorString, vbCritical, sApp)
 
@@ -187,7 +187,7 @@ Private Function CheckInput() As Boolean
 1010:
 
                     Case 8
-1020:                   If Not GetFieldDisplayText(aMissingVariables(iMatchCount)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbMileID", "") Then
+1020:                   If Not GetFieldDisplayText(aFieldNames(iField)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbMileID", "") Then
 1030:                       CheckInput = False
 1040:                       MsgBox(sErrorString, vbCritical, sApp)
 
@@ -198,7 +198,7 @@ Private Function CheckInput() As Boolean
                     ' This is the last mapping. Any failure above has already shown a message and
                     ' returned False before a filter is built.
                     Case 9
-1080:                   If Not GetFieldDisplayText(aMissingVariables(iMatchCount)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbRiskID", "") Then
+1080:                   If Not GetFieldDisplayText(aFieldNames(iField)) = GetSetting(IPMSETTINGS_SAVE, sProfTag, "cbRiskID", "") Then
 1090:                       CheckInput = False
 1100:                       MsgBox(sErrorString, vbCritical, sApp)
 
@@ -207,7 +207,7 @@ Private Function CheckInput() As Boolean
 1130:
                 End Select
             End If
-        Next iMatchCount
+        Next iField
 
 1140:   objProject.FilterEdit(Name:=FILTERNAME, _
                               TaskFilter:=True, _
