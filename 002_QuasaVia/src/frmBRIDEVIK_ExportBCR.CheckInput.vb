@@ -39,7 +39,7 @@ Private Function CheckInput() As Boolean
 110:        Exit Function
         End If
 
-130:    If (objProject.ActiveWindow.TopPane.View.Screen <> 5 And objProject.ActiveWindow.TopPane.View.Screen <> 1) Then
+130:    If (objProject.ActiveWindow.TopPane.View.Screen <> PjViewScreen.pjTaskSheet And objProject.ActiveWindow.TopPane.View.Screen <> PjViewScreen.pjGantt) Then
 140:        MsgBox("The active project is not currently in a task-based view, and the utility cannot proceed. Please check your view to ensure filters can be applied.", vbCritical, sApp)
 150:        SetStat("")
 160:        CheckInput = False

@@ -41,7 +41,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 260:            If vIssue Is Nothing Then
 270:                GoTo SkipTask
                     'Skip inactive tasks in MS Project Professional
-                ElseIf (CLng(objProject.version) >= 14 And objProject.Edition = 1) AndAlso Not CObj(vIssue).Active Then
+                ElseIf (CLng(objProject.version) >= 14 And objProject.Edition = PjEditionType.pjEditionProfessional) AndAlso Not CObj(vIssue).Active Then
 280:                GoTo SkipTask
                 Else
 290:                If InStr(vIssue.GetField(objProject.FieldNametoFieldConstant(BCRFLD)), Me.txtBCRNum.Text) > 0 Then
