@@ -14,15 +14,15 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 50:     Dim sOutNumSumNew As String
 60:     Dim sCASum As String
 70:     Dim sPackageIDSum As String
-80:     Dim sPackDetail As String
+80:     Dim sPackageEVT As String
 90:     Dim lPackDetailsID As Long = 0
 100:
 110:    Dim bPackageMilestones As Boolean = False
         'Initialize variable
-120:    Dim sPackageSum As String = "Unused"
+120:    Dim sMilestoneSumOutline As String = "Unused"
         'Dictionary of evts by packge id
 130:    Dim dicEVTs As New Dictionary(Of String, String)
-140:    Dim sChkPackageId As String = ""
+140:    Dim sReportedPackageIds As String = ""
 150:
 160:
 170:    Try
@@ -56,15 +56,15 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 360:                        dicEVTs(sPID) = sEVT
 370:
                     ElseIf dicEVTs.ContainsKey(sPID) AndAlso Not dicEVTs(sPID) = "" And Not sEVT = "" Then
-                        'does the chkpackageid exist?
-380:                        If InStr(sChkPackageId, sPID & "|") = 0 Then
+                        'has this package already been reported?
+380:                        If InStr(sReportedPackageIds, sPID & "|") = 0 Then
 390:                            ReDim Preserve LogicIssues(lErrorCount)
 400:                            LogicIssues(lErrorCount).ID = -1
 410:                            LogicIssues(lErrorCount).UID = -1
 420:                            LogicIssues(lErrorCount).Type = "ERROR"
 430:                            LogicIssues(lErrorCount).Cause = "Package ID [" & sPID & "] has multiple EVTs assigned."
 440:                            lErrorCount = lErrorCount + 1
-450:                            sChkPackageId = sChkPackageId & sPID & "|"
+450:                            sReportedPackageIds = sReportedPackageIds & sPID & "|"
 460:
                         End If
 470:                        GoTo SkipTask
@@ -262,12 +262,12 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 2100:                               GoTo SkipTask
                             End If
 2120:                           lSumID = vIssue.ID + 1
-                            sPackageSum = "Unused"
+                            sMilestoneSumOutline = "Unused"
 2130:                           sOutNumSumNew = vIssue.OutlineNumber & "."
 2140:                           sCASum = vIssue.GetField(objProject.FieldNametoFieldConstant(CAFLD))
 2150:                           sPackageIDSum = vIssue.GetField(objProject.FieldNametoFieldConstant(WPFLD))
-2160:                           sPackDetail = UCase(vIssue.GetField(objProject.fieldnametofieldconstant(EVTFLD)))
-2170:                           If sPackDetail = "MW" Or sPackDetail = "MWPC" Then
+2160:                           sPackageEVT = UCase(vIssue.GetField(objProject.fieldnametofieldconstant(EVTFLD)))
+2170:                           If sPackageEVT = "MW" Or sPackageEVT = "MWPC" Then
 2180:                               bPackageMilestones = False
 2190:
                             Else
@@ -314,8 +314,8 @@ Partial Public Class frmBRIDEVIK_ExportBCR
 2460:
                                 End If
                                 'Check overall for milestones on summaries-- if any detail is a milestone then set bPackageMilestones to true
-2470:                               If sPackDetail = "MWPC" Or sPackDetail = "MW" Then
-2480:                                   If Not sPackageSum = "Unused" And sPackageSum <> objProject.ActiveProject.Tasks(lSumID).OutlineNumber Then
+2470:                               If sPackageEVT = "MWPC" Or sPackageEVT = "MW" Then
+2480:                                   If Not sMilestoneSumOutline = "Unused" And sMilestoneSumOutline <> objProject.ActiveProject.Tasks(lSumID).OutlineNumber Then
 2490:                                       lSumID = lSumID + 1
 2500:                                       If lSumID > objProject.ActiveProject.Tasks.Count Then Exit Do
 2510:                                       Continue Do
@@ -334,7 +334,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
                                     End If
 2540:                                   If objProject.ActiveProject.Tasks(lSumID).Summary Then
 2550:                                       If IsMilestone(objProject.ActiveProject.Tasks(lSumID).ID) Then
-2560:                                           sPackageSum = objProject.ActiveProject.Tasks(lSumID).OutlineNumber
+2560:                                           sMilestoneSumOutline = objProject.ActiveProject.Tasks(lSumID).OutlineNumber
 2570:                                           lPackDetailsID = lSumID + 1
 2580:                                           Do While objProject.ActiveProject.Tasks(lPackDetailsID) Is Nothing OrElse InStr(objProject.ActiveProject.Tasks(lPackDetailsID).OutlineNumber, objProject.ActiveProject.Tasks(lSumID).OutlineNumber & ".") > 0
 2590:                                               If Not objProject.ActiveProject.Tasks(lPackDetailsID) Is Nothing AndAlso IsMilestone(objProject.ActiveProject.Tasks(lPackDetailsID).ID) Then
