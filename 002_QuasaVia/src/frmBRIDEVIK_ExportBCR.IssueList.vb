@@ -200,11 +200,7 @@ Partial Public Class frmBRIDEVIK_ExportBCR
   ''' in any order.
   ''' </summary>
   Private Function CompareIssueListID(logicissue1 As LogicIssue, logicissue2 As LogicIssue) As Integer
-    Dim iCompare As Integer
-
-    iCompare = logicissue1.ID.CompareTo(logicissue2.ID)
-
-    Return iCompare
+    Return logicissue1.ID.CompareTo(logicissue2.ID)
 
   End Function
 
