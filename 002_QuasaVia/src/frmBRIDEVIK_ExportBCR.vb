@@ -19,9 +19,6 @@ Partial Public Class frmBRIDEVIK_ExportBCR
     Private Const AllowedEVTS As String = "PP|0/100|25/75|40/60|50/50|PC|LOE|MW|BE|AE|MWPC"
 
     Private objProject As Object
-    ''' <summary>
-    ''' Reset at the start so an earlier failed run does not block this one.
-    ''' </summary>
     Private BCRFLD As String
     Private CAFLD As String
     Private WPFLD As String
@@ -35,6 +32,9 @@ Partial Public Class frmBRIDEVIK_ExportBCR
     Private sProfTag As String
     Private oFilterTasks As MSProject.Tasks
     Private sUserFilter As String
+    ''' <summary>
+    ''' Reset at the start so an earlier failed run does not block this one.
+    ''' </summary>
     Private bContinueExport As Boolean
 
     Public Sub New()
