@@ -274,7 +274,7 @@ Public Class frmNavTasks
 
 380:
                 ' Only types above ALAP carry a constraint date. ASAP and ALAP show an empty cell.
-                If objSelectTask.ConstraintType > 1 Then
+                If objSelectTask.ConstraintType > MSP.PjConstraint.pjALAP Then
 390:
                     .Cells("CCol_ConstrDate").Value = objProject.DateFormat(objSelectTask.ConstraintDate, iUserDateFmt)
 400:
@@ -334,7 +334,7 @@ Public Class frmNavTasks
                         .Cells("PCol_Constr").Value = ConstrType(TaskDependency.From.ConstraintType)
 
 620:
-                        If TaskDependency.From.ConstraintType > 1 Then
+                        If TaskDependency.From.ConstraintType > MSP.PjConstraint.pjALAP Then
 630:
                             .Cells("PCol_ConstrDate").Value = objProject.DateFormat(TaskDependency.From.ConstraintDate, iUserDateFmt)
 640:
@@ -590,7 +590,7 @@ Public Class frmNavTasks
                         .Cells("SCol_Constr").Value = ConstrType(TaskDependency.To.ConstraintType)
 
 1710:
-                        If TaskDependency.To.ConstraintType > 1 Then
+                        If TaskDependency.To.ConstraintType > MSP.PjConstraint.pjALAP Then
 1720:
                             .Cells("SCol_ConstrDate").Value = objProject.DateFormat(TaskDependency.To.ConstraintDate, iUserDateFmt)
 1730:
@@ -842,8 +842,8 @@ Public Class frmNavTasks
     ''' </summary>
     Private Function CheckforTaskView() As Boolean
         Dim bReturn As Boolean = True
-        If objProject.ActiveWindow.TopPane.View().Screen = 5 Or
-           objProject.ActiveWindow.TopPane.View().Screen = 1 Then
+        If objProject.ActiveWindow.TopPane.View().Screen = MSP.PjViewScreen.pjTaskSheet Or
+           objProject.ActiveWindow.TopPane.View().Screen = MSP.PjViewScreen.pjGantt Then
             objProject.WindowActivate(, , True)
         Else
             bReturn = False
@@ -1655,7 +1655,7 @@ Public Class frmNavTasks
     ''' </summary>
     Private Sub objProject_WindowSelectionChange(Window As Microsoft.Office.Interop.MSProject.Window, sel As Microsoft.Office.Interop.MSProject.Selection, selType As Object) Handles objProject.WindowSelectionChange
         'Bypass if not in Gantt Chart
-        If (objProject.ActiveWindow.ActivePane.View().Screen = 5 Or objProject.ActiveWindow.ActivePane.View().Screen = 1) AndAlso
+        If (objProject.ActiveWindow.ActivePane.View().Screen = MSP.PjViewScreen.pjTaskSheet Or objProject.ActiveWindow.ActivePane.View().Screen = MSP.PjViewScreen.pjGantt) AndAlso
             Not objProject.ActiveSelection Is Nothing AndAlso
             Not objProject.ActiveSelection.Tasks Is Nothing AndAlso
             objProject.ActiveSelection.Tasks.Count = 1 And Me.Created AndAlso
@@ -1675,7 +1675,7 @@ Public Class frmNavTasks
     Private Sub dgvPred_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvPred.CellContentClick
         If TypeOf dgvPred.Columns(e.ColumnIndex) Is DataGridViewLinkColumn Then
             'Validate that selection is in the Task Pane
-            If objProject.ActiveWindow.TopPane.View().Screen = 5 Or objProject.ActiveWindow.TopPane.View().Screen = 1 Then
+            If objProject.ActiveWindow.TopPane.View().Screen = MSP.PjViewScreen.pjTaskSheet Or objProject.ActiveWindow.TopPane.View().Screen = MSP.PjViewScreen.pjGantt Then
                 ' A RowIndex of -1 is the header row.
                 If Not e.RowIndex = -1 Then
                     ' History and grids change only when SelectTaskID confirms the task was
@@ -1694,7 +1694,7 @@ Public Class frmNavTasks
     Private Sub dgvSucc_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvSucc.CellContentClick
         'Validate that selection is in the Task Pane
         If TypeOf dgvSucc.Columns(e.ColumnIndex) Is DataGridViewLinkColumn Then
-            If objProject.ActiveWindow.TopPane.View().Screen = 5 Or objProject.ActiveWindow.TopPane.View().Screen = 1 Then
+            If objProject.ActiveWindow.TopPane.View().Screen = MSP.PjViewScreen.pjTaskSheet Or objProject.ActiveWindow.TopPane.View().Screen = MSP.PjViewScreen.pjGantt Then
                 If Not e.RowIndex = -1 Then
                     IgnoreProjEvents = True
                     If SelectTaskID(CStr(dgvSucc.Rows(e.RowIndex).Cells("SCol_UID").Value), , True) Then
@@ -1709,7 +1709,7 @@ Public Class frmNavTasks
 
     Private Sub dgvPred_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvPred.CellDoubleClick
         'Validate that selection is in the Task Pane
-        If objProject.ActiveWindow.TopPane.View().Screen = 5 Or objProject.ActiveWindow.TopPane.View().Screen = 1 Then
+        If objProject.ActiveWindow.TopPane.View().Screen = MSP.PjViewScreen.pjTaskSheet Or objProject.ActiveWindow.TopPane.View().Screen = MSP.PjViewScreen.pjGantt Then
             If Not e.RowIndex = -1 Then
                 IgnoreProjEvents = True
                 If SelectTaskID(CStr(dgvPred.Rows(e.RowIndex).Cells("PCol_UID").Value), , True) Then
@@ -1723,7 +1723,7 @@ Public Class frmNavTasks
 
     Private Sub dgvSucc_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvSucc.CellDoubleClick
         'Validate that selection is in the Task Pane
-        If objProject.ActiveWindow.TopPane.View().Screen = 5 Or objProject.ActiveWindow.TopPane.View().Screen = 1 Then
+        If objProject.ActiveWindow.TopPane.View().Screen = MSP.PjViewScreen.pjTaskSheet Or objProject.ActiveWindow.TopPane.View().Screen = MSP.PjViewScreen.pjGantt Then
             If Not e.RowIndex = -1 Then
                 IgnoreProjEvents = True
                 If SelectTaskID(CStr(dgvSucc.Rows(e.RowIndex).Cells("SCol_UID").Value), , True) Then
