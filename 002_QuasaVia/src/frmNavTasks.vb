@@ -421,14 +421,14 @@ Public Class frmNavTasks
                             ' DateDifference returns working minutes, which MinsToDays turns into
                             ' days. For example, 960 minutes at 8 hours per day shows as 2. The
                             ' sign follows the order of the two dates.
-                            NewRow.Cells("PCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(CDate(dGapDate), objSelectTask.Finish)))
+                            NewRow.Cells("PCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(dGapDate, objSelectTask.Finish)))
 
                             'Out of Sequence Flag
 920:
                             ' The flag is set only when the driving date is later. Other rows keep
                             ' an empty image cell, which draws nothing because NullValue is
                             ' cleared in SetInitialFormatting.
-                            If CDate(dGapDate) > objSelectTask.Finish Then
+                            If dGapDate > objSelectTask.Finish Then
 930:
                                 NewRow.Cells("PCol_OOS").Value = My.Resources.SeqFlag
 940:
@@ -466,9 +466,9 @@ Public Class frmNavTasks
 1100:
                             End If
 1110:
-                            NewRow.Cells("PCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(CDate(dGapDate), CDate(objSelectTask.Start))))
+                            NewRow.Cells("PCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(dGapDate, CDate(objSelectTask.Start))))
 1120:
-                            If CDate(dGapDate) > objSelectTask.Start Then
+                            If dGapDate > objSelectTask.Start Then
 1130:
                                 NewRow.Cells("PCol_OOS").Value = My.Resources.SeqFlag
 1140:
@@ -507,9 +507,9 @@ Public Class frmNavTasks
 1300:
                             End If
 1310:
-                            NewRow.Cells("PCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(CDate(dGapDate), CDate(objSelectTask.Finish))))
+                            NewRow.Cells("PCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(dGapDate, CDate(objSelectTask.Finish))))
 1320:
-                            If CDate(dGapDate) > objSelectTask.Finish Then
+                            If dGapDate > objSelectTask.Finish Then
 1330:
                                 NewRow.Cells("PCol_OOS").Value = My.Resources.SeqFlag
 1340:
@@ -547,9 +547,9 @@ Public Class frmNavTasks
 1500:
                             End If
 1510:
-                            NewRow.Cells("PCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(CDate(dGapDate), CDate(objSelectTask.Start))))
+                            NewRow.Cells("PCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(dGapDate, CDate(objSelectTask.Start))))
 1520:
-                            If CDate(dGapDate) > objSelectTask.Start Then
+                            If dGapDate > objSelectTask.Start Then
 1530:
                                 NewRow.Cells("PCol_OOS").Value = My.Resources.SeqFlag
 1540:
@@ -670,9 +670,9 @@ Public Class frmNavTasks
 2010:
                             End If
 2020:
-                            NewRow.Cells("SCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(CDate(dGapDate), CDate(TaskDependency.To.Finish))))
+                            NewRow.Cells("SCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(dGapDate, CDate(TaskDependency.To.Finish))))
 2030:
-                            If CDate(dGapDate) > TaskDependency.To.Finish Then
+                            If dGapDate > TaskDependency.To.Finish Then
 2040:
                                 NewRow.Cells("SCol_OOS").Value = My.Resources.SeqFlag
 2050:
@@ -710,9 +710,9 @@ Public Class frmNavTasks
 2210:
                             End If
 2220:
-                            NewRow.Cells("SCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(CDate(dGapDate), CDate(TaskDependency.To.Start))))
+                            NewRow.Cells("SCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(dGapDate, CDate(TaskDependency.To.Start))))
 2230:
-                            If CDate(dGapDate) > TaskDependency.To.Start Then
+                            If dGapDate > TaskDependency.To.Start Then
 2240:
                                 NewRow.Cells("SCol_OOS").Value = My.Resources.SeqFlag
 2250:
@@ -751,9 +751,9 @@ Public Class frmNavTasks
                             End If
 
 2420:
-                            NewRow.Cells("SCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(CDate(dGapDate), CDate(TaskDependency.To.Finish))))
+                            NewRow.Cells("SCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(dGapDate, CDate(TaskDependency.To.Finish))))
 2430:
-                            If CDate(dGapDate) > TaskDependency.To.Finish Then
+                            If dGapDate > TaskDependency.To.Finish Then
 2440:
                                 NewRow.Cells("SCol_OOS").Value = My.Resources.SeqFlag
 2450:
@@ -792,9 +792,9 @@ Public Class frmNavTasks
                             End If
 
 2620:
-                            NewRow.Cells("SCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(CDate(dGapDate), CDate(TaskDependency.To.Start))))
+                            NewRow.Cells("SCol_Gap").Value = MinsToDays(CDbl(objProject.DateDifference(dGapDate, CDate(TaskDependency.To.Start))))
 2630:
-                            If CDate(dGapDate) > TaskDependency.To.Start Then
+                            If dGapDate > TaskDependency.To.Start Then
 2640:
                                 NewRow.Cells("SCol_OOS").Value = My.Resources.SeqFlag
 2650:
@@ -878,13 +878,11 @@ Public Class frmNavTasks
 
     End Sub
 
-    Private Function MinsToDays(ByVal lMinutes As Double) As Double
+    Private Function MinsToDays(ByVal dMinutes As Double) As Double
 
-        Dim dTemp As Double
         ' Project durations are in minutes. Example: at 8 hours per day, 480 gives 1 and -240
         ' gives -0.5.
-        dTemp = lMinutes / (objProject.ActiveProject.HoursPerDay * 60)
-        Return dTemp
+        Return dMinutes / (objProject.ActiveProject.HoursPerDay * 60)
 
     End Function
 
@@ -1335,7 +1333,7 @@ Public Class frmNavTasks
                 ' While rows overflow, the right margin is cut by one scrollbar width so the
                 ' scrollbar sits where the margin was. Example: a margin of 20 with a 17-pixel
                 ' scrollbar becomes 3, then returns to 20 once the rows fit.
-                mPadding = CType(dgvPred.Margin, Padding)
+                mPadding = dgvPred.Margin
 
 70:
                 mPadding.Right += CInt(mScrollBarWidth)
