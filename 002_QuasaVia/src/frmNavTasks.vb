@@ -60,7 +60,7 @@ Public Class frmNavTasks
     ''' below it.
     ''' </summary>
     Private Const MINTLPROWHEIGHT As Integer = 75
-    Private Const MAXTLPROWHEIGHT As Integer = 145
+    Private Const MINLOWERROWSHEIGHT As Integer = 145
 
 #Region "Form Events"
 
@@ -1970,7 +1970,7 @@ Public Class frmNavTasks
 #Region "Mouse Resize Datagrid Rows"
     Private Sub TableLayoutPanel1_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles TableLayoutPanel1.MouseMove
         Dim rowHeight As Double
-        Dim totalHeight As Double
+        Dim maxRowHeight As Double
         Dim total As Double
 
         rowHeight = TableLayoutPanel1.GetRowHeights()(0)
@@ -1983,21 +1983,21 @@ Public Class frmNavTasks
         End If
 
         If tlpResizing Then
-            For Each Height As Integer In TableLayoutPanel1.GetRowHeights()
-                total += Height
+            For Each iHeight As Integer In TableLayoutPanel1.GetRowHeights()
+                total += iHeight
             Next
             ' The top row may grow only until 145 pixels remain for the rest. Example: rows
             ' totalling 307 allow at most 162.
-            totalHeight = total - MAXTLPROWHEIGHT
+            maxRowHeight = total - MINLOWERROWSHEIGHT
             'Set Row to Absolute and set height
             TableLayoutPanel1.RowStyles(0).SizeType = SizeType.Absolute
 
-            If e.Y >= MINTLPROWHEIGHT And e.Y <= totalHeight Then
+            If e.Y >= MINTLPROWHEIGHT And e.Y <= maxRowHeight Then
                 TableLayoutPanel1.RowStyles(0).Height = e.Y
             ElseIf e.Y < MINTLPROWHEIGHT Then
                 TableLayoutPanel1.RowStyles(0).Height = MINTLPROWHEIGHT
-            ElseIf e.Y > totalHeight Then
-                TableLayoutPanel1.RowStyles(0).Height = totalHeight
+            ElseIf e.Y > maxRowHeight Then
+                TableLayoutPanel1.RowStyles(0).Height = maxRowHeight
             End If
         End If
 
