@@ -270,7 +270,7 @@ Public Class frmOthSettings
     Private Sub PopulateDropDowns()
         Dim lIndex As Integer
         Dim key As Microsoft.Win32.RegistryKey
-        Dim sKeyNames As String
+        Dim sKeyName As String
 
         Dim lVerLevel As Integer = 10
 
@@ -340,13 +340,13 @@ Public Class frmOthSettings
             End If
 
             lVerLevel = 240
-            For Each sKeyNames In key.GetSubKeyNames
+            For Each sKeyName In key.GetSubKeyNames
                 lVerLevel = 250
                 ' Only "Profile: " sections with a non-empty name become profiles, which leaves
                 ' out the LastUsedProf section.
-                If InStr(sKeyNames, PROFTAG) > 0 And Len(Replace(sKeyNames, PROFTAG, "")) > 0 Then
+                If InStr(sKeyName, PROFTAG) > 0 And Len(Replace(sKeyName, PROFTAG, "")) > 0 Then
                     lVerLevel = 260
-                    cbProfile.Items.Add(Replace(sKeyNames, PROFTAG, ""))
+                    cbProfile.Items.Add(Replace(sKeyName, PROFTAG, ""))
                     lVerLevel = 270
                 End If
                 lVerLevel = 280
@@ -544,7 +544,7 @@ Public Class frmOthSettings
     End Sub
 
     Private Function GetFieldDisplayText(ByVal sField As String) As String
-        Dim strTemp As String
+        Dim sCustomName As String
         Dim lVerLevel As Integer
 
         lVerLevel = 10
@@ -555,11 +555,11 @@ Public Class frmOthSettings
             ' objProject is late bound, so these calls resolve at run time.
             ' FieldNameToFieldConstant maps a name like "Text5" to its field constant, and
             ' CustomFieldGetName returns the field's custom name, empty when none is set.
-            strTemp = objProject.CustomFieldGetName(objProject.FieldNameToFieldConstant(sField))
+            sCustomName = objProject.CustomFieldGetName(objProject.FieldNameToFieldConstant(sField))
             lVerLevel = 40
-            If strTemp <> "" Then
+            If sCustomName <> "" Then
                 lVerLevel = 50
-                GetFieldDisplayText = sField & " (" & strTemp & ")"
+                GetFieldDisplayText = sField & " (" & sCustomName & ")"
                 lVerLevel = 60
             Else
                 lVerLevel = 70
@@ -975,25 +975,25 @@ Public Class frmOthSettings
 
     Private Function ProfExists(ByVal sProfileName As String)
         ' This checks to see if there is already a profile by that name
-        Dim lKE As Microsoft.Win32.RegistryKey
+        Dim settingsKey As Microsoft.Win32.RegistryKey
         Dim keyname As String
 
         ProfExists = False
         ' A profile listed but not saved yet has no registry key, and its name is taken too.
         If cbProfile.FindStringExact(sProfileName) <> -1 Then Return True
 
-        lKE = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\VB and VBA Program Settings\SharedFlds_OthUtils")
-        If Not lKE Is Nothing Then
+        settingsKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\VB and VBA Program Settings\SharedFlds_OthUtils")
+        If Not settingsKey Is Nothing Then
 
-            For Each keyname In lKE.GetSubKeyNames()
+            For Each keyname In settingsKey.GetSubKeyNames()
                 ' The prefix is added here, so callers pass the bare profile name.
                 If (PROFTAG & sProfileName) = keyname Then
                     ProfExists = True
-                    lKE.Close()
+                    settingsKey.Close()
                     GoTo localexit
                 End If
             Next
-            lKE.Close()
+            settingsKey.Close()
         End If
 
 localexit:
