@@ -895,16 +895,16 @@ DisplayError:
         '***Local Variables***
         Dim tskCur As MSP.Task
         Dim fMilestone As MSP.Task
-        Dim sEVT As String
+        Dim sMileID As String
         Dim sWP As String
-        Dim sMul As String
+        Dim sEVT As String
         Dim fCAMPC As Single
         Dim sCost As String
         Dim iError As Integer
         Dim dHighestActualFini As Date
         Dim bCheckMilFinish As Boolean
-        Dim DelimString As String
-        Dim sDateFormat As String
+        Dim sCsvRows As String
+        Dim sPrevCost As String
         Dim sActualStart As String
         Dim sActualFinish As String
         Dim dicCodeRows As New Dictionary(Of String, String)
@@ -928,7 +928,7 @@ DisplayError:
         bCheckMilFinish = True
 110:
 120:
-        sDateFormat = ""
+        sPrevCost = ""
 130:
         sActualStart = ""
 140:
@@ -966,23 +966,21 @@ DisplayError:
 300:
                     sWP = tskCur.GetField(CInt(lWorkPackageFld))
 310:
-                    ' In this routine sEVT holds the Milestone ID field and sMul holds the EVT
-                    ' code.
-                    sEVT = tskCur.GetField(CInt(lMileIDFld))
+                    sMileID = tskCur.GetField(CInt(lMileIDFld))
 320:
-                    sMul = tskCur.GetField(CInt(lEVTFld))
+                    sEVT = tskCur.GetField(CInt(lEVTFld))
                     'Check for valid EVT.
 330:
-                    If sMul <> "" AndAlso Array.IndexOf(Split(AllowedEVTS, "|"), sMul) = -1 Then
+                    If sEVT <> "" AndAlso Array.IndexOf(Split(AllowedEVTS, "|"), sEVT) = -1 Then
 340:
                         iError = iError + 1
 350:
-                        InsertExpErr("Task UID [" & tskCur.UniqueID & "]: The assigned earned value technique of '" & sMul & "' is invalid", iError)
+                        InsertExpErr("Task UID [" & tskCur.UniqueID & "]: The assigned earned value technique of '" & sEVT & "' is invalid", iError)
 360:
                     Else
                         'Check to make sure any Milestone with a "MW" or "MWPC" is in fact a summary task...
 380:
-                        If sMul = "MW" Or sMul = "MWPC" Then
+                        If sEVT = "MW" Or sEVT = "MWPC" Then
 390:
                             ' The previous MW/MWPC summary's Actual Finish must equal the latest
                             ' Actual Finish among its detail milestones. This check is skipped
@@ -1054,7 +1052,7 @@ DisplayError:
                         End If
 710:
                         ' An MW task without an Actual Finish exports 0, matching the MPM export.
-                        If sActualFinish = "" And sMul = "MW" And fCAMPC <> 0 Then
+                        If sActualFinish = "" And sEVT = "MW" And fCAMPC <> 0 Then
 720:
                             fCAMPC = 0
 730:
@@ -1112,17 +1110,17 @@ DisplayError:
 990:
                                 InsertExpErr("Task UID [" & tskCur.UniqueID & "]: Cost Contract Code field didn't contain a value.", iError)
 1000:
-                            ElseIf sCost <> sDateFormat And sDateFormat <> "" Then
+                            ElseIf sCost <> sPrevCost And sPrevCost <> "" Then
                                 'All the output CSV's are gathered first and printed at end, so this code will only trigger for changing CC Codes to gather the rows per code
 1010:
-                                dicCodeRows(sDateFormat) = DelimString
+                                dicCodeRows(sPrevCost) = sCsvRows
 1050:
-                                DelimString = ""
-                                If dicCodeRows.ContainsKey(sCost) Then DelimString = dicCodeRows(sCost)
+                                sCsvRows = ""
+                                If dicCodeRows.ContainsKey(sCost) Then sCsvRows = dicCodeRows(sCost)
 1060:
 1070:
                             End If
-                            sDateFormat = sCost
+                            sPrevCost = sCost
 1080:
                         End If
                         'Perform validation now as all these rows must be checked when exporting to the 2.0 import format
@@ -1130,7 +1128,7 @@ DisplayError:
                         ' Start/finish consistency is checked for start/stop EVTs and for any task
                         ' with a nonzero Milestone ID. A CAM % of 100 requires an Actual Finish,
                         ' and an Actual Finish requires 100.
-                        If RequiresStartStopMilestones(sMul) Or ((sEVT <> "") And (sEVT <> "0")) Then
+                        If RequiresStartStopMilestones(sEVT) Or ((sMileID <> "") And (sMileID <> "0")) Then
 1100:
                             If IsDate(tskCur.ActualStart) = False And fCAMPC > 0 Then
 1110:
@@ -1158,7 +1156,7 @@ DisplayError:
                         'If it's a milestone, check for Milestone Weight...
 1220:
                         ' A milestone needs a weight other than "0" or empty.
-                        If (sEVT <> "") And (sEVT <> "0") Then
+                        If (sMileID <> "") And (sMileID <> "0") Then
 1230:
                             If tskCur.GetField(CInt(lMileWgtFld)) = "0" Or tskCur.GetField(CInt(lMileWgtFld)) = "" Then
 1240:
@@ -1283,7 +1281,7 @@ DisplayError:
                         ' Rows are unquoted: WP, Milestone ID, Start, Finish, Actual Start, Actual
                         ' Finish, CAM %, with dates as yyyy-MM-dd and actual dates empty when
                         ' unset. No header row is written.
-                        DelimString = DelimString & sWP & "," & sEVT & "," & Format(tskCur.Start, "yyyy-MM-dd") & "," & Format(tskCur.Finish, "yyyy-MM-dd") & "," & sActualStart & "," & sActualFinish & "," & CStr(fCAMPC) & vbNewLine
+                        sCsvRows = sCsvRows & sWP & "," & sMileID & "," & Format(tskCur.Start, "yyyy-MM-dd") & "," & Format(tskCur.Finish, "yyyy-MM-dd") & "," & sActualStart & "," & sActualFinish & "," & CStr(fCAMPC) & vbNewLine
 1790:
                     End If
                 End If
@@ -1304,7 +1302,7 @@ GetNextTask:
 1810:
                 If lCONTGRPINGFld <> -1 Then
 1820:
-                    dicCodeRows(sCost) = DelimString
+                    dicCodeRows(sCost) = sCsvRows
                     For Each sCost In dicCodeRows.Keys
                         StatusBar("Exporting file for Cost Contract Code [" & sCost & "]")
                         File.WriteAllText(objProject.ActiveProject.path & "\[" & sCost & "] " & Path.GetFileNameWithoutExtension(objProject.ActiveProject.Name) & "-BRIDEVIK_STATUS.csv", dicCodeRows(sCost))
@@ -1312,7 +1310,7 @@ GetNextTask:
 1830:
                 Else
 1840:
-                    File.WriteAllText(objProject.ActiveProject.path & "\" & Path.GetFileNameWithoutExtension(objProject.ActiveProject.Name) & "-BRIDEVIK_STATUS.csv", DelimString)
+                    File.WriteAllText(objProject.ActiveProject.path & "\" & Path.GetFileNameWithoutExtension(objProject.ActiveProject.Name) & "-BRIDEVIK_STATUS.csv", sCsvRows)
 1850:
                 End If
 1860:
