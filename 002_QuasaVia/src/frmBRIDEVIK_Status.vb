@@ -1352,13 +1352,13 @@ GetNextTask:
 60:
         Dim sWP As String
 70:
-        Dim sTemp As String
+        Dim sMileStem As String
 80:
-        Dim sStartActual As String
+        Dim sStartMileID As String
 90:
-        Dim sFinishActual As String
+        Dim sFinishMileID As String
 100:
-        Dim lUID As Long
+        Dim lMileID As Long
 110:
         Dim dblCAMPC As Double
 120:
@@ -1389,13 +1389,13 @@ GetNextTask:
         Dim iCostCol As Integer
         Dim sInCostGroup As String = ""
 250:
-        Dim sCAMPCFormula As String = ""
+        Dim sPCCostGroups As String = ""
 260:
-        Dim sPasteData As String
+        Dim sFilePath As String
         Dim sComplete As Object
         Dim sQuote As String
-        Dim sTestDate As String
-        Dim sSingleCost As String
+        Dim sPeriod As String
+        Dim sFilePrefix As String
         Dim sFullCost As String
 270:
 280:
@@ -1481,7 +1481,7 @@ GetNextTask:
                 ' Milestone ID field.
                 If IsNumeric(objTask.GetField(lMileIDFld)) Then
 600:
-                    lUID = CLng(objTask.GetField(lMileIDFld))
+                    lMileID = CLng(objTask.GetField(lMileIDFld))
 610:
                 Else
 620:
@@ -1524,11 +1524,11 @@ GetNextTask:
                 ' 1211.
                 If InStr(sWP, "-") <> 0 Then
 800:
-                    sTemp = Split(sWP, "-")(UBound(Split(sWP, "-")))
+                    sMileStem = Split(sWP, "-")(UBound(Split(sWP, "-")))
 810:
                 Else
 820:
-                    sTemp = ""
+                    sMileStem = ""
 830:
                 End If
 840:
@@ -1576,7 +1576,7 @@ GetNextTask:
                 ' the matching actual date exists, not on CAM %.
                 If RequiresStartStopMilestones(sEVT) Then
 1050:
-                    If sTemp = "" Then
+                    If sMileStem = "" Then
 1060:
                         iError = iError + 1
 1070:
@@ -1585,9 +1585,9 @@ GetNextTask:
                         GoTo GetNextTask
                     End If
 1100:
-                    sStartActual = sTemp & "-S"
+                    sStartMileID = sMileStem & "-S"
 1110:
-                    sFinishActual = sTemp & "-C"
+                    sFinishMileID = sMileStem & "-C"
                     'Check on summary level %Complete
 1120:
                     If sEVT = "PC" Then bdoPC = True
@@ -1606,7 +1606,7 @@ GetNextTask:
 1190:
                     VarData(iUIDCount, iWPCol) = sWP
 1200:
-                    VarData(iUIDCount, iUIDCol) = sStartActual
+                    VarData(iUIDCount, iUIDCol) = sStartMileID
 1210:
                     VarData(iUIDCount, iSDCol) = objProject.DateFormat(objTask.Start.Date, 20)
 1220:
@@ -1644,7 +1644,7 @@ GetNextTask:
 1370:
                     VarData(iUIDCount, iWPCol) = sWP
 1380:
-                    VarData(iUIDCount, iUIDCol) = sFinishActual
+                    VarData(iUIDCount, iUIDCol) = sFinishMileID
 1390:
                     VarData(iUIDCount, iSDCol) = objProject.DateFormat(objTask.Finish.Date, 20)
 1400:
@@ -1704,9 +1704,9 @@ GetNextTask:
 1650:
                         If lCONTGRPINGFld <> -1 Then
 1660:
-                            If InStr(sCAMPCFormula, "[" & sCost & "]") = 0 Then
+                            If InStr(sPCCostGroups, "[" & sCost & "]") = 0 Then
 1670:
-                                sCAMPCFormula = sCAMPCFormula & "[" & sCost & "]"
+                                sPCCostGroups = sPCCostGroups & "[" & sCost & "]"
 1680:
                             End If
 1690:
@@ -1714,7 +1714,7 @@ GetNextTask:
 1700:
                     End If
 1710:
-                ElseIf lUID <> 0 And sTemp <> "" Then
+                ElseIf lMileID <> 0 And sMileStem <> "" Then
 1720:
                     If lCONTGRPINGFld <> -1 Then
 1730:
@@ -1730,7 +1730,7 @@ GetNextTask:
 1780:
                     VarData(iUIDCount, iWPCol) = sWP
 1790:
-                    VarData(iUIDCount, iUIDCol) = lUID
+                    VarData(iUIDCount, iUIDCol) = lMileID
 1800:
                     VarData(iUIDCount, iSDCol) = objProject.DateFormat(objTask.Finish.Date, 20)
 1810:
@@ -1832,15 +1832,15 @@ GetNextTask:
 2250:
                 If lCONTGRPINGFld <> -1 Then
 2260:
-                    sSingleCost = "{" & sFullCost & "} "
+                    sFilePrefix = "{" & sFullCost & "} "
 2270:
                 Else
 2280:
-                    sSingleCost = sFullCost
+                    sFilePrefix = sFullCost
 2290:
                 End If
 2300:
-                sPasteData = objProject.ActiveProject.path & "\" & sSingleCost & Path.GetFileNameWithoutExtension(objProject.ActiveProject.name) & "-MST_STATUS.csv"
+                sFilePath = objProject.ActiveProject.path & "\" & sFilePrefix & Path.GetFileNameWithoutExtension(objProject.ActiveProject.name) & "-MST_STATUS.csv"
 2310:
                 For j = 1 To iUIDCount
 2320:
@@ -1869,7 +1869,7 @@ GetNextTask:
 2420:
                 ' File.WriteAllText replaces any existing file of the same name. Each contract
                 ' code gets its own file, built only from rows whose column 6 equals that code.
-                File.WriteAllText(sPasteData, sComplete)
+                File.WriteAllText(sFilePath, sComplete)
                 sComplete = ""
 2430:
             End While
@@ -1884,7 +1884,7 @@ GetNextTask:
                 sComplete = ""
 2480:
 2490:
-                sPasteData = ""
+                sFilePath = ""
 2500:
                 sQuote = """"
 2510:
@@ -1894,35 +1894,35 @@ GetNextTask:
                 ' which fails the six-digit check at 1518 unless the user replaces it.
                 If IsDate(objProject.ActiveProject.StatusDate) Then
 2540:
-                    sTestDate = Format(objProject.ActiveProject.StatusDate, "yyyyMM")
+                    sPeriod = Format(objProject.ActiveProject.StatusDate, "yyyyMM")
 2550:
                 Else
 2560:
-                    sTestDate = "YYYYMM"
+                    sPeriod = "YYYYMM"
 2570:
                 End If
 2580:
-                sTestDate = InputBox("Please enter the Status Period in YYYYMM format", "Status Period for BCWP", sTestDate)
+                sPeriod = InputBox("Please enter the Status Period in YYYYMM format", "Status Period for BCWP", sPeriod)
 2590:
                 ' A cancelled InputBox returns an empty string, so it also lands in the "not
                 ' generated" branch. The MST files have already been written by then.
-                If IsNumeric(sTestDate) = True And Len(sTestDate) = 6 Then
+                If IsNumeric(sPeriod) = True And Len(sPeriod) = 6 Then
 2600:
                     If lCONTGRPINGFld = -1 Then
 2610:
-                        sCAMPCFormula = "[]"
+                        sPCCostGroups = "[]"
 2620:
                     End If
 2630:
-                    While Len(sCAMPCFormula) > 0
+                    While Len(sPCCostGroups) > 0
                         'Potential CostGroups are in format "[aaa][bbb][ccc]"
                         'So this code rips off first occurance thru the first "]"
 2640:
-                        i = InStr(sCAMPCFormula, "]")
+                        i = InStr(sPCCostGroups, "]")
 2650:
-                        sFullCost = Strings.Left(sCAMPCFormula, i)
+                        sFullCost = Strings.Left(sPCCostGroups, i)
 2660:
-                        sCAMPCFormula = Replace(sCAMPCFormula, sFullCost, "")
+                        sPCCostGroups = Replace(sPCCostGroups, sFullCost, "")
 2670:
                         sFullCost = Strings.Right(sFullCost, Len(sFullCost) - 1)
 2680:
@@ -1930,17 +1930,17 @@ GetNextTask:
 2690:
                         If lCONTGRPINGFld <> -1 Then
 2700:
-                            sSingleCost = "{" & sFullCost & "} "
+                            sFilePrefix = "{" & sFullCost & "} "
 2710:
                         Else
 2720:
-                            sSingleCost = sFullCost
+                            sFilePrefix = sFullCost
 2730:
                         End If
 2740:
                         ' BCWP files use the same "{code} " prefix rule as the MST files, with a
                         ' "-BCWP_STATUS.csv" suffix.
-                        sPasteData = objProject.ActiveProject.path & "\" & sSingleCost & Path.GetFileNameWithoutExtension(objProject.ActiveProject.Name) & "-BCWP_STATUS.csv"
+                        sFilePath = objProject.ActiveProject.path & "\" & sFilePrefix & Path.GetFileNameWithoutExtension(objProject.ActiveProject.Name) & "-BCWP_STATUS.csv"
 2750:
                         For j = 1 To iUIDCount
 2760:
@@ -1955,7 +1955,7 @@ GetNextTask:
 2790:
                                     sComplete = sComplete & sQuote & VarData(j, iWPCol) & sQuote & ","
 2800:
-                                    sComplete = sComplete & sQuote & sTestDate & sQuote & ","
+                                    sComplete = sComplete & sQuote & sPeriod & sQuote & ","
 2810:
                                     sComplete = sComplete & sQuote & VarData(j, iBCWPCol) & sQuote
 2820:
@@ -1967,7 +1967,7 @@ GetNextTask:
 2850:
                         Next
 2860:
-                        File.WriteAllText(sPasteData, sComplete)
+                        File.WriteAllText(sFilePath, sComplete)
                         sComplete = ""
 2870:
                     End While
