@@ -984,7 +984,7 @@ DisplayError:
 390:
                             ' The previous MW/MWPC summary's Actual Finish must equal the latest
                             ' Actual Finish among its detail milestones. This check is skipped
-                            ' when any detail lacked an Actual Finish (see 913).
+                            ' when any detail lacked an Actual Finish (see label 1560).
                             If bCheckMilFinish = True And Not (fMilestone Is Nothing) AndAlso IsDate(fMilestone.ActualFinish) = True Then
 400:
                                 If fMilestone.ActualFinish <> dHighestActualFini Then
@@ -1190,7 +1190,7 @@ DisplayError:
                                     'Check for rules if tasks have Actual Start/Finish
 1360:
                                     ' Finished details raise dHighestActualFini for the summary
-                                    ' check at 678.
+                                    ' check at label 390.
                                     If IsDate(tskCur.ActualFinish) = True Then
 1370:
                                         If tskCur.ActualFinish > dHighestActualFini Then
@@ -1519,9 +1519,9 @@ GetNextTask:
                 End If
 790:
                 ' Takes the text after the last hyphen of the work package as the milestone stem.
-                ' For example, "CA12-WP3-M7" gives "M7", which becomes "M7-S" and "M7-C" at 1220.
-                ' With no hyphen the stem is empty, and start/stop tasks are then rejected at
-                ' 1211.
+                ' For example, "CA12-WP3-M7" gives "M7", which becomes "M7-S" and "M7-C" at labels 1100 and 1110.
+                ' With no hyphen the stem is empty, and start/stop tasks are then rejected at label
+                ' 1050.
                 If InStr(sWP, "-") <> 0 Then
 800:
                     sMileStem = Split(sWP, "-")(UBound(Split(sWP, "-")))
@@ -1805,7 +1805,7 @@ GetNextTask:
             sQuote = """"
 2160:
             ' "[]" makes the loop run once with an empty code. That gives one file with no "{code}
-            ' " prefix, and with no grouping every row matches at 1467.
+            ' " prefix, and with no grouping every row matches at label 2330.
             If lCONTGRPINGFld = -1 Then
 2170:
                 sInCostGroup = "[]"
@@ -1814,7 +1814,7 @@ GetNextTask:
 2190:
             ' Each pass takes the first "[code]" group, removes it from the list and strips the
             ' brackets. For example, "[A][B_2]" gives "A" first and then "B_2", and the loop ends
-            ' when the list is empty. The InStr checks at 1323 and 1351 keep each code in the list
+            ' when the list is empty. The InStr checks at labels 1590 and 1730 keep each code in the list
             ' only once.
             While Len(sInCostGroup) > 0
                 'Potential CostGroups are in format "[aaa][bbb][ccc]"
@@ -1891,7 +1891,7 @@ GetNextTask:
 2520:
 2530:
                 ' When the status date is not a date, the box is pre-filled with placeholder text,
-                ' which fails the six-digit check at 1518 unless the user replaces it.
+                ' which fails the six-digit check at label 2590 unless the user replaces it.
                 If IsDate(objProject.ActiveProject.StatusDate) Then
 2540:
                     sPeriod = Format(objProject.ActiveProject.StatusDate, "yyyyMM")
