@@ -47,7 +47,7 @@ Public Class frmBRIDEVIK_Status
     Dim lCONTGRPINGFld As Long
     Dim lNWMilestoneFld As Long
 
-    Const sOpenTest As String = "Please select the Excel status file"
+    Const sOpenTitle As String = "Please select the Excel status file"
 
     Dim bDontClose As Boolean
     Dim sBRIDEVIKStatusSwitch As String
@@ -528,7 +528,7 @@ DisplayError:
 90:
             dStatus = CDate(objProject.ActiveProject.StatusDate)
 100:
-            fd.Title = sOpenTest
+            fd.Title = sOpenTitle
 110:
             fd.Filter = "Excel Files (*.xlsx;*.xlsm;*.xls)|*.xlsx;*.xlsm;*.xls"
 120:
