@@ -884,7 +884,7 @@ DisplayError:
         sResult = Trim(sResult & " " & sMessage)
     End Sub
     ''' <summary>
-    ''' Walks tasks in outline order. Each MW/MWPC task becomes fMilestone and the milestone tasks
+    ''' Walks tasks in outline order. Each MW/MWPC task becomes tskMWSummary and the milestone tasks
     ''' after it are checked against it, so a summary must appear before its detail milestones. A
     ''' summary's finish check runs only when the next MW/MWPC task is reached.
     ''' </summary>
@@ -894,7 +894,7 @@ DisplayError:
         'RETURNS : Nothing
         '***Local Variables***
         Dim tskCur As MSP.Task
-        Dim fMilestone As MSP.Task
+        Dim tskMWSummary As MSP.Task
         Dim sMileID As String
         Dim sWP As String
         Dim sEVT As String
@@ -911,7 +911,7 @@ DisplayError:
 
 10:
 20:
-        fMilestone = Nothing
+        tskMWSummary = Nothing
 30:
 40:
 50:
@@ -985,28 +985,28 @@ DisplayError:
                             ' The previous MW/MWPC summary's Actual Finish must equal the latest
                             ' Actual Finish among its detail milestones. This check is skipped
                             ' when any detail lacked an Actual Finish (see label 1560).
-                            If bCheckMilFinish = True And Not (fMilestone Is Nothing) AndAlso IsDate(fMilestone.ActualFinish) = True Then
+                            If bCheckMilFinish = True And Not (tskMWSummary Is Nothing) AndAlso IsDate(tskMWSummary.ActualFinish) = True Then
 400:
-                                If fMilestone.ActualFinish <> dHighestActualFini Then
+                                If tskMWSummary.ActualFinish <> dHighestActualFini Then
 410:
                                     iError = iError + 1
 420:
-                                    InsertExpErr("Task UID [" & fMilestone.UniqueID & "]: MW/MWPC Summary's Actual Finish doesn't match latest Actual Finish of its detail", iError)
+                                    InsertExpErr("Task UID [" & tskMWSummary.UniqueID & "]: MW/MWPC Summary's Actual Finish doesn't match latest Actual Finish of its detail", iError)
 430:
                                 End If
 440:
                             End If
 450:
                             ' The new summary replaces the previous one before the summary test. A
-                            ' non-summary MW/MWPC task still becomes fMilestone, so later
+                            ' non-summary MW/MWPC task still becomes tskMWSummary, so later
                             ' milestones are compared against it.
-                            fMilestone = tskCur
+                            tskMWSummary = tskCur
 460:
                             dHighestActualFini = #1/1/1900#
 470:
                             bCheckMilFinish = True
 480:
-                            If Not fMilestone.Summary Then
+                            If Not tskMWSummary.Summary Then
 490:
                                 iError = iError + 1
 500:
@@ -1167,12 +1167,12 @@ DisplayError:
                             End If
                             'Check for valid Work Package ID & a summary milestone that can check CAM % Complete of each milestone detail task
 1270:
-                            If Not (fMilestone Is Nothing) Then
+                            If Not (tskMWSummary Is Nothing) Then
 1280:
                                 ' The milestone's highest qualifying ancestor must be the current
                                 ' MW/MWPC summary. A milestone with no such ancestor, or one
                                 ' listed before any MW/MWPC task, is reported as not summarized.
-                                If fMilestone.UniqueID = FindHighestMilestoneParent(tskCur).UniqueID Then
+                                If tskMWSummary.UniqueID = FindHighestMilestoneParent(tskCur).UniqueID Then
 1290:
                                     If sWP = "" Then
 1300:
@@ -1180,7 +1180,7 @@ DisplayError:
 1310:
                                         InsertExpErr("Milestone UID [" & tskCur.UniqueID & "]: No Work Package ID assigned.", iError)
 1320:
-                                    ElseIf sWP <> fMilestone.GetField(CInt(lWorkPackageFld)) Then
+                                    ElseIf sWP <> tskMWSummary.GetField(CInt(lWorkPackageFld)) Then
 1330:
                                         iError = iError + 1
 1340:
@@ -1199,7 +1199,7 @@ DisplayError:
 1390:
                                         End If
 1400:
-                                        If IsDate(fMilestone.ActualStart) = False Then
+                                        If IsDate(tskMWSummary.ActualStart) = False Then
 1410:
                                             iError = iError + 1
 1420:
@@ -1207,7 +1207,7 @@ DisplayError:
 1430:
                                         Else
 1440:
-                                            If tskCur.ActualFinish < fMilestone.ActualStart Then
+                                            If tskCur.ActualFinish < tskMWSummary.ActualStart Then
 1450:
                                                 iError = iError + 1
 1460:
@@ -1215,9 +1215,9 @@ DisplayError:
 1470:
                                             End If
 1480:
-                                            If IsDate(fMilestone.ActualFinish) = True Then
+                                            If IsDate(tskMWSummary.ActualFinish) = True Then
 1490:
-                                                If tskCur.ActualFinish > fMilestone.ActualFinish Then
+                                                If tskCur.ActualFinish > tskMWSummary.ActualFinish Then
 1500:
                                                     iError = iError + 1
 1510:
@@ -1235,7 +1235,7 @@ DisplayError:
                                         ' finish-match check for this summary.
                                         bCheckMilFinish = False
 1570:
-                                        If IsDate(fMilestone.ActualFinish) = True Then
+                                        If IsDate(tskMWSummary.ActualFinish) = True Then
 1580:
                                             iError = iError + 1
 1590:
@@ -1243,13 +1243,13 @@ DisplayError:
 1600:
                                         End If
 1610:
-                                        If tskCur.Finish < fMilestone.Start Then
+                                        If tskCur.Finish < tskMWSummary.Start Then
 1620:
                                             iError = iError + 1
 1630:
                                             InsertExpErr("Milestone UID [" & tskCur.UniqueID & "]: Forecasted to finish before its parent's Start date.", iError)
 1640:
-                                        ElseIf tskCur.Finish > fMilestone.Finish Then
+                                        ElseIf tskCur.Finish > tskMWSummary.Finish Then
 1650:
                                             iError = iError + 1
 1660:
@@ -1289,10 +1289,10 @@ GetNextTask:
             Next
             ' The last MW/MWPC summary has no later MW/MWPC task to check it, so it is checked here.
 1795:
-            If bCheckMilFinish = True And Not (fMilestone Is Nothing) AndAlso IsDate(fMilestone.ActualFinish) = True Then
-                If fMilestone.ActualFinish <> dHighestActualFini Then
+            If bCheckMilFinish = True And Not (tskMWSummary Is Nothing) AndAlso IsDate(tskMWSummary.ActualFinish) = True Then
+                If tskMWSummary.ActualFinish <> dHighestActualFini Then
                     iError = iError + 1
-                    InsertExpErr("Task UID [" & fMilestone.UniqueID & "]: MW/MWPC Summary's Actual Finish doesn't match latest Actual Finish of its detail", iError)
+                    InsertExpErr("Task UID [" & tskMWSummary.UniqueID & "]: MW/MWPC Summary's Actual Finish doesn't match latest Actual Finish of its detail", iError)
                 End If
             End If
 1800:
