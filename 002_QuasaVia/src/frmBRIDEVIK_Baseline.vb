@@ -26,8 +26,8 @@ Public Class frmBRIDEVIK_Baseline
     Private lEVMFld As Long
     Private lMileIDFld As Long
     Private lMileWgtFld As Long
-    Private lBaseWBSFld As String
-    Private lExemptionFld As String
+    Private lBaseWBSFld As Long
+    Private lExemptionFld As Long
 
     Private Sub frmBRIDEVIK_Baseline_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 10:
@@ -332,7 +332,7 @@ L0:
         Dim xlSheet As Object = Nothing
         Dim tskCur As MSProject.Task
         ' The field of each column, indexed by column number.
-        Dim lFields() As Long = {0, 0, lWorkPackageFld, lEVMFld, lMileIDFld, lMileWgtFld, CLng(lBaseWBSFld), CLng(lExemptionFld)}
+        Dim lFields() As Long = {0, 0, lWorkPackageFld, lEVMFld, lMileIDFld, lMileWgtFld, lBaseWBSFld, lExemptionFld}
         Dim sFields() As String = {"", "", sWorkPackageFld, sEVMFld, sMileIDFld, sMileWgtFld, sBaseWBSFld, sExemptionFld}
         Dim sUID As String
         Dim sValue As String
