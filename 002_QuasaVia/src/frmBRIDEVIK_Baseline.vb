@@ -2,7 +2,7 @@ Imports Microsoft.Office.Interop
 
 Public Class frmBRIDEVIK_Baseline
     Private Const sApp As String = "BRIDEVIK Utilities - Baseline EV Data Import"
-    Private Const IPMSETTINGS_SAVE As String = "SharedFlds_BRIDEVIKUtils" 'IPMSETTINGS_SAVE
+    Private Const IPMSETTINGS_SAVE As String = "SharedFlds_BRIDEVIKUtils"
     ''' <summary>
     ''' Late-bound object, so every call on it below is resolved through COM at run time rather than
     ''' checked when compiling.
@@ -106,7 +106,7 @@ Public Class frmBRIDEVIK_Baseline
 
     Private Sub btnRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRun.Click
 10:
-        On Error GoTo L0
+        On Error GoTo DisplayError
 20:
         If CheckSettings() = True Then
 30:
@@ -149,7 +149,7 @@ Public Class frmBRIDEVIK_Baseline
         End If
 200:
         Exit Sub
-L0:
+DisplayError:
         DisplayUnknownError("btnRun_Click", Err.Erl, Err.Number, Err.Description)
         Close()
     End Sub
@@ -165,7 +165,7 @@ L0:
 40:
 50:
 60:
-        On Error GoTo L0
+        On Error GoTo DisplayError
 70:
         CheckSettings = True
 80:
@@ -282,7 +282,7 @@ L0:
         CheckSettings = True
 620:
         Exit Function
-L0:
+DisplayError:
 
         DisplayUnknownError("CheckSettings", Err.Erl, Err.Number, Err.Description)
         CheckSettings = False
