@@ -397,7 +397,7 @@ PopulateDropDowns_Error:
     ''' <returns>   If the save process was successful, return true </returns>
     Private Function SaveSettings() As Boolean
 10:         Dim sBRIDEVIK_Profile As String
-20:         Dim varReturn(12) As String
+20:         Dim sChosenFields(12) As String
 30:         Dim i As Integer
 40:         Dim inxCompare As Integer
 50:         Try
@@ -409,37 +409,37 @@ PopulateDropDowns_Error:
 140:                sBRIDEVIK_Profile = "Options"
 150:
             End If
-160:            varReturn(0) = cbEVT.Text
-170:            varReturn(1) = cbWorkPackage.Text
-180:            varReturn(2) = cbMileID.Text
-190:            varReturn(3) = cbMileWgt.Text
-200:            varReturn(4) = cbBaseWBS.Text
-210:            varReturn(5) = cbExemptions.Text
-220:            varReturn(6) = cbCAMPC.Text
-230:            varReturn(7) = cbTag.Text
-240:            varReturn(8) = cbCONTGRPING.Text
-250:            varReturn(9) = cbChangeCtrl.Text
-260:            varReturn(10) = cbCA.Text
-270:            varReturn(11) = cbMjrEvents.Text
-280:            varReturn(12) = cbRiskID.Text
-290:            For i = LBound(varReturn) To UBound(varReturn)
-300:                If varReturn(i) = vbNullString Then
+160:            sChosenFields(0) = cbEVT.Text
+170:            sChosenFields(1) = cbWorkPackage.Text
+180:            sChosenFields(2) = cbMileID.Text
+190:            sChosenFields(3) = cbMileWgt.Text
+200:            sChosenFields(4) = cbBaseWBS.Text
+210:            sChosenFields(5) = cbExemptions.Text
+220:            sChosenFields(6) = cbCAMPC.Text
+230:            sChosenFields(7) = cbTag.Text
+240:            sChosenFields(8) = cbCONTGRPING.Text
+250:            sChosenFields(9) = cbChangeCtrl.Text
+260:            sChosenFields(10) = cbCA.Text
+270:            sChosenFields(11) = cbMjrEvents.Text
+280:            sChosenFields(12) = cbRiskID.Text
+290:            For i = LBound(sChosenFields) To UBound(sChosenFields)
+300:                If sChosenFields(i) = vbNullString Then
 310:                    MsgBox("A setting was left blank, and your changes will not be saved. Please fill in all settings and try again.", vbCritical, "BRIDEVIK Utilities Settings")
 320:                    SaveSettings = False
                     ' The first blank setting stops the save before any registry key is
                     ' written, so a partial profile is never stored.
                     GoTo SaveSettings_Exit
                 End If
-340:                For inxCompare = LBound(varReturn) To UBound(varReturn)
+340:                For inxCompare = LBound(sChosenFields) To UBound(sChosenFields)
 350:                    If inxCompare <> i Then
-360:                        If varReturn(i) = varReturn(inxCompare) And varReturn(i) <> "Not Applicable" Then
+360:                        If sChosenFields(i) = sChosenFields(inxCompare) And sChosenFields(i) <> "Not Applicable" Then
 370:                            MsgBox("The same Project field was listed for more than one setting. Please list a unique field for each setting and try again.", vbCritical, "BRIDEVIK Utilities Settings")
 380:                            SaveSettings = False
                             ' Each pair is checked twice: 13 × 12 = 156 comparisons. Only "Not
                             ' Applicable" may repeat. For example, cbBaseWBS and cbRiskID may
                             ' both be "Not Applicable", but two settings both naming "Text5"
                             ' fail. The comparison is on the full display text.
-                            ' cbNWMilestoneFld is not in varReturn, so it is neither required
+                            ' cbNWMilestoneFld is not in sChosenFields, so it is neither required
                             ' nor checked for duplicates, yet it is still written below.
                             GoTo SaveSettings_Exit
                         End If
