@@ -1608,7 +1608,7 @@ GetNextTask:
 1200:
                     VarData(iUIDCount, iUIDCol) = sStartMileID
 1210:
-                    VarData(iUIDCount, iSDCol) = objProject.DateFormat(objTask.Start.Date, 20)
+                    VarData(iUIDCount, iSDCol) = objProject.DateFormat(objTask.Start.Date, MSP.PjDateFormat.pjDate_mm_dd_yyyy)
 1220:
                     If lCONTGRPINGFld <> -1 Then
 1230:
@@ -1646,7 +1646,7 @@ GetNextTask:
 1380:
                     VarData(iUIDCount, iUIDCol) = sFinishMileID
 1390:
-                    VarData(iUIDCount, iSDCol) = objProject.DateFormat(objTask.Finish.Date, 20)
+                    VarData(iUIDCount, iSDCol) = objProject.DateFormat(objTask.Finish.Date, MSP.PjDateFormat.pjDate_mm_dd_yyyy)
 1400:
                     If lCONTGRPINGFld <> -1 Then
 1410:
@@ -1732,7 +1732,7 @@ GetNextTask:
 1790:
                     VarData(iUIDCount, iUIDCol) = lMileID
 1800:
-                    VarData(iUIDCount, iSDCol) = objProject.DateFormat(objTask.Finish.Date, 20)
+                    VarData(iUIDCount, iSDCol) = objProject.DateFormat(objTask.Finish.Date, MSP.PjDateFormat.pjDate_mm_dd_yyyy)
 1810:
                     If lCONTGRPINGFld <> -1 Then
 1820:
