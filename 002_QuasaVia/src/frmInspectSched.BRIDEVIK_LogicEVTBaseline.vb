@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports MSP = Microsoft.Office.Interop.MSProject
 Imports EXCEL = Microsoft.Office.Interop.Excel
-Imports ADDINXPRESS
 
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,4 @@
 Imports MSP = Microsoft.Office.Interop.MSProject
-Imports OOo = Microsoft.Office.Core
 
 Partial Public Class frmInspectSched
     Inherits Form

@@ -1,6 +1,4 @@
 Imports System.Runtime.InteropServices
-Imports bridevikVBA = Microsoft.Office.Interop.MSProject
-Imports aePub = AddinExpress.MSO
 Imports Microsoft.Office.Interop.MSProject
 Imports Microsoft.Win32
 
