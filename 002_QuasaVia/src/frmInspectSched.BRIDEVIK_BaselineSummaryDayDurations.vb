@@ -11,14 +11,6 @@ Imports AddinExpress.MSO
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-#Region "Class Variables"
-#End Region
-
-#Region "Class Variables"
-
-#End Region
-
-
 #Region "Project Validations - BRIDEVIK processing"
 
 

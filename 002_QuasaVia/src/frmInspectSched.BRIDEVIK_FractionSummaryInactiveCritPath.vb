@@ -4,10 +4,6 @@ Option Explicit On
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-#Region "Inspect Schedule variable declarations"
-
-#End Region
-
     ''' <summary>
     ''' Counts and tags unfinished, non-summary tasks whose duration is not a whole number of days.
     ''' Tasks are also limited to active ones when bProj10Pro is set. Duration is in minutes, so it

@@ -3,10 +3,6 @@ Imports MSProject = Microsoft.Office.Interop.MSProject
 Partial Public Class frmInspectSched
    Inherits System.Windows.Forms.Form
 
-#Region " Constants & Enums "
-
-#End Region
-
 #Region " BRIDEVIK Checks "
 
    ''' <summary>

@@ -6,9 +6,6 @@ Imports MSP = Microsoft.Office.Interop.MSProject
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-#Region "Declarations"
-#End Region
-
     ''' <summary>
     ''' Counts non-summary tasks due to start or finish by the status date that still lack the
     ''' matching actual date.

@@ -4,10 +4,6 @@ Partial Public Class frmInspectSched
     Inherits Form
 
     ''' <summary>
-    ''' Number of tasks without the X-TOT marker, counted in DCMAChecksPrep.
-    ''' </summary>
-
-    ''' <summary>
     ''' Run after DCMAFilterPrep, because both counts depend on the markers it writes. If a filtered
     ''' view selects nothing, the count becomes 1 rather than 0.
     ''' </summary>

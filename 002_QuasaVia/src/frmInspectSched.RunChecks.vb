@@ -3,10 +3,6 @@ Imports MSP = Microsoft.Office.Interop.MSProject
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' First list index of the DECM checks in the combined configuration.
-    ''' </summary>
-
 #Region " Main Procedure "
     ''' <summary>
     ''' Runs every ticked check by calling the routine named in ItemArr, then fills the count,

@@ -6,10 +6,6 @@ Imports MSProject = Microsoft.Office.Interop.MSProject
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-    'SCHED_BRIDEVIK Miscellaneous Constants
-    'Filter Constants
-
-
     Public Structure DCMACheck
         Dim Count As Long
         Dim Denom As Long

@@ -35,13 +35,9 @@ Partial Public Class frmInspectSched
     Dim dDECMDiv As Double = 0
     Const GENGROUP As String = "grpGen"
 
-    'Advanced task filter name
-
     'Date format modified to meet BRIDEVIK 06A506 requirement
     Const EXPDATEFMT As String = "yyyy-MM-dd"
 
-    'Allowed Inspect Schedule EVTs
-    'Available BRIDEVIK Check Lists
     'Form width constant
     Const DEFAULTFORMWIDTH As Int32 = 660
 
