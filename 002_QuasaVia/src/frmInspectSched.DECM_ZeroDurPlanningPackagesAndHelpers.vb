@@ -110,7 +110,7 @@ Partial Public Class frmInspectSched
         Try
             lErr = 20
             tsslStatus.Text = sStat
-            lErr = ALLCFG_BRIDEVIK
+            lErr = 30
             StatusStrip.Refresh()
             lErr = 40
         Catch ex As ArgumentException
@@ -133,7 +133,7 @@ Partial Public Class frmInspectSched
 
         lErr = 20
         Try
-            lErr = ALLCFG_BRIDEVIK
+            lErr = 30
             sTmp = objProject.CustomFieldGetName(objProject.FieldNameToFieldConstant(sField))
             lErr = 40
             If sTmp <> "" Then
@@ -220,7 +220,7 @@ Partial Public Class frmInspectSched
 
         lErr = 20
 
-        lErr = ALLCFG_BRIDEVIK
+        lErr = 30
         lErr = 40
 
         Try
@@ -275,7 +275,7 @@ Partial Public Class frmInspectSched
             lErr = 20
 
             For Each oTask As MSProject.Task In oFilteredTasks
-                lErr = ALLCFG_BRIDEVIK
+                lErr = 30
                 If Not oTask Is Nothing Then
                     lErr = 40
                     'Set the date constraint to none
@@ -304,7 +304,7 @@ Partial Public Class frmInspectSched
         Dim lLoop As Long
         lErr = 20
         Try
-            lErr = ALLCFG_BRIDEVIK
+            lErr = 30
             For lLoop = LBound(oMilestones) To UBound(oMilestones)
                 lErr = 40
                 'Add Milestone Constraint type
@@ -338,7 +338,7 @@ Partial Public Class frmInspectSched
         Try
             lErr = 20
             objProject.CustomFieldPropertiesEx(FieldID:=objProject.FieldNametoFieldConstant(TagFLD), Attribute:=2, SummaryCalc:=10, GraphicalIndicators:=False, AutomaticallyRolldownToAssn:=False)
-            lErr = ALLCFG_BRIDEVIK
+            lErr = 30
             objProject.CustomFieldPropertiesEx(FieldID:=objProject.FieldNametoFieldConstant(TagFLD), Attribute:=0, SummaryCalc:=10, GraphicalIndicators:=False, AutomaticallyRolldownToAssn:=False)
             lErr = 40
         Catch exc As Exception
