@@ -62,7 +62,7 @@ Partial Public Class frmInspectSched
 140:            objProject.CustomFieldSetFormula(FieldID:=objProject.FieldNameToFieldConstant(EmptyDateFLD), _
                     Formula:="[Baseline Start]")
 150:            objProject.CustomFieldPropertiesEx(FieldID:=objProject.FieldNameToFieldConstant(EmptyDateFLD), _
-                    Attribute:=1, SummaryCalc:=CType(2, MSProject.PjSummaryCalc), _
+                    Attribute:=1, SummaryCalc:=MSProject.PjSummaryCalc.pjCalcRollupMin, _
                     GraphicalIndicators:=False, AutomaticallyRolldownToAssn:=False)
 
 160:            objProject.CalculateProject()
@@ -121,7 +121,7 @@ Partial Public Class frmInspectSched
 370:            objProject.CustomFieldSetFormula(FieldID:=objProject.FieldNameToFieldConstant(EmptyDateFLD), _
                     Formula:="[Baseline Finish]")
 380:            objProject.CustomFieldPropertiesEx(FieldID:=objProject.FieldNameToFieldConstant(EmptyDateFLD), _
-                        Attribute:=1, SummaryCalc:=CType(1, MSProject.PjSummaryCalc), _
+                        Attribute:=1, SummaryCalc:=MSProject.PjSummaryCalc.pjCalcRollupMax, _
                         GraphicalIndicators:=False, AutomaticallyRolldownToAssn:=False)
 
 390:            objProject.CalculateProject()

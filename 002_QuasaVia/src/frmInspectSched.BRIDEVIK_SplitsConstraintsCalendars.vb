@@ -208,7 +208,7 @@ Partial Public Class frmInspectSched
    End Function
    ''' <summary>
    ''' Returns 0 without filtering when the Project version is below 14. Here inactive tasks are
-   ''' excluded by Edition = 1 rather than bProj10Pro. The whole filtered selection is tagged in one
+   ''' excluded by Edition = Professional rather than bProj10Pro. The whole filtered selection is tagged in one
    ''' call, and the view is reset to All Tasks afterwards.
    ''' </summary>
    Public Function check_BRIDEVIK_ManSched(ByVal sKey As String, Optional ByVal sExemptCode As String = "") As Long
@@ -218,7 +218,7 @@ Partial Public Class frmInspectSched
 30:      If CLng(objProject.Version) >= 14 Then
 40:         objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:="Task Mode", Test:="equals", Value:="Manually Scheduled", ShowInMenu:=False, ShowSummaryTasks:=False)
 
-50:         If objProject.Edition = 1 Then
+50:         If objProject.Edition = MSProject.PjEditionType.pjEditionProfessional Then
                objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Active", Test:="equals", Value:="Yes", Operation:="And", ShowSummaryTasks:=False)
             End If
 

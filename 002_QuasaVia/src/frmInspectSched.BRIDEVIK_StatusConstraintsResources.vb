@@ -29,7 +29,7 @@ Partial Public Class frmInspectSched
 70:
             ' A fixed date format is set while criteria compare against dtStatus. The user's
             ' format, saved in iFormat, is put back after the tasks are tagged.
-            objProject.OptionsViewEx(DateFormat:=0)
+            objProject.OptionsViewEx(DateFormat:=MSP.PjDateFormat.pjDate_mm_dd_yy_hh_mmAM)
 
 80:
             ' Create and OverwriteExisting rebuild the shared filter from scratch, so criteria
@@ -135,7 +135,7 @@ Partial Public Class frmInspectSched
             iFormat = objProject.DefaultDateFormat
 
 70:
-            objProject.OptionsViewEx(DateFormat:=0)
+            objProject.OptionsViewEx(DateFormat:=MSP.PjDateFormat.pjDate_mm_dd_yy_hh_mmAM)
 
 80:
             objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:="Actual Start", Test:="is greater than", Value:=dtStatus, ShowInMenu:=False, ShowSummaryTasks:=False)

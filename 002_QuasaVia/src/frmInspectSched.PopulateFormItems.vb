@@ -216,7 +216,7 @@ Partial Public Class frmInspectSched
                             ' start as "- %", "-" and "-" until results arrive. Tag holds the
                             ' routine name as a string, so the row carries which check to run. The
                             ' routine name must match a routine the caller can resolve.
-                            Case 0 To 13
+                            Case ALLCFG_DCMA To 13
 1800:                           ItemTextArr = {ItemArr(tmpLngIndex).Text, ItemArr(tmpLngIndex).ResCount, "- %", "-", "-"}
 1810:                           tmpLvItem = New System.Windows.Forms.ListViewItem(ItemTextArr)
 1820:                           tmpLvItem.Tag = ItemArr(tmpLngIndex).Routine
@@ -225,7 +225,7 @@ Partial Public Class frmInspectSched
                             ' DECM rows use the same five-column placeholders and Tag convention
                             ' as the DCMA rows. They are placed in the DECM group by looking it up
                             ' through the group's Name.
-                            Case 14 To 29
+                            Case ALLCFG_DECM To 29
 1850:                           ItemTextArr = {ItemArr(tmpLngIndex).Text, ItemArr(tmpLngIndex).ResCount, "- %", "-", "-"}
 1860:                           tmpLvItem = New System.Windows.Forms.ListViewItem(ItemTextArr)
 1870:                           tmpLvItem.Tag = ItemArr(tmpLngIndex).Routine
@@ -235,7 +235,7 @@ Partial Public Class frmInspectSched
                             ' empty strings rather than "-". The upper bound follows UBound, so
                             ' BRIDEVIK checks appended after index 51 fall into this group without a
                             ' change here, as long as they stay last.
-                            Case 30 To UBound(ItemArr)
+                            Case ALLCFG_BRIDEVIK To UBound(ItemArr)
 1900:                           ItemTextArr = {ItemArr(tmpLngIndex).Text, ItemArr(tmpLngIndex).ResCount, "", "", ""}
 1910:                           tmpLvItem = New System.Windows.Forms.ListViewItem(ItemTextArr)
 1920:                           tmpLvItem.Tag = ItemArr(tmpLngIndex).Routine

@@ -42,7 +42,7 @@ Partial Public Class frmInspectSched
 240:
                     End If
 250:                iCurrDateFormat = objProject.DefaultDateFormat
-260:                objProject.DefaultDateFormat = 0
+260:                objProject.DefaultDateFormat = MSP.PjDateFormat.pjDate_mm_dd_yy_hh_mmAM
 
 270:                StatusBar("Preparing MS Project For Automation")
 280:                PrepProjforAuto()
@@ -57,7 +57,7 @@ Partial Public Class frmInspectSched
                         ' cleared first.
                         Case "ALL"
 320:                        For Each lvwItm In lvwChecks.CheckedItems
-330:                            If lvwItm.Index >= 0 And lvwItm.Index <= 13 Then
+330:                            If lvwItm.Index >= ALLCFG_DCMA And lvwItm.Index <= 13 Then
 340:                                bRunDCMAChecks = True
 350:                                lvwItm.SubItems(2).BackColor = Control.DefaultBackColor
 360:
@@ -112,7 +112,7 @@ Partial Public Class frmInspectSched
 630:                            Select Case lvwItm.Index
                                     ' Items whose text contains "Not Applicable" are not run and
                                     ' show NA in every column.
-                                    Case 0 To 13
+                                    Case ALLCFG_DCMA To 13
 640:                                    If InStr(lvwItm.Text, "Not Applicable") = 0 Then
                                             ' Each routine gets BRIDEVIKArray: element 0 is the item
                                             ' key and element 1 is an id taken from the item text.

@@ -148,7 +148,7 @@ Partial Public Class frmInspectSched
 60:
             objProject.CalculateProject()
 70:
-            objProject.Calculation = 0
+            objProject.Calculation = MSProject.PjCalculation.pjManual
 80:
             objProject.ActiveProject.Activate()
 90:
@@ -351,9 +351,9 @@ Partial Public Class frmInspectSched
 10:
         Try
 20:
-            ' For screens 1 and 5, the top pane is activated and row 0 selected before the filter
-            ' is applied.
-            If (objProject.ActiveWindow.TopPane.View.Screen = 5 Or objProject.ActiveWindow.TopPane.View.Screen = 1) Then
+            ' For the Gantt Chart and Task Sheet screens, the top pane is activated and row 0
+            ' selected before the filter is applied.
+            If (objProject.ActiveWindow.TopPane.View.Screen = MSProject.PjViewScreen.pjTaskSheet Or objProject.ActiveWindow.TopPane.View.Screen = MSProject.PjViewScreen.pjGantt) Then
 30:
                 objProject.WindowActivate(TopPane:=True)
 40:
@@ -383,15 +383,15 @@ Partial Public Class frmInspectSched
     Private Function GetDurationDisplay(ByVal lConstant As Long) As String
         ' Only these five unit constants have names. Any other value returns "".
         Select Case lConstant
-            Case = 3
+            Case = MSProject.PjFormatUnit.pjMinute
                 GetDurationDisplay = "minutes"
-            Case = 5
+            Case = MSProject.PjFormatUnit.pjHour
                 GetDurationDisplay = "hours"
-            Case = 7
+            Case = MSProject.PjFormatUnit.pjDay
                 GetDurationDisplay = "days"
-            Case = 9
+            Case = MSProject.PjFormatUnit.pjWeek
                 GetDurationDisplay = "weeks"
-            Case = 11
+            Case = MSProject.PjFormatUnit.pjMonthUnit
                 GetDurationDisplay = "months"
             Case Else
                 GetDurationDisplay = ""
