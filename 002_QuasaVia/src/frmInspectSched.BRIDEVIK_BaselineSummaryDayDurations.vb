@@ -35,12 +35,12 @@ Partial Public Class frmInspectSched
 
         ' UniqueIDs flagged in the start pass, each between pipes ("|112|12|"). The finish pass checks
         ' this list so it does not count those tasks twice.
-        Dim msg As String
+        Dim sFlaggedUIDs As String
 
 10:
 20:
 30:     lRetVal = 0
-40:     msg = "|"
+40:     sFlaggedUIDs = "|"
 50:
 60:     lTaskCnt = 0
 70:     sStatusTxt = tsslStatus.Text
@@ -90,7 +90,7 @@ Partial Public Class frmInspectSched
 
 260:                            lRetVal = lRetVal + 1
 
-270:                            msg += objTask.UniqueID & "|"
+270:                            sFlaggedUIDs += objTask.UniqueID & "|"
 
 280:                            Call InsertCurrentTag(sKey, Nothing, objTask)
 
@@ -105,7 +105,7 @@ Partial Public Class frmInspectSched
                             If CStr(objTask.BaselineStart) <> objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD)) Then
 310:                            lRetVal = lRetVal + 1
 
-320:                            msg += objTask.UniqueID & "|"
+320:                            sFlaggedUIDs += objTask.UniqueID & "|"
 
 330:                            Call InsertCurrentTag(sKey, Nothing, objTask)
 
@@ -149,7 +149,7 @@ Partial Public Class frmInspectSched
 490:                        If objProject.DateFormat(objTask.BaselineFinish, objProject.DefaultDateFormat) <> _
                                 objProject.DateFormat(objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD)), objProject.DefaultDateFormat) Then
 
-500:                            If InStr(msg, "|" & objTask.UniqueID & "|") = 0 Then
+500:                            If InStr(sFlaggedUIDs, "|" & objTask.UniqueID & "|") = 0 Then
 510:                                lRetVal = lRetVal + 1
 
 520:                                Call InsertCurrentTag(sKey, Nothing, objTask)
@@ -163,7 +163,7 @@ Partial Public Class frmInspectSched
 550:
                         Else
 560:                        If CStr(objTask.BaselineFinish) <> objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD)) Then
-570:                            If InStr(msg, "|" & objTask.UniqueID & "|") = 0 Then
+570:                            If InStr(sFlaggedUIDs, "|" & objTask.UniqueID & "|") = 0 Then
 580:                                lRetVal = lRetVal + 1
 
 590:                                Call InsertCurrentTag(sKey, Nothing, objTask)

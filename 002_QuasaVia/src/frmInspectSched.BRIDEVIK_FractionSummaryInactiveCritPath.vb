@@ -29,7 +29,7 @@ Partial Public Class frmInspectSched
 
 120:        SafeFilter(FILTERNAME)
 
-130:        Dim iHoursPerDay As Long = objProject.ActiveProject.HoursPerDay * 60
+130:        Dim lMinsPerDay As Long = objProject.ActiveProject.HoursPerDay * 60
 
 140:        objProject.SelectSheet()
 150:        objTasks = objProject.ActiveSelection.Tasks
@@ -41,7 +41,7 @@ Partial Public Class frmInspectSched
 210:                        StatusBar(sStatus & " ... " & CStr(Math.Round(tTasks / objTasks.Count * 100, 0)) & "% Complete")
 220:                        System.Windows.Forms.Application.DoEvents()
 230:                    End If
-240:                    If (selTask.Duration Mod iHoursPerDay) <> 0 Then
+240:                    If (selTask.Duration Mod lMinsPerDay) <> 0 Then
                             'Add this task as an offending task.
 250:                        InsertCurrentTag(sKey, Nothing, selTask)
 260:                        lNonWholeDurCount = lNonWholeDurCount + 1
@@ -132,18 +132,18 @@ Partial Public Class frmInspectSched
     ''' on the normal path, the negative-slack path and in the error handler. The expected finish is
     ''' the project finish plus 600 working days. The earliest-starting unfinished critical task gets the same 600-day
     ''' pad. The check passes only if the recalculated finish lands exactly on that date. CPT_Date
-    ''' records the status date whether the check passes or fails. setLastMilestone is true only
+    ''' records the status date whether the check passes or fails. bPadApplied is true only
     ''' while the pad is on, so the error handler removes the pad only when it exists. It removes
     ''' it from whatever task is then the active cell.
     ''' </summary>
     Public Function check_BRIDEVIK_DCMACritPath(sKey As String, Optional ByVal sExemptCode As String = "") As String
 
 10:     Dim objTasks As Microsoft.Office.Interop.MSProject.Tasks
-20:     Dim lastMileStone As milestone()
+20:     Dim storedMilestones As milestone()
 30:     Dim projFinishDate As Date, cpFinishDate As Date
-40:     Dim setLastMilestone As Boolean
+40:     Dim bPadApplied As Boolean
 
-60:     setLastMilestone = False
+60:     bPadApplied = False
 70:     Try
 80:         check_BRIDEVIK_DCMACritPath = "FAIL"
 
@@ -168,7 +168,7 @@ Partial Public Class frmInspectSched
             End If
 
             'Store all current milestone data, then delete milestones in this phase so as not to interfere with the analysis.
-190:        lastMileStone = StoreMilestones(objTasks)
+190:        storedMilestones = StoreMilestones(objTasks)
 200:        ReleaseMilestones(objTasks)
 
             'Make sure everything is calculated before running analysis.
@@ -181,7 +181,7 @@ Partial Public Class frmInspectSched
 240:        If objProject.ActiveCell.Task.totalslack < 0 Then
 250:            MsgBox("The DCMA Critical Path check found negative slack in your schedule. Please resolve this in " & _
                     "order to continue this check.", MsgBoxStyle.Critical, sApp)
-260:            ResetMilestones(lastMileStone)
+260:            ResetMilestones(storedMilestones)
 270:            objProject.SelectRow(Row:=1, RowRelative:=False)
 280:            check_BRIDEVIK_DCMACritPath = "FAIL"
 290:            Exit Function
@@ -189,7 +189,7 @@ Partial Public Class frmInspectSched
 
 300:        projFinishDate = objProject.ActiveProject.ProjectFinish
 
-            'Add XX working days to projFinishDate
+            'Add 600 working days to projFinishDate
 310:        cpFinishDate = objProject.DateAdd(projFinishDate, DaystoMins(600, objProject.ActiveProject.HoursPerDay))
 
             'Filter for all tasks. Select all tasks in CP.
@@ -208,7 +208,7 @@ Partial Public Class frmInspectSched
 400:        Dim originalDuration As Long = objProject.ActiveCell.Task.Duration
 410:        objProject.ActiveCell.Task.Duration = objProject.ActiveCell.Task.Duration + DaystoMins(600, objProject.ActiveProject.HoursPerDay)
 
-420:        setLastMilestone = True
+420:        bPadApplied = True
             'Update project & check for tasks on CP. If there are tasks still on CP, check failed.
 430:        objProject.CalculateProject()
 
@@ -221,18 +221,18 @@ Partial Public Class frmInspectSched
 480:        AddinModule.CurrentInstance.SetCustomDocumentProperty("CPT_Date", Format(objProject.ActiveProject.StatusDate, EXPDATEFMT), Microsoft.Office.Core.MsoDocProperties.msoPropertyTypeDate)
 
 490:        objProject.ActiveCell.Task.Duration = objProject.ActiveCell.Task.Duration - DaystoMins(600, objProject.ActiveProject.HoursPerDay)
-495:        setLastMilestone = False
+495:        bPadApplied = False
 
             'Once finished, reset status date, reset filter, delete milestones created in this Module, then recalculate the project for integrity.
-500:        ResetMilestones(lastMileStone)
+500:        ResetMilestones(storedMilestones)
 510:        objProject.CalculateProject()
 520:        AddinModule.CurrentInstance.InitializeProject()
 
             'Filter for all tasks
 530:        SafeFilter("All Tasks")
 540:    Catch excError As Exception
-550:        If Not objProject Is Nothing And setLastMilestone Then objProject.ActiveCell.Task.Duration = objProject.ActiveCell.Task.Duration - DaystoMins(600, objProject.ActiveProject.HoursPerDay)
-560:        If Not lastMileStone Is Nothing Then ResetMilestones(lastMileStone)
+550:        If Not objProject Is Nothing And bPadApplied Then objProject.ActiveCell.Task.Duration = objProject.ActiveCell.Task.Duration - DaystoMins(600, objProject.ActiveProject.HoursPerDay)
+560:        If Not storedMilestones Is Nothing Then ResetMilestones(storedMilestones)
 580:        excError.Data.Add("Procedure", "check_BRIDEVIK_DCMACritPath")
 590:        excError.Data.Add("ERL", Err.Erl.ToString)
 600:        Throw excError

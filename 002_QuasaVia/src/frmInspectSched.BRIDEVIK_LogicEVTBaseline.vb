@@ -258,7 +258,7 @@ Partial Public Class frmInspectSched
         Dim hasChar As Boolean
         Dim hasNum As Boolean
         Dim lCount As Long
-        Dim lngError As Long
+        Dim lInvalidCount As Long
 10:
 20:
 30:
@@ -279,14 +279,14 @@ Partial Public Class frmInspectSched
 80:
         Try
 90:
-            lngError = 0 '  to check if error happens or not.
+            lInvalidCount = 0
 
 100:
             For Each objTask In objProject.Application.ActiveProject.Tasks
 
 110:
                 ' Nothing entries are skipped, and so are inactive tasks when bProj10Pro is set.
-                ' lCount only drives the progress display; the count returned is lngError.
+                ' lCount only drives the progress display; the count returned is lInvalidCount.
                 If Not (objTask Is Nothing OrElse bProj10Pro AndAlso Not objTask.Active) Then
 
 120:
@@ -309,12 +309,12 @@ Partial Public Class frmInspectSched
 
 170:
                     ' The checks form one ElseIf chain that ends in GoTo nextTask, so a task is
-                    ' tagged at most once and lngError equals the number of tasks tagged. The
+                    ' tagged at most once and lInvalidCount equals the number of tasks tagged. The
                     ' start > finish test is only reached when both baseline dates are present or
                     ' both are missing.
                     If Not IsDate(objTask.BaselineStart) And IsDate(objTask.BaselineFinish) Then
 180:
-                        lngError = lngError + 1
+                        lInvalidCount = lInvalidCount + 1
 
 190:
                         InsertCurrentTag(sKey, Nothing, objTask)
@@ -322,7 +322,7 @@ Partial Public Class frmInspectSched
 200:
                     ElseIf IsDate(objTask.BaselineStart) And Not IsDate(objTask.BaselineFinish) Then
 220:
-                        lngError = lngError + 1
+                        lInvalidCount = lInvalidCount + 1
 
 230:
                         InsertCurrentTag(sKey, Nothing, objTask)
@@ -330,7 +330,7 @@ Partial Public Class frmInspectSched
 240:
                     ElseIf objTask.BaselineStart > objTask.BaselineFinish Then
 260:
-                        lngError = lngError + 1
+                        lInvalidCount = lInvalidCount + 1
 
 270:
                         InsertCurrentTag(sKey, Nothing, objTask)
@@ -340,7 +340,7 @@ Partial Public Class frmInspectSched
 300:
                         If Not IsNumeric(objTask.BaselineDuration) Then
 310:
-                            lngError = lngError + 1
+                            lInvalidCount = lInvalidCount + 1
 
 320:
                             InsertCurrentTag(sKey, Nothing, objTask)
@@ -350,7 +350,7 @@ Partial Public Class frmInspectSched
 350:
                             If String.IsNullOrEmpty(objTask.BaselineDurationText.ToString) Then
 360:
-                                lngError = lngError + 1
+                                lInvalidCount = lInvalidCount + 1
 
 370:
                                 InsertCurrentTag(sKey, Nothing, objTask)
@@ -392,7 +392,7 @@ Partial Public Class frmInspectSched
 500:
                                 If Not hasNum Or hasChar Then
 510:
-                                    lngError = lngError + 1
+                                    lInvalidCount = lInvalidCount + 1
 
 520:
                                     InsertCurrentTag(sKey, Nothing, objTask)
@@ -414,7 +414,7 @@ Partial Public Class frmInspectSched
                                         ' actually holds.
                                         If CStr(objTask.BaselineStartText) <> objProject.DateFormat(objTask.BaselineStart, objProject.DefaultDateFormat) Then
 580:
-                                            lngError = lngError + 1
+                                            lInvalidCount = lInvalidCount + 1
 
 590:
                                             InsertCurrentTag(sKey, Nothing, objTask)
@@ -431,7 +431,7 @@ Partial Public Class frmInspectSched
                                         ' must match the raw value exactly.
                                         If CStr(objTask.BaselineStartText) <> CStr(objTask.BaselineStart) Then
 640:
-                                            lngError = lngError + 1
+                                            lInvalidCount = lInvalidCount + 1
 
 650:
                                             InsertCurrentTag(sKey, Nothing, objTask)
@@ -447,7 +447,7 @@ Partial Public Class frmInspectSched
 700:
                                         If CStr(objTask.BaselineFinishText) <> objProject.DateFormat(objTask.BaselineFinish, objProject.DefaultDateFormat) Then
 710:
-                                            lngError = lngError + 1
+                                            lInvalidCount = lInvalidCount + 1
 
 720:
                                             InsertCurrentTag(sKey, Nothing, objTask)
@@ -460,7 +460,7 @@ Partial Public Class frmInspectSched
 760:
                                         If CStr(objTask.BaselineFinishText) <> CStr(objTask.BaselineFinish) Then
 770:
-                                            lngError = lngError + 1
+                                            lInvalidCount = lInvalidCount + 1
 
 780:
                                             InsertCurrentTag(sKey, Nothing, objTask)
@@ -483,7 +483,7 @@ nextTask:
 
 830:
             ' Return the number of flagged Tasks
-            check_BRIDEVIK_InvalidBSLData = lngError
+            check_BRIDEVIK_InvalidBSLData = lInvalidCount
 840:
 
         Catch ex As Exception

@@ -62,12 +62,12 @@ Partial Public Class frmInspectSched
 20:   Dim objTasks As MSProject.Tasks = Nothing
 30:   Dim objTD As MSProject.TaskDependency = Nothing
 40:   Dim dDate As Date = #1/1/1900#
-50:   Dim itmp As Long = 0
+50:   Dim lWeekMins As Long = 0
 60:   Dim iTasks As Long = 0
 
 70:   Try
          ' Calculate the number of minutes in a work week
-80:      itmp = CLng(objProject.ActiveProject.HoursPerDay * 60 * 5)
+80:      lWeekMins = CLng(objProject.ActiveProject.HoursPerDay * 60 * 5)
 
 90:      objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:="Summary", Test:="equals", Value:="No", ShowInMenu:=False, ShowSummaryTasks:=False)
 
@@ -86,7 +86,7 @@ Partial Public Class frmInspectSched
 180:           For Each objTD In tsk.TaskDependencies
 190:              If objTD.From.ID <> tsk.ID Then
 200:                 If objTD.Type = MSProject.PjTaskLinkType.pjFinishToStart Then
-210:                    dDate = CDate(objProject.DateAdd(objTD.From.Finish, itmp))
+210:                    dDate = CDate(objProject.DateAdd(objTD.From.Finish, lWeekMins))
 220:                    If tsk.ConstraintDate <= dDate Then
 230:                       InsertCurrentTag(sKey, Nothing, tsk)
 240:                       iTasks = iTasks + 1

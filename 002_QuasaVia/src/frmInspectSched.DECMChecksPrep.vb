@@ -27,7 +27,7 @@ Partial Public Class frmInspectSched
             Dim lvwCheckItem As ListViewItem
             Dim oDialogOpenFile As OpenFileDialog
 
-            Dim tskfilg As Microsoft.Office.Interop.MSProject.Tasks
+            Dim tsksFiltered As Microsoft.Office.Interop.MSProject.Tasks
 
             ' True when the dialog is cancelled or the chosen file shares the open schedule's
             ' name. It causes the trend checks to be unticked.
@@ -35,7 +35,7 @@ Partial Public Class frmInspectSched
 10:
 20:         oDialogOpenFile = New OpenFileDialog
 
-30:         tskfilg = Nothing
+30:         tsksFiltered = Nothing
 40:         bPriorMissing = False
 50:         ' Filter already called
 60:         StatusBar("Gathering required preliminary data for DECM checks")
@@ -50,11 +50,11 @@ Partial Public Class frmInspectSched
 100:        SafeFilter(FILTERNAME)
 
 110:        objProject.SelectSheet()
-120:        tskfilg = objProject.ActiveSelection.Tasks
+120:        tsksFiltered = objProject.ActiveSelection.Tasks
 
             ' Set a variable for DECM check percentage calculations in MainScheduleChecks.ReportsByGroup
-130:        If Not tskfilg Is Nothing Then
-140:            dDECMDiv = tskfilg.Count
+130:        If Not tsksFiltered Is Nothing Then
+140:            dDECMDiv = tsksFiltered.Count
 150:        Else
 160:            dDECMDiv = 1
 170:        End If
