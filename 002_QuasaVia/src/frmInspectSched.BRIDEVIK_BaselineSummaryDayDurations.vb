@@ -83,7 +83,7 @@ Partial Public Class frmInspectSched
 230:
                         End If
 
-240:                    If CBool(IsDate(objTask.BaselineStart)) And CBool(IsDate(objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD)))) Then
+240:                    If IsDate(objTask.BaselineStart) And IsDate(objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD))) Then
 
 250:                        If objProject.DateFormat(objTask.BaselineStart, objProject.DefaultDateFormat) <> _
                                 objProject.DateFormat(objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD)), objProject.DefaultDateFormat) Then
@@ -144,7 +144,7 @@ Partial Public Class frmInspectSched
 470:
                         End If
 
-480:                    If CBool(IsDate(objTask.BaselineFinish)) And CBool(IsDate(objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD)))) Then
+480:                    If IsDate(objTask.BaselineFinish) And IsDate(objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD))) Then
 
 490:                        If objProject.DateFormat(objTask.BaselineFinish, objProject.DefaultDateFormat) <> _
                                 objProject.DateFormat(objTask.GetField(objProject.FieldNameToFieldConstant(EmptyDateFLD)), objProject.DefaultDateFormat) Then

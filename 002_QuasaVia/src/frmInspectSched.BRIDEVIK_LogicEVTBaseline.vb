@@ -412,7 +412,7 @@ Partial Public Class frmInspectSched
                                         ' rendering of the stored date in the default format. A
                                         ' mismatch means the text does not show the date Project
                                         ' actually holds.
-                                        If CStr(objTask.BaselineStartText) <> objProject.DateFormat(objTask.BaselineStart, objProject.DefaultDateFormat) Then
+                                        If objTask.BaselineStartText <> objProject.DateFormat(objTask.BaselineStart, objProject.DefaultDateFormat) Then
 580:
                                             lInvalidCount = lInvalidCount + 1
 
@@ -429,7 +429,7 @@ Partial Public Class frmInspectSched
 630:
                                         ' When the baseline is not a date, such as "NA", the text
                                         ' must match the raw value exactly.
-                                        If CStr(objTask.BaselineStartText) <> CStr(objTask.BaselineStart) Then
+                                        If objTask.BaselineStartText <> CStr(objTask.BaselineStart) Then
 640:
                                             lInvalidCount = lInvalidCount + 1
 
@@ -445,7 +445,7 @@ Partial Public Class frmInspectSched
 690:
                                     If IsDate(objTask.BaselineFinish) Then
 700:
-                                        If CStr(objTask.BaselineFinishText) <> objProject.DateFormat(objTask.BaselineFinish, objProject.DefaultDateFormat) Then
+                                        If objTask.BaselineFinishText <> objProject.DateFormat(objTask.BaselineFinish, objProject.DefaultDateFormat) Then
 710:
                                             lInvalidCount = lInvalidCount + 1
 
@@ -458,7 +458,7 @@ Partial Public Class frmInspectSched
 750:
                                     Else
 760:
-                                        If CStr(objTask.BaselineFinishText) <> CStr(objTask.BaselineFinish) Then
+                                        If objTask.BaselineFinishText <> CStr(objTask.BaselineFinish) Then
 770:
                                             lInvalidCount = lInvalidCount + 1
 
