@@ -7,7 +7,7 @@ Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
 
-#Region "DCMA Checks Routines"
+#Region "DECM Checks Routines"
     ''' <summary>
     ''' Scores the share of planning-package ("PP") tasks with zero baseline duration. Exempt tasks
     ''' are left out of both counts and reported separately. The check passes at 10 percent or less.
