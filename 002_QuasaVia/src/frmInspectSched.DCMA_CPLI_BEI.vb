@@ -24,7 +24,7 @@ Partial Public Class frmInspectSched
 30:     Dim dCPLAll As Double = 0
 40:     Dim dCPLCrit As Double = 0
 50:     Dim oMiles() As Milestone = Nothing
-60:     Dim iWrk As Long = 95
+60:     Dim lGoal As Long = 95
 70:     Dim lTotWrk As Long
 90:     Dim tsksAll As MSP.Tasks = Nothing
 
@@ -81,7 +81,7 @@ Partial Public Class frmInspectSched
 370:            check_DCMA_CPLI.Count = -1
 380:            check_DCMA_CPLI.Denom = -1
 390:            check_DCMA_CPLI.Exempt = -1
-400:            check_DCMA_CPLI.Goal = " >= " & (iWrk / 100)
+400:            check_DCMA_CPLI.Goal = " >= " & (lGoal / 100)
 
 410:            If dCPLAll = 0 Then
 420:                check_DCMA_CPLI.Percentage = 0
@@ -89,11 +89,11 @@ Partial Public Class frmInspectSched
 440:                check_DCMA_CPLI.Percentage = (dCPLAll + dCPLCrit) / dCPLAll
 450:            End If
 
-460:            check_DCMA_CPLI.Score = (check_DCMA_CPLI.Percentage * 100 >= iWrk)
+460:            check_DCMA_CPLI.Score = (check_DCMA_CPLI.Percentage * 100 >= lGoal)
 
                 ' save CPLI Details
 470:            Call AddinModule.CurrentInstance.SetCustomDocumentProperty( _
-                         "CPLI_Result", CDbl(Math.Round(check_DCMA_CPLI.Percentage, 2)) _
+                         "CPLI_Result", Math.Round(check_DCMA_CPLI.Percentage, 2) _
                          , MsoDocProperties.msoPropertyTypeFloat)
 
 480:            Call AddinModule.CurrentInstance.SetCustomDocumentProperty( _
@@ -101,7 +101,7 @@ Partial Public Class frmInspectSched
                          , MsoDocProperties.msoPropertyTypeDate)
 
 490:            Call AddinModule.CurrentInstance.SetCustomDocumentProperty( _
-                         "CPLI_Length", CDbl(Math.Round(dCPLAll, 2)), _
+                         "CPLI_Length", Math.Round(dCPLAll, 2), _
                          MsoDocProperties.msoPropertyTypeFloat)
 
 500:            Call AddinModule.CurrentInstance.SetCustomDocumentProperty( _
@@ -134,10 +134,10 @@ Partial Public Class frmInspectSched
 10:     Dim lDenom As Long = 0
 20:     Dim lNum As Long = 0
 30:     Dim tsks As MSP.Tasks = Nothing
-40:     Dim fltNum As Single = 0
-50:     Dim fltDen As Single = 0
+40:     Dim fltBEI As Single = 0
+50:     Dim fltOnTimeBEI As Single = 0
 60:     Dim status_date As Date
-70:     Dim iWrk As Long = 95
+70:     Dim lGoal As Long = 95
 
 80:     Try
 90:         status_date = objProject.ActiveProject.StatusDate
@@ -170,9 +170,9 @@ Partial Public Class frmInspectSched
 250:        End If
 
 260:        If lDenom <> 0 Then
-270:            fltNum = CSng(lNum / lDenom)
+270:            fltBEI = CSng(lNum / lDenom)
 280:        Else
-290:            fltNum = 0
+290:            fltBEI = 0
 300:        End If
 
 310:        Call objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, Create:=True, OverwriteExisting:=True, _
@@ -194,17 +194,17 @@ Partial Public Class frmInspectSched
 390:        End If
 
 400:        If lDenom <> 0 Then
-410:            fltDen = CSng(lNum / lDenom)
+410:            fltOnTimeBEI = CSng(lNum / lDenom)
 420:        Else
-430:            fltDen = 0
+430:            fltOnTimeBEI = 0
 440:        End If
 
 450:        check_DCMA_BEI.Count = -1
 460:        check_DCMA_BEI.Denom = -1
-470:        check_DCMA_BEI.Exempt = fltDen
-480:        check_DCMA_BEI.Percentage = fltNum
-490:        check_DCMA_BEI.Goal = " >= " & (CLng(iWrk) / 100)
-500:        check_DCMA_BEI.Score = (fltNum * 100 >= CLng(iWrk))
+470:        check_DCMA_BEI.Exempt = fltOnTimeBEI
+480:        check_DCMA_BEI.Percentage = fltBEI
+490:        check_DCMA_BEI.Goal = " >= " & (lGoal / 100)
+500:        check_DCMA_BEI.Score = (fltBEI * 100 >= lGoal)
 
 510:    Catch ex As Exception
 520:        ex.Data.Add("Procedure", "check_DCMA_BEI")
