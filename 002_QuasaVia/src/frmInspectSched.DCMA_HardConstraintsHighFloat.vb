@@ -8,16 +8,6 @@ Imports Microsoft.Office.Interop.MSProject
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-#Region "Declarations"
-
-#Region "Filters"
-#End Region
-
-#Region "Scheduling Errors Values"
-#End Region
-
-#End Region
-
 #Region "Check_Schedule"
     ''' <summary>
     ''' Counts non-summary tasks whose tag field lacks X-NAF, whose exempt field lacks sExemptCode
@@ -92,8 +82,8 @@ Partial Public Class frmInspectSched
     ''' With 60 eligible tasks, 3 hits gives 5% and passes, while 4 hits gives 6.67% and fails.
     ''' </summary>
     Public Function check_DCMA_HighFloat(ByVal sKey As String, Optional ByVal sExemptCode As String = "") As DCMACheck   '>44 working days
-10:     Dim dFltdGoal As Long = 5
-20:     Dim dFltGoal As Long = 44
+10:     Dim lGoal As Long = 5
+20:     Dim lHighFloatDays As Long = 44
 30:     Dim objTasks As MSProject.Tasks = Nothing
 50:     Dim dCnt As Double = 0
 60:     Try
@@ -107,7 +97,7 @@ Partial Public Class frmInspectSched
 130:        End If
             'total slack is > 44 working days
 140:        objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Total Slack", _
-                                  Test:="is greater than", Value:=CStr(dFltGoal) & GetDurationDisplay(ProjDurations.proDurationDay), Operation:="And", showsummarytasks:=False)
+                                  Test:="is greater than", Value:=CStr(lHighFloatDays) & GetDurationDisplay(ProjDurations.proDurationDay), Operation:="And", showsummarytasks:=False)
             ' The counts read the rows visible after this call, so it must come after the last
             ' criterion is added.
             SafeFilter(FILTERNAME)
@@ -125,7 +115,7 @@ Partial Public Class frmInspectSched
                                        Value:=sExemptCode, Operation:="And", showsummarytasks:=False)
                 'total slack is > 44 working days
 240:            objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Total Slack", _
-                                      Test:="is greater than", Value:=CStr(dFltGoal) & GetDurationDisplay(ProjDurations.proDurationDay), Operation:="And", showsummarytasks:=False)
+                                      Test:="is greater than", Value:=CStr(lHighFloatDays) & GetDurationDisplay(ProjDurations.proDurationDay), Operation:="And", showsummarytasks:=False)
 250:            SafeFilter(FILTERNAME)
 
 260:            objProject.SelectSheet()
@@ -137,8 +127,8 @@ Partial Public Class frmInspectSched
 320:        check_DCMA_HighFloat.Count = dCnt
 330:        check_DCMA_HighFloat.Denom = dDcmaDivNAF
 340:        check_DCMA_HighFloat.Percentage = (dCnt / dDcmaDivNAF) * 100
-350:        check_DCMA_HighFloat.Goal = " <= " & dFltdGoal
-360:        check_DCMA_HighFloat.Score = (check_DCMA_HighFloat.Percentage <= dFltdGoal)
+350:        check_DCMA_HighFloat.Goal = " <= " & lGoal
+360:        check_DCMA_HighFloat.Score = (check_DCMA_HighFloat.Percentage <= lGoal)
 370:    Catch ex As Exception
 380:        ex.Data.Add("Procedure", System.Reflection.MethodBase.GetCurrentMethod.Name)
 390:        ex.Data.Add("ERL", Microsoft.VisualBasic.Erl.ToString)
