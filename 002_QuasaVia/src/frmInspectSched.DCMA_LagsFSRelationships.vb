@@ -8,12 +8,6 @@ Imports Microsoft.Office.Interop.MSProject
 Partial Public Class frmInspectSched
   Inherits System.Windows.Forms.Form
 
-#Region "Class-level Declarations"
-
-  'Type declarations
-
-#End Region
-
 #Region "DCMA Checks"
   'Public Functions
   ''' <summary>check_DCMA_Lags counts the DCMA lag relationships.</summary>
@@ -31,24 +25,24 @@ Partial Public Class frmInspectSched
     ' 4%, which meets the goal of 5 or less.
     Dim sPreds()
 
-10: Dim nActTsks As Double = 0D
-20: Dim nLagTsks As Double = 0D
+10: Dim nLinks As Double = 0D
+20: Dim nLags As Double = 0D
 30: Dim nGoal As Long = 5
 
 40: Dim strFiltertext As String
 
 50: objTasks = Nothing
 
-60: Dim deDummy As DCMACheck
+60: Dim chkResult As DCMACheck
 70: Try
-80:   deDummy.Exempt = 0
+80:   chkResult.Exempt = 0
 
       'Total number of tasks
 90:   Call objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, Create:=True, OverwriteExisting:=True, FieldName:=TagFLD, Test:="does not contain", Value:=DCMAXNAF, ShowSummaryTasks:=False)
 100:  If bUseExempt Then
 110:    Call objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:=ExemptFLD, Test:="does not contain", Value:=sExemptCode, Operation:="And", ShowSummaryTasks:=False)
 120:  Else
-130:    deDummy.Exempt = -1
+130:    chkResult.Exempt = -1
 140:  End If
 150:  Call objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Predecessors", Test:="does not equal", Value:="", Operation:="And", ShowSummaryTasks:=False)
 
@@ -61,7 +55,7 @@ Partial Public Class frmInspectSched
 
 210:      If Not objTask Is Nothing Then
 220:        sPreds = Split(objTask.Predecessors, ",")
-230:        nActTsks = nActTsks + UBound(sPreds) + 1
+230:        nLinks = nLinks + UBound(sPreds) + 1
 240:      End If
 
         Next
@@ -93,12 +87,12 @@ Partial Public Class frmInspectSched
 390:      sPreds = Split(objTask.Predecessors, ",")
 400:      For nLoop = LBound(sPreds) To UBound(sPreds)
 410:        If InStr(sPreds(nLoop), "+") > 0 Then
-420:          nLagTsks = nLagTsks + 1
+420:          nLags = nLags + 1
 430:        End If
 440:      Next
 450:    Next
 460:  Else
-470:    nLagTsks = 0
+470:    nLags = 0
 480:  End If
 
       'If there is exemption information, then retrieve the number of exempt lags
@@ -119,22 +113,22 @@ Partial Public Class frmInspectSched
 610:        sPreds = Split(objTask.Predecessors, ",")
 620:        For nLoop = LBound(sPreds) To UBound(sPreds)
 630:          If InStr(sPreds(nLoop), "+") > 0 Then
-640:            deDummy.Exempt = deDummy.Exempt + 1
+640:            chkResult.Exempt = chkResult.Exempt + 1
 650:          End If
 660:        Next
 670:      Next
 680:    End If
 690:  End If
 
-700:  deDummy.Count = CLng(nLagTsks)
-710:  deDummy.Denom = CLng(nActTsks)
+700:  chkResult.Count = CLng(nLags)
+710:  chkResult.Denom = CLng(nLinks)
 
-720:  If nActTsks <> 0 Then deDummy.Percentage = nLagTsks / nActTsks * 100
+720:  If nLinks <> 0 Then chkResult.Percentage = nLags / nLinks * 100
 
 
-730:  deDummy.Goal = " <= " & CStr(nGoal)
-740:  deDummy.Score = deDummy.Percentage <= nGoal
-750:  check_DCMA_Lags = deDummy
+730:  chkResult.Goal = " <= " & CStr(nGoal)
+740:  chkResult.Score = chkResult.Percentage <= nGoal
+750:  check_DCMA_Lags = chkResult
 
       ' Reaching this point means the result is complete. Exempt stays -1 when exemptions are off.
       Exit Function
@@ -166,7 +160,7 @@ Partial Public Class frmInspectSched
     Dim nCount As Double
     ' The finish-to-start links among nCount. For example, 120 links with 108 finish-to-start
     ' gives 90%, which meets the goal; Count is then 12.
-    Dim nActTsks As Double
+    Dim nFSLinks As Double
     Dim nGoal As Long
     ' Progress is reported every 50 tasks. At row 150 of 600 it shows 25%. DoEvents lets the form
     ' repaint during long schedules.
@@ -182,7 +176,7 @@ Partial Public Class frmInspectSched
 20: objTask = Nothing
 30: oDependency = Nothing
 40: nCount = 0
-50: nActTsks = 0
+50: nFSLinks = 0
 60: nGoal = 90
 70: nRow = 0
 
@@ -219,7 +213,7 @@ Partial Public Class frmInspectSched
 320:           If oDependency.From.ID <> objTask.ID Then
 330:             If oDependency.Type = PjTaskLinkType.pjFinishToStart Then
 340:               If Not bUseExempt OrElse InStr(objTask.GetField(CInt(objProject.FieldNameToFieldConstant(ExemptFLD))), sExemptCode) = 0 Then
-350:                 nActTsks = nActTsks + 1
+350:                 nFSLinks = nFSLinks + 1
 360:               End If
 370:             ElseIf bEvaluate Then
 380:               If Not bUseExempt OrElse InStr(objTask.GetField(CInt(objProject.FieldNameToFieldConstant(ExemptFLD))), sExemptCode) = 0 Then
@@ -245,9 +239,9 @@ Partial Public Class frmInspectSched
 
 520:   End If
 
-530:   check_DCMA_FSRels.Count = CLng(nCount - nActTsks)
+530:   check_DCMA_FSRels.Count = CLng(nCount - nFSLinks)
 540:   check_DCMA_FSRels.Denom = CLng(nCount)
-550:   If nCount <> 0 Then check_DCMA_FSRels.Percentage = (nActTsks / nCount) * 100
+550:   If nCount <> 0 Then check_DCMA_FSRels.Percentage = (nFSLinks / nCount) * 100
 560:   check_DCMA_FSRels.Goal = " >= " & CStr(nGoal)
 570:   check_DCMA_FSRels.Score = check_DCMA_FSRels.Percentage >= nGoal
 580:   Exit Function
