@@ -16,10 +16,7 @@ Partial Public Class frmInspectSched
 
 #End Region
 
-#Region "Module Globals"
-#End Region
-
-#Region "DCMA Fields"
+#Region "DCMA Checks"
     ''' <summary>
     ''' Counts non-summary tasks that lack predecessors or successors, skipping tasks whose tag
     ''' contains X-NAF. It tags each counted task with sKey. With exemption on, exempt-coded tasks
@@ -31,7 +28,7 @@ Partial Public Class frmInspectSched
         ' Parenthesis:=True groups "Predecessors empty Or Successors empty", so the tag and exempt
         ' conditions apply to both halves of the Or.
         Try
-20:         Dim dExcludeTaskCt As Double = 0
+20:         Dim dMissingLogicCnt As Double = 0
 30:         Dim lDCMATargetGoal As Long = 5
 40:         Dim tsksSel As MSP.Tasks = Nothing
 
@@ -48,7 +45,7 @@ Partial Public Class frmInspectSched
 150:        objProject.SelectSheet()
 160:        tsksSel = objProject.ActiveSelection.Tasks
 170:        If Not tsksSel Is Nothing Then
-180:            dExcludeTaskCt = tsksSel.Count
+180:            dMissingLogicCnt = tsksSel.Count
 190:            Call InsertCurrentTag(sKey, tsksSel)
 200:        End If
 210:        If bUseExempt Then
@@ -66,8 +63,8 @@ Partial Public Class frmInspectSched
 
 330:        xDCMAReturn.Goal = " <= " & lDCMATargetGoal
 340:        xDCMAReturn.Denom = dDcmaDivNAF
-350:        xDCMAReturn.Count = dExcludeTaskCt
-360:        xDCMAReturn.Percentage = (dExcludeTaskCt / dDcmaDivNAF) * 100
+350:        xDCMAReturn.Count = dMissingLogicCnt
+360:        xDCMAReturn.Percentage = (dMissingLogicCnt / dDcmaDivNAF) * 100
 370:        xDCMAReturn.Score = (xDCMAReturn.Percentage <= lDCMATargetGoal)
 380:        Return xDCMAReturn
 
@@ -85,8 +82,8 @@ Partial Public Class frmInspectSched
     ''' </summary>
     Public Function check_DCMA_Leads(ByVal sKey As String, Optional ByVal sExemptCode As String = "") As DCMACheck
         Dim xDCMAReturn As DCMACheck
-10:     Dim dDCMATargetValue As Double = 0
-20:     Dim dExcludeTaskCt As Double = 0
+10:     Dim dPredLinkCnt As Double = 0
+20:     Dim dLeadCnt As Double = 0
 30:     Dim lDCMATargetGoal As Long = 0
 40:     Dim tsksSel As MSP.Tasks = Nothing
 50:     Dim tskSel As MSP.Task = Nothing
@@ -113,7 +110,7 @@ Partial Public Class frmInspectSched
 220:            For Each tskSel In tsksSel
 230:                If Not tskSel Is Nothing Then
 240:                    sPredCol = VB.Split(tskSel.Predecessors, ",")
-250:                    dDCMATargetValue = dDCMATargetValue + UBound(sPredCol) + 1
+250:                    dPredLinkCnt = dPredLinkCnt + UBound(sPredCol) + 1
 260:                End If
                 Next
 270:        End If
@@ -141,13 +138,13 @@ Partial Public Class frmInspectSched
 390:                    sPredCol = VB.Split(tskSel.Predecessors, ",")
 400:                    For i = LBound(sPredCol) To UBound(sPredCol)
 410:                        If InStr(CStr(sPredCol(i)), "-") > 0 Then
-420:                            dExcludeTaskCt = dExcludeTaskCt + 1
+420:                            dLeadCnt = dLeadCnt + 1
 430:                        End If
 440:                    Next
 450:                End If
                 Next
 460:        Else
-470:            dExcludeTaskCt = 0
+470:            dLeadCnt = 0
 480:        End If
 
             ' Find all the leads (negative lags) with exempts
@@ -185,12 +182,12 @@ Partial Public Class frmInspectSched
 
 690:        End If
 
-700:        xDCMAReturn.Count = dExcludeTaskCt
-710:        xDCMAReturn.Denom = dDCMATargetValue
-720:        If Not dDCMATargetValue = 0 Then
+700:        xDCMAReturn.Count = dLeadCnt
+710:        xDCMAReturn.Denom = dPredLinkCnt
+720:        If Not dPredLinkCnt = 0 Then
                 ' With no predecessor links at all, Percentage stays 0, so the check passes
                 ' instead of dividing by zero.
-                xDCMAReturn.Percentage = (dExcludeTaskCt / dDCMATargetValue) * 100
+                xDCMAReturn.Percentage = (dLeadCnt / dPredLinkCnt) * 100
             End If
 730:        xDCMAReturn.Goal = "  = " & lDCMATargetGoal
 740:        xDCMAReturn.Score = (xDCMAReturn.Percentage = lDCMATargetGoal)
