@@ -9,10 +9,6 @@ Imports Microsoft.Office.Interop.Excel
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-#Region "Declarations"
-
-#End Region
-
 #Region "Checks"
 
 #Region "Negative Float"
@@ -24,7 +20,7 @@ Partial Public Class frmInspectSched
     ''' </summary>
     Public Function check_DCMA_NegFloat(ByVal sKey As String, Optional sExemptCode As String = "") As DCMACheck
 10:     Dim tsks As MSProject.Tasks = Nothing
-30:     Dim dRetVal As Double = 0
+30:     Dim dCount As Double = 0
 40:     Dim lGoal As Long = 0
         Try
 
@@ -45,7 +41,7 @@ Partial Public Class frmInspectSched
 150:        objProject.SelectSheet()
 160:        tsks = objProject.ActiveSelection().Tasks
 170:        If Not tsks Is Nothing Then
-180:            dRetVal = tsks.Count
+180:            dCount = tsks.Count
 
 190:            InsertCurrentTag(sKey, tsks, Nothing)
 
@@ -66,10 +62,10 @@ Partial Public Class frmInspectSched
                 End If
             End If
 
-320:        check_DCMA_NegFloat.Count = dRetVal
+320:        check_DCMA_NegFloat.Count = dCount
 330:        check_DCMA_NegFloat.Denom = dDcmaDivNAF
 
-340:        check_DCMA_NegFloat.Percentage = (dRetVal / dDcmaDivNAF) * 100
+340:        check_DCMA_NegFloat.Percentage = (dCount / dDcmaDivNAF) * 100
 
 
 350:        check_DCMA_NegFloat.Goal = "  = " & lGoal
@@ -98,7 +94,7 @@ Partial Public Class frmInspectSched
 10:     Dim lGoal As Long = 5
 20:     Dim dLrgDur As Long = 44
 30:     Dim tsks As MSProject.Tasks = Nothing
-50:     Dim dRetVal As Double = 0
+50:     Dim dCount As Double = 0
 
         ' Err.Erl reports the last numbered label reached, so the line numbers must stay for the
         ' ERL entry to mean anything.
@@ -120,14 +116,14 @@ Partial Public Class frmInspectSched
                 objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:=ExemptFLD, Test:="does not contain", Value:=sExemptCode, Operation:="And", ShowSummaryTasks:=False)
             End If
 
-130:        objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Baseline Duration", Test:="is greater than", Value:=CStr(dLrgDur) & GetDurationDisplay(7), Operation:="And", ShowSummaryTasks:=False)
+130:        objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Baseline Duration", Test:="is greater than", Value:=CStr(dLrgDur) & GetDurationDisplay(ProjDurations.proDurationDay), Operation:="And", ShowSummaryTasks:=False)
 
 140:        objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Baseline Start", Test:="is less than", Value:=dDataDate, Operation:="And", ShowSummaryTasks:=False)
 150:        SafeFilter(FILTERNAME)
 160:        objProject.SelectSheet()
 170:        tsks = objProject.ActiveSelection().Tasks
 180:        If Not tsks Is Nothing Then
-190:            dRetVal = tsks.Count
+190:            dCount = tsks.Count
 
 200:            InsertCurrentTag(sKey, tsks, Nothing)
 
@@ -140,7 +136,7 @@ Partial Public Class frmInspectSched
 240:            objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:=ExemptFLD, Test:="contains", Value:=sExemptCode, Operation:="And", ShowSummaryTasks:=False)
 
 250:            objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:=EVTFLD, Test:="does not equal", Value:="PP", Operation:="And", ShowSummaryTasks:=False)
-260:            objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Baseline Duration", Test:="is greater than", Value:=CStr(dLrgDur) & GetDurationDisplay(7), Operation:="And", ShowSummaryTasks:=False)
+260:            objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Baseline Duration", Test:="is greater than", Value:=CStr(dLrgDur) & GetDurationDisplay(ProjDurations.proDurationDay), Operation:="And", ShowSummaryTasks:=False)
 
 270:            objProject.FilterEdit(Name:=FILTERNAME, TaskFilter:=True, FieldName:="", NewFieldName:="Baseline Start", Test:="is less than", Value:=dDataDate, Operation:="And", ShowSummaryTasks:=False)
 280:            SafeFilter(FILTERNAME)
@@ -151,10 +147,10 @@ Partial Public Class frmInspectSched
                 End If
             End If
 
-350:        check_DCMA_HighDurs.Count = dRetVal
+350:        check_DCMA_HighDurs.Count = dCount
 360:        check_DCMA_HighDurs.Denom = dDcmaDivNAF
 
-370:        check_DCMA_HighDurs.Percentage = (dRetVal / dDcmaDivNAF) * 100
+370:        check_DCMA_HighDurs.Percentage = (dCount / dDcmaDivNAF) * 100
 
 
 380:        check_DCMA_HighDurs.Goal = " <= " & CStr(lGoal)
