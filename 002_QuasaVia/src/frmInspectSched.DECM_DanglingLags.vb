@@ -7,21 +7,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class frmInspectSched
     Inherits System.Windows.Forms.Form
 
-#Region "Enums"
-#End Region 'Enums
-
-#Region "Fields"
-#End Region 'Fields
-
-#Region "Constructors"
-#End Region 'Constructors
-
-#Region "Destructors"
-#End Region 'Destructors
-
-#Region "Events"
-#End Region 'Events
-
 #Region "Methods"
 
 
@@ -36,10 +21,10 @@ Partial Public Class frmInspectSched
         Dim tasksTotal As MSProject.Tasks = Nothing
         errFunction = 20
         Dim taskTotal As MSProject.Task = Nothing
-        errFunction = ALLCFG_BRIDEVIK
+        errFunction = 30
         Dim taskLinkNdx As MSProject.TaskDependency
         errFunction = 40
-        Dim dUnfinishedCount As Double = 0
+        Dim dDanglingCount As Double = 0
         errFunction = 50
         Dim bHasProperLinks As Boolean = False
         errFunction = 60
@@ -171,7 +156,7 @@ Partial Public Class frmInspectSched
                                     End If
 
                                     errFunction = 500
-                                    dUnfinishedCount = dUnfinishedCount + 1
+                                    dDanglingCount = dDanglingCount + 1
                                     errFunction = 510
                                     InsertCurrentTag(sKey, Nothing, taskTotal)
                                     errFunction = 520
@@ -227,7 +212,7 @@ Partial Public Class frmInspectSched
                                     End If
 
                                     errFunction = 690
-                                    dUnfinishedCount = dUnfinishedCount + 1
+                                    dDanglingCount = dDanglingCount + 1
                                     errFunction = 700
                                     InsertCurrentTag(sKey, Nothing, taskTotal)
                                     errFunction = 710
@@ -250,13 +235,13 @@ Partial Public Class frmInspectSched
             With check_DECM_Dangling
                 .Exempt = lExempt
                 errFunction = 760
-                .Count = dUnfinishedCount
+                .Count = dDanglingCount
                 errFunction = 770
                 .Denom = dCheckCount
                 errFunction = 780
                 ' Double division, so a zero denominator gives NaN instead of an exception, and
                 ' NaN <= goal makes Score False. For example, 3 of 56 gives about 5.36%.
-                .Percentage = dUnfinishedCount / dCheckCount * 100
+                .Percentage = dDanglingCount / dCheckCount * 100
                 errFunction = 790
                 .Goal = " = " & CStr(lGoal)
                 errFunction = 800
@@ -287,8 +272,8 @@ Partial Public Class frmInspectSched
         Dim errFunction As Integer = iBRIDEVIKCalling
         errFunction = 20
         Dim tasks As MSProject.Tasks = Nothing
-        errFunction = ALLCFG_BRIDEVIK
-        Dim dCheckCount As Double = 0
+        errFunction = 30
+        Dim dLagCount As Double = 0
 
         errFunction = 40
         Dim lGoal As Long = 10
@@ -334,9 +319,9 @@ Partial Public Class frmInspectSched
             errFunction = 200
             If Not tasks Is Nothing Then
                 errFunction = 210
-                ' Here dCheckCount holds the number of tasks with lags, which becomes Count. It is
+                ' Here dLagCount holds the number of tasks with lags, which becomes Count. It is
                 ' not the denominator.
-                dCheckCount = tasks.Count
+                dLagCount = tasks.Count
                 errFunction = 220
                 Call InsertCurrentTag(sKey, tasks, Nothing)
                 errFunction = 230
@@ -381,14 +366,14 @@ Partial Public Class frmInspectSched
 
 
             errFunction = 370
-            check_DECM_Lags.Count = dCheckCount
+            check_DECM_Lags.Count = dLagCount
             errFunction = 380
             check_DECM_Lags.Denom = dDECMDiv
 
             errFunction = 390
             ' For example, 12 lagged tasks over a divisor of 200 gives 6%, which passes the goal
             ' of 10. A zero divisor yields Infinity or NaN, and both make Score False.
-            check_DECM_Lags.Percentage = dCheckCount / dDECMDiv * 100
+            check_DECM_Lags.Percentage = dLagCount / dDECMDiv * 100
             errFunction = 400
             check_DECM_Lags.Goal = " <= " & CStr(lGoal)
             errFunction = 410
@@ -409,11 +394,6 @@ Partial Public Class frmInspectSched
 
 #End Region 'Methods
 
-#Region "Properties"
-#End Region 'Properties
-
-#Region "Structs"
-#End Region 'Structs
     ''' <summary>
     ''' Pipe-delimited list of EVT codes that the dangling check accepts.
     ''' </summary>
