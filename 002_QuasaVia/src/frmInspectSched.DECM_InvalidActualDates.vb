@@ -2,9 +2,6 @@ Imports Microsoft.Office.Interop
 
 Partial Public Class frmInspectSched
     Inherits Form
-#Region "Global Variables and Constants"
-
-#End Region
 #Region "Checks"
 #Region "DECM"
     ''' <summary>

@@ -20,7 +20,7 @@ Partial Public Class frmInspectSched
 34650:  Dim dSD As Date
 34660:  Dim tskCurr As MSP.Tasks = Nothing
 34670:  Dim dCurr As Double = 0
-34680:  Dim dValue As Long = 0
+34680:  Dim lGoal As Long = 0
 
 34690:  Try
 34700:      dSD = objProject.ActiveProject.StatusDate
@@ -122,8 +122,8 @@ Partial Public Class frmInspectSched
 35110:      check_DECM_InvalSF.Count = dCurr
 35120:      check_DECM_InvalSF.Denom = dDECMDiv
 35130:      check_DECM_InvalSF.Percentage = (dCurr / dDECMDiv) * 100
-35140:      check_DECM_InvalSF.Goal = "  = " & dValue
-35150:      check_DECM_InvalSF.Score = (check_DECM_InvalSF.Count = dValue)
+35140:      check_DECM_InvalSF.Goal = "  = " & lGoal
+35150:      check_DECM_InvalSF.Score = (check_DECM_InvalSF.Count = lGoal)
 
 35160:  Catch ex As Exception
 35170:      ex.Data.Add("Procedure", "check_DECM_InvalSF")
