@@ -1,7 +1,7 @@
 Imports MSP = Microsoft.Office.Interop.MSProject
 Imports EXCEL = Microsoft.Office.Interop.Excel
 
-Imports AxMSForms = AddinExpress.MSO
+Imports AddinExpress.MSO
 
 Imports System.IO
 
@@ -21,7 +21,7 @@ Partial Public Class frmInspectSched
 
 10:     Dim tBar As MSP.Task = Nothing
 20:     Dim tDep As MSP.TaskDependency
-30:     Dim iLag As Integer
+30:     Dim iLinkType As Integer
 40:     Dim tkTasks As MSP.Tasks
 50:     Dim sNotice As String
 60:
@@ -75,14 +75,14 @@ Partial Public Class frmInspectSched
 390:                    For Each tDep In tBar.TaskDependencies
 400:                        If tDep.From.ID <> tBar.ID Then
 
-410:                            iLag = CType(tDep.Type, Integer)
+410:                            iLinkType = CType(tDep.Type, Integer)
 
-420:                            Select Case iLag
+420:                            Select Case iLinkType
                                 ' Type codes follow the MS Project link types: 0 FF, 1 FS, 2 SF, 3
                                 ' SS. Only links whose From is another task are looked at, so only
                                 ' predecessor links are checked. FF is out of sequence when the
                                 ' predecessor finishes after this task finishes.
-                                Case 0 '(FF)
+                                Case MSP.PjTaskLinkType.pjFinishToFinish
 430:                                    If tDep.From.Finish > tBar.Finish Then
 440:                                        If bExc = False Then
 450:                                            tNum += 1
@@ -98,7 +98,7 @@ Partial Public Class frmInspectSched
                                 ' FS is out of sequence when the predecessor finishes after this
                                 ' task starts. For example, a predecessor finishing Tuesday
                                 ' against a task starting Monday is flagged.
-                                Case 1 '(FS)
+                                Case MSP.PjTaskLinkType.pjFinishToStart
 530:                                    If tDep.From.Finish > tBar.Start Then
 540:                                        If bExc = False Then
 550:                                            tNum += 1
@@ -112,9 +112,9 @@ Partial Public Class frmInspectSched
                                     End If
 620:
                                 ' SF links are never tested, so they never add to Count or Exempt.
-                                Case 2 '(SF)
+                                Case MSP.PjTaskLinkType.pjStartToFinish
 630:
-                                Case 3 '(SS)
+                                Case MSP.PjTaskLinkType.pjStartToStart
 640:                                    If tDep.From.Start > tBar.Start Then
 650:                                        If bExc = False Then
 660:                                            tNum += 1
@@ -185,11 +185,11 @@ Partial Public Class frmInspectSched
 150:                    For Each tDep In tBar.TaskDependencies
 160:                        If tDep.From.ID <> tBar.ID Then
 170:                            Select Case CType(tDep.Type, Integer)
-                                Case 0 '(FF)
+                                Case MSP.PjTaskLinkType.pjFinishToFinish
 180:                                    bOut = CStr(tBar.ActualFinish) <> "NA" And CStr(tDep.From.ActualFinish) = "NA"
-                                Case 1 '(FS)
+                                Case MSP.PjTaskLinkType.pjFinishToStart
 190:                                    bOut = CStr(tDep.From.ActualFinish) = "NA"
-                                Case 2 '(SF)
+                                Case MSP.PjTaskLinkType.pjStartToFinish
 200:                                    bOut = CStr(tBar.ActualFinish) <> "NA" And CStr(tDep.From.ActualStart) = "NA"
                                 Case Else '(SS)
 210:                                    bOut = CStr(tDep.From.ActualStart) = "NA"
@@ -231,8 +231,8 @@ Partial Public Class frmInspectSched
 40:     Dim tkTasks As MSP.Tasks = Nothing
 
 50:     Dim goal As Long = 10
-60:     Dim tmpPct As Double = 0
-70:     Dim sProcd As String = ""
+60:     Dim dExemptCnt As Double = 0
+70:     Dim sEVT As String = ""
 
 80:     Try
 90:         check_DECM_MissPredSucc.Exempt = 0
@@ -264,8 +264,8 @@ Partial Public Class frmInspectSched
             '   COUNT TASKS (WITH ACT. FINISH = NA, NOT SUMMARY, EARLY VALUE PROPERTY <> NA) - denominator
 220:        If Not tkTasks Is Nothing Then
 230:            For Each tBar In tkTasks
-240:                sProcd = tBar.GetField(objProject.FieldNameToFieldConstant(EVTFLD))
-250:                If (InStr(AllowedEVTS, "|" & sProcd & "|") > 0 And sProcd <> "LOE" And sProcd <> "AE") Then
+240:                sEVT = tBar.GetField(objProject.FieldNameToFieldConstant(EVTFLD))
+250:                If (InStr(AllowedEVTS, "|" & sEVT & "|") > 0 And sEVT <> "LOE" And sEVT <> "AE") Then
 260:                    tDenom += 1
 270:
                 End If
@@ -287,9 +287,9 @@ Partial Public Class frmInspectSched
 
 360:        If Not tkTasks Is Nothing Then
 370:            For Each tBar In tkTasks
-380:                sProcd = tBar.GetField(objProject.FieldNameToFieldConstant(EVTFLD))
+380:                sEVT = tBar.GetField(objProject.FieldNameToFieldConstant(EVTFLD))
 
-390:                If (InStr(AllowedEVTS, "|" & sProcd & "|") > 0 And sProcd <> "LOE" And sProcd <> "AE") Then
+390:                If (InStr(AllowedEVTS, "|" & sEVT & "|") > 0 And sEVT <> "LOE" And sEVT <> "AE") Then
 400:                    tNum += 1
 410:                    InsertCurrentTag(sKey, Nothing, tBar)
 420:
@@ -323,17 +323,17 @@ Partial Public Class frmInspectSched
 
 560:            If Not tkTasks Is Nothing Then
 570:                For Each tBar In tkTasks
-580:                    sProcd = tBar.GetField(objProject.FieldNameToFieldConstant(EVTFLD))
+580:                    sEVT = tBar.GetField(objProject.FieldNameToFieldConstant(EVTFLD))
 
-590:                    If (InStr(AllowedEVTS, "|" & sProcd & "|") > 0 And sProcd <> "LOE" And sProcd <> "AE") Then
-600:                        tmpPct += 1
+590:                    If (InStr(AllowedEVTS, "|" & sEVT & "|") > 0 And sEVT <> "LOE" And sEVT <> "AE") Then
+600:                        dExemptCnt += 1
 610:
                     End If
 620:
                 Next tBar
 630:
             End If
-640:            check_DECM_MissPredSucc.Exempt = tmpPct
+640:            check_DECM_MissPredSucc.Exempt = dExemptCnt
 650:
         End If
 
@@ -362,7 +362,7 @@ Partial Public Class frmInspectSched
     Public Function check_DECM_CritPath(ByVal sKey As String, Optional sExemptCode As String = "") As DCMACheck
         '' NOTE:  Not based on count - based on existence of critical path
 
-33420:  Dim bPass As String
+33420:  Dim sResult As String
 33430:  Try
 
 33440:      check_DECM_CritPath.Count = -1
@@ -370,9 +370,9 @@ Partial Public Class frmInspectSched
 33460:      check_DECM_CritPath.Percentage = -1
 33470:      check_DECM_CritPath.Exempt = -1
 
-33480:      bPass = check_BRIDEVIK_DCMACritPath("", "")
+33480:      sResult = check_BRIDEVIK_DCMACritPath("", "")
 
-33490:      check_DECM_CritPath.Score = (bPass = "PASS")
+33490:      check_DECM_CritPath.Score = (sResult = "PASS")
 33500:
         Catch ex As Exception
 33510:      ex.Data.Add("Procedure", "check_DECM_CritPath")
