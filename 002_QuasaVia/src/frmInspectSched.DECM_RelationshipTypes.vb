@@ -25,7 +25,7 @@ Partial Public Class frmInspectSched
 10:     Dim TaskCol As MSProject.Tasks = Nothing
 20:     Dim iTaskCol As Double = 0
         ' ''The threshold for logic exceptions is 0.
-30:     Dim iSSThresh As Long = 0
+30:     Dim iSFThresh As Long = 0
 40:     Try
 50:         If bUseExempt Then
 60:             check_DECM_SFRels.Exempt = 0
@@ -93,10 +93,10 @@ Partial Public Class frmInspectSched
 
             '' value between 0 and 100
 370:        check_DECM_SFRels.Percentage = (iTaskCol / dDECMDiv) * 100
-380:        check_DECM_SFRels.Goal = " <= " & iSSThresh
+380:        check_DECM_SFRels.Goal = " <= " & iSFThresh
 
             ''count must be at or below threshold (% must be less than/equal to)
-390:        check_DECM_SFRels.Score = check_DECM_SFRels.Percentage <= iSSThresh
+390:        check_DECM_SFRels.Score = check_DECM_SFRels.Percentage <= iSFThresh
 
 400:    Catch ex As Exception
 410:        ex.Data.Add("Procedure", "check_DECM_SFRels")

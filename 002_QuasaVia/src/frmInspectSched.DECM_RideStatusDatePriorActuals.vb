@@ -189,7 +189,7 @@ Partial Public Class frmInspectSched
 
 
             '     ================================================================================================================================
-            ' PART THREE:  Configure the check_DCMA_RideSD Return Variable and Exit!!!!
+            ' PART THREE:  Configure the check_DECM_RideSD Return Variable and Exit!!!!
             '     ================================================================================================================================
 
 1020:       imsCurr.Activate()
