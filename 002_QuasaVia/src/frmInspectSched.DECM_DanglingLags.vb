@@ -22,7 +22,7 @@ Partial Public Class frmInspectSched
         errFunction = 20
         Dim taskTotal As MSProject.Task = Nothing
         errFunction = 30
-        Dim taskLinkNdx As MSProject.TaskDependency
+        Dim taskLink As MSProject.TaskDependency
         errFunction = 40
         Dim dDanglingCount As Double = 0
         errFunction = 50
@@ -116,14 +116,14 @@ Partial Public Class frmInspectSched
 
                             errFunction = 350
                             If taskTotal.Predecessors <> "" Then
-                                For Each taskLinkNdx In taskTotal.TaskDependencies
+                                For Each taskLink In taskTotal.TaskDependencies
                                     errFunction = 360
                                     ' A link whose From is some other task makes this task its
                                     ' successor, so it is a predecessor link. Only finish-to-start
                                     ' and start-to-start count as a proper predecessor.
-                                    If taskLinkNdx.From.ID <> taskTotal.ID Then
+                                    If taskLink.From.ID <> taskTotal.ID Then
                                         errFunction = 370
-                                        If (taskLinkNdx.Type = MSProject.PjTaskLinkType.pjFinishToStart) Or (taskLinkNdx.Type = MSProject.PjTaskLinkType.pjStartToStart) Then
+                                        If (taskLink.Type = MSProject.PjTaskLinkType.pjFinishToStart) Or (taskLink.Type = MSProject.PjTaskLinkType.pjStartToStart) Then
                                             errFunction = 380
                                             bHasProperLinks = True
                                             errFunction = 390
@@ -176,14 +176,14 @@ Partial Public Class frmInspectSched
 
                             errFunction = 560
                             If taskTotal.Successors <> "" Then
-                                For Each taskLinkNdx In taskTotal.TaskDependencies
+                                For Each taskLink In taskTotal.TaskDependencies
                                     errFunction = 570
                                     ' Here the task is the From end, so this is a successor link.
                                     ' Only finish-to-start and finish-to-finish count as a proper
                                     ' successor.
-                                    If taskLinkNdx.From.ID = taskTotal.ID Then
+                                    If taskLink.From.ID = taskTotal.ID Then
                                         errFunction = 580
-                                        If (taskLinkNdx.Type = MSProject.PjTaskLinkType.pjFinishToStart) Or (taskLinkNdx.Type = MSProject.PjTaskLinkType.pjFinishToFinish) Then
+                                        If (taskLink.Type = MSProject.PjTaskLinkType.pjFinishToStart) Or (taskLink.Type = MSProject.PjTaskLinkType.pjFinishToFinish) Then
                                             errFunction = 590
                                             bHasProperLinks = True
                                             errFunction = 600
