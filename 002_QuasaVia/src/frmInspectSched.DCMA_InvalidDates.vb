@@ -5,14 +5,6 @@ Imports System.Math
 
 Imports Microsoft.Office.Interop
 Imports System.Runtime.InteropServices.Marshal
-Imports Microsoft.Office.Interop.Excel.XlBordersIndex
-Imports Microsoft.Office.Interop.Excel.XlHAlign
-Imports Microsoft.Office.Interop.Excel.XlVAlign
-Imports Microsoft.Office.Interop.Excel.XlColorIndex
-Imports Microsoft.Office.Interop.Excel.XlBorderWeight
-Imports Microsoft.Office.Interop.Excel.XlLineStyle
-Imports Microsoft.Office.Interop.Excel.XlMousePointer
-Imports Microsoft.Office.Interop.Excel.Constants
 Partial Public Class frmInspectSched
     Inherits Form
 #Region "DCMA 14 Point Assessment of Project Integrity"
