@@ -395,7 +395,7 @@ Partial Public Class frmInspectSched
 #End Region 'Methods
 
     ''' <summary>
-    ''' Pipe-delimited list of EVT codes that the dangling check accepts.
+    ''' Pipe-delimited list of EVT codes that the DECM link checks accept.
     ''' </summary>
     Private Const AllowedEVTS As String = "|PP|0/100|25/75|40/60|50/50|PC|LOE|MW|BE|AE|MWPC|"
 
